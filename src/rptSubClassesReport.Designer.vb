@@ -1,0 +1,651 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Public Class rptSubClassesReport
+    Inherits DataDynamics.ActiveReports.ActiveReport
+
+    Protected Overloads Overrides Sub Dispose(ByVal disposing As Boolean)
+        MyBase.Dispose(disposing)
+    End Sub
+
+    Private WithEvents PageHeader1 As DataDynamics.ActiveReports.PageHeader
+
+    Private WithEvents Detail1 As DataDynamics.ActiveReports.Detail
+
+    Private WithEvents PageFooter1 As DataDynamics.ActiveReports.PageFooter
+
+    'NOTE: The following procedure is required by the ActiveReports Designer
+    'It can be modified using the ActiveReports Designer.
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Dim resources As System.Resources.ResourceManager = New System.Resources.ResourceManager(GetType(rptSubClassesReport))
+        Me.PageHeader1 = New DataDynamics.ActiveReports.PageHeader
+        Me.lblMainHeader = New DataDynamics.ActiveReports.Label
+        Me.lblSubHeader = New DataDynamics.ActiveReports.Label
+        Me.lblDetailLines1 = New DataDynamics.ActiveReports.Label
+        Me.lblDetailLines2 = New DataDynamics.ActiveReports.Label
+        Me.lblDetailLines3 = New DataDynamics.ActiveReports.Label
+        Me.lblDetailLines4 = New DataDynamics.ActiveReports.Label
+        Me.imgReportImage = New DataDynamics.ActiveReports.Picture
+        Me.Detail1 = New DataDynamics.ActiveReports.Detail
+        Me.fldtxnDate = New DataDynamics.ActiveReports.TextBox
+        Me.txtDepartmentName = New DataDynamics.ActiveReports.TextBox
+        Me.fldItemNum = New DataDynamics.ActiveReports.TextBox
+        Me.fldItemName = New DataDynamics.ActiveReports.TextBox
+        Me.fldQty = New DataDynamics.ActiveReports.TextBox
+        Me.fldPrice = New DataDynamics.ActiveReports.TextBox
+        Me.fldSaleCost = New DataDynamics.ActiveReports.TextBox
+        Me.fldItemDescription = New DataDynamics.ActiveReports.TextBox
+        Me.PageFooter1 = New DataDynamics.ActiveReports.PageFooter
+        Me.GroupHeader1 = New DataDynamics.ActiveReports.GroupHeader
+        Me.fldVendName = New DataDynamics.ActiveReports.TextBox
+        Me.txtVendAddress1 = New DataDynamics.ActiveReports.TextBox
+        Me.txtVendAddress2 = New DataDynamics.ActiveReports.TextBox
+        Me.txtVendCity = New DataDynamics.ActiveReports.TextBox
+        Me.txtVendState = New DataDynamics.ActiveReports.TextBox
+        Me.txtVendZip = New DataDynamics.ActiveReports.TextBox
+        Me.lblTxnDate = New DataDynamics.ActiveReports.Label
+        Me.lblSaleCost = New DataDynamics.ActiveReports.Label
+        Me.lblPrice = New DataDynamics.ActiveReports.Label
+        Me.lblQty = New DataDynamics.ActiveReports.Label
+        Me.lblItemName = New DataDynamics.ActiveReports.Label
+        Me.lblItemNum = New DataDynamics.ActiveReports.Label
+        Me.lblDepartmentName = New DataDynamics.ActiveReports.Label
+        Me.lblItemDescription = New DataDynamics.ActiveReports.Label
+        Me.GroupFooter1 = New DataDynamics.ActiveReports.GroupFooter
+        Me.txtTotCost = New DataDynamics.ActiveReports.TextBox
+        Me.lblTotalDue = New DataDynamics.ActiveReports.Label
+        Me.txtTotQty = New DataDynamics.ActiveReports.TextBox
+        Me.GroupHeader2 = New DataDynamics.ActiveReports.GroupHeader
+        Me.GroupFooter2 = New DataDynamics.ActiveReports.GroupFooter
+        Me.txtSubQty = New DataDynamics.ActiveReports.TextBox
+        Me.txtSubCost = New DataDynamics.ActiveReports.TextBox
+        Me.lblSubTotalDue = New DataDynamics.ActiveReports.Label
+        Me.txtClassName = New DataDynamics.ActiveReports.TextBox
+        CType(Me.lblMainHeader, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.lblSubHeader, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.lblDetailLines1, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.lblDetailLines2, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.lblDetailLines3, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.lblDetailLines4, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.imgReportImage, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.fldtxnDate, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.txtDepartmentName, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.fldItemNum, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.fldItemName, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.fldQty, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.fldPrice, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.fldSaleCost, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.fldItemDescription, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.fldVendName, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.txtVendAddress1, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.txtVendAddress2, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.txtVendCity, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.txtVendState, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.txtVendZip, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.lblTxnDate, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.lblSaleCost, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.lblPrice, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.lblQty, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.lblItemName, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.lblItemNum, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.lblDepartmentName, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.lblItemDescription, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.txtTotCost, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.lblTotalDue, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.txtTotQty, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.txtSubQty, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.txtSubCost, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.lblSubTotalDue, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.txtClassName, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me, System.ComponentModel.ISupportInitialize).BeginInit()
+        '
+        'PageHeader1
+        '
+        Me.PageHeader1.Controls.AddRange(New DataDynamics.ActiveReports.ARControl() {Me.lblMainHeader, Me.lblSubHeader, Me.lblDetailLines1, Me.lblDetailLines2, Me.lblDetailLines3, Me.lblDetailLines4, Me.imgReportImage})
+        Me.PageHeader1.Height = 1.395833!
+        Me.PageHeader1.Name = "PageHeader1"
+        '
+        'lblMainHeader
+        '
+        Me.lblMainHeader.Height = 0.375!
+        Me.lblMainHeader.HyperLink = Nothing
+        Me.lblMainHeader.Left = 0.05!
+        Me.lblMainHeader.Name = "lblMainHeader"
+        Me.lblMainHeader.Style = "font-family: Times New Roman; font-size: 20.25pt; font-style: italic; font-weight" & _
+            ": bold; ddo-char-set: 0"
+        Me.lblMainHeader.Text = "Consignment Payout Report"
+        Me.lblMainHeader.Top = 0.813!
+        Me.lblMainHeader.Width = 3.625!
+        '
+        'lblSubHeader
+        '
+        Me.lblSubHeader.Height = 0.1875!
+        Me.lblSubHeader.HyperLink = Nothing
+        Me.lblSubHeader.Left = 0.3625!
+        Me.lblSubHeader.Name = "lblSubHeader"
+        Me.lblSubHeader.Style = ""
+        Me.lblSubHeader.Text = ""
+        Me.lblSubHeader.Top = 1.188!
+        Me.lblSubHeader.Width = 6.9375!
+        '
+        'lblDetailLines1
+        '
+        Me.lblDetailLines1.Height = 0.1875!
+        Me.lblDetailLines1.HyperLink = Nothing
+        Me.lblDetailLines1.Left = 0.05!
+        Me.lblDetailLines1.Name = "lblDetailLines1"
+        Me.lblDetailLines1.Style = ""
+        Me.lblDetailLines1.Text = ""
+        Me.lblDetailLines1.Top = 0.0005000234!
+        Me.lblDetailLines1.Width = 4.4375!
+        '
+        'lblDetailLines2
+        '
+        Me.lblDetailLines2.Height = 0.1875!
+        Me.lblDetailLines2.HyperLink = Nothing
+        Me.lblDetailLines2.Left = 0.05!
+        Me.lblDetailLines2.Name = "lblDetailLines2"
+        Me.lblDetailLines2.Style = ""
+        Me.lblDetailLines2.Text = ""
+        Me.lblDetailLines2.Top = 0.188!
+        Me.lblDetailLines2.Width = 4.4375!
+        '
+        'lblDetailLines3
+        '
+        Me.lblDetailLines3.Height = 0.1875!
+        Me.lblDetailLines3.HyperLink = Nothing
+        Me.lblDetailLines3.Left = 0.05!
+        Me.lblDetailLines3.Name = "lblDetailLines3"
+        Me.lblDetailLines3.Style = ""
+        Me.lblDetailLines3.Text = ""
+        Me.lblDetailLines3.Top = 0.3755!
+        Me.lblDetailLines3.Width = 4.4375!
+        '
+        'lblDetailLines4
+        '
+        Me.lblDetailLines4.Height = 0.1875!
+        Me.lblDetailLines4.HyperLink = Nothing
+        Me.lblDetailLines4.Left = 0.05!
+        Me.lblDetailLines4.Name = "lblDetailLines4"
+        Me.lblDetailLines4.Style = ""
+        Me.lblDetailLines4.Text = ""
+        Me.lblDetailLines4.Top = 0.563!
+        Me.lblDetailLines4.Width = 4.4375!
+        '
+        'imgReportImage
+        '
+        Me.imgReportImage.Height = 1.0!
+        Me.imgReportImage.HyperLink = Nothing
+        Me.imgReportImage.ImageData = Nothing
+        Me.imgReportImage.Left = 4.800001!
+        Me.imgReportImage.Name = "imgReportImage"
+        Me.imgReportImage.Top = 0.06300002!
+        Me.imgReportImage.Width = 3.0!
+        '
+        'Detail1
+        '
+        Me.Detail1.ColumnSpacing = 0.0!
+        Me.Detail1.Controls.AddRange(New DataDynamics.ActiveReports.ARControl() {Me.fldtxnDate, Me.txtDepartmentName, Me.fldItemNum, Me.fldItemName, Me.fldQty, Me.fldPrice, Me.fldSaleCost, Me.fldItemDescription})
+        Me.Detail1.Height = 0.21875!
+        Me.Detail1.Name = "Detail1"
+        '
+        'fldtxnDate
+        '
+        Me.fldtxnDate.DataField = "txnDate"
+        Me.fldtxnDate.Height = 0.1875!
+        Me.fldtxnDate.Left = 0.06!
+        Me.fldtxnDate.Name = "fldtxnDate"
+        Me.fldtxnDate.Text = "txnDate"
+        Me.fldtxnDate.Top = 0.01!
+        Me.fldtxnDate.Width = 0.75!
+        '
+        'txtDepartmentName
+        '
+        Me.txtDepartmentName.CanGrow = False
+        Me.txtDepartmentName.DataField = "DepartmentName"
+        Me.txtDepartmentName.Height = 0.1875!
+        Me.txtDepartmentName.Left = 0.8724999!
+        Me.txtDepartmentName.Name = "txtDepartmentName"
+        Me.txtDepartmentName.Style = "text-align: left; white-space: nowrap"
+        Me.txtDepartmentName.Text = "DepartmentName"
+        Me.txtDepartmentName.Top = 0.01!
+        Me.txtDepartmentName.Width = 0.6875!
+        '
+        'fldItemNum
+        '
+        Me.fldItemNum.DataField = "ItemNumber"
+        Me.fldItemNum.Height = 0.1875!
+        Me.fldItemNum.Left = 1.6225!
+        Me.fldItemNum.Name = "fldItemNum"
+        Me.fldItemNum.Style = "text-align: center"
+        Me.fldItemNum.Text = "ItemNum"
+        Me.fldItemNum.Top = 0.01!
+        Me.fldItemNum.Width = 0.625!
+        '
+        'fldItemName
+        '
+        Me.fldItemName.CanGrow = False
+        Me.fldItemName.DataField = "Desc1"
+        Me.fldItemName.Height = 0.1875!
+        Me.fldItemName.Left = 2.31!
+        Me.fldItemName.Name = "fldItemName"
+        Me.fldItemName.Style = "white-space: nowrap"
+        Me.fldItemName.Text = "Item Name"
+        Me.fldItemName.Top = 0.01!
+        Me.fldItemName.Width = 1.5!
+        '
+        'fldQty
+        '
+        Me.fldQty.DataField = "Qty"
+        Me.fldQty.Height = 0.1875!
+        Me.fldQty.Left = 5.747501!
+        Me.fldQty.Name = "fldQty"
+        Me.fldQty.Style = "text-align: right"
+        Me.fldQty.Text = "Qty"
+        Me.fldQty.Top = 0.01!
+        Me.fldQty.Width = 0.375!
+        '
+        'fldPrice
+        '
+        Me.fldPrice.Height = 0.1875!
+        Me.fldPrice.Left = 6.185001!
+        Me.fldPrice.Name = "fldPrice"
+        Me.fldPrice.Style = "text-align: right"
+        Me.fldPrice.Text = "Price"
+        Me.fldPrice.Top = 0.01!
+        Me.fldPrice.Width = 0.8125!
+        '
+        'fldSaleCost
+        '
+        Me.fldSaleCost.DataField = "ConCost"
+        Me.fldSaleCost.Height = 0.1875!
+        Me.fldSaleCost.Left = 7.060001!
+        Me.fldSaleCost.Name = "fldSaleCost"
+        Me.fldSaleCost.Style = "text-align: right; white-space: nowrap"
+        Me.fldSaleCost.Text = "SaleCost"
+        Me.fldSaleCost.Top = 0.01!
+        Me.fldSaleCost.Width = 0.875!
+        '
+        'fldItemDescription
+        '
+        Me.fldItemDescription.CanGrow = False
+        Me.fldItemDescription.DataField = "Desc2"
+        Me.fldItemDescription.Height = 0.1875!
+        Me.fldItemDescription.Left = 3.8725!
+        Me.fldItemDescription.Name = "fldItemDescription"
+        Me.fldItemDescription.Style = "white-space: nowrap"
+        Me.fldItemDescription.Text = "ItemDescription"
+        Me.fldItemDescription.Top = 0.01!
+        Me.fldItemDescription.Width = 1.8125!
+        '
+        'PageFooter1
+        '
+        Me.PageFooter1.Height = 0.0!
+        Me.PageFooter1.Name = "PageFooter1"
+        '
+        'GroupHeader1
+        '
+        Me.GroupHeader1.CanShrink = True
+        Me.GroupHeader1.Controls.AddRange(New DataDynamics.ActiveReports.ARControl() {Me.fldVendName, Me.txtVendAddress1, Me.txtVendAddress2, Me.txtVendCity, Me.txtVendState, Me.txtVendZip, Me.lblTxnDate, Me.lblSaleCost, Me.lblPrice, Me.lblQty, Me.lblItemName, Me.lblItemNum, Me.lblDepartmentName, Me.lblItemDescription})
+        Me.GroupHeader1.DataField = "VendorName"
+        Me.GroupHeader1.Height = 0.8020833!
+        Me.GroupHeader1.Name = "GroupHeader1"
+        Me.GroupHeader1.NewPage = DataDynamics.ActiveReports.NewPage.Before
+        Me.GroupHeader1.RepeatStyle = DataDynamics.ActiveReports.RepeatStyle.OnPage
+        '
+        'fldVendName
+        '
+        Me.fldVendName.DataField = "VendorName"
+        Me.fldVendName.Height = 0.2142857!
+        Me.fldVendName.Left = 0.06!
+        Me.fldVendName.Name = "fldVendName"
+        Me.fldVendName.Style = "font-size: 12pt; font-weight: bold; ddo-char-set: 0"
+        Me.fldVendName.Text = "VendName"
+        Me.fldVendName.Top = 0.0!
+        Me.fldVendName.Width = 4.214286!
+        '
+        'txtVendAddress1
+        '
+        Me.txtVendAddress1.DataField = "VendorStreet"
+        Me.txtVendAddress1.Height = 0.2142857!
+        Me.txtVendAddress1.Left = 4.685001!
+        Me.txtVendAddress1.Name = "txtVendAddress1"
+        Me.txtVendAddress1.Style = "font-size: 11.25pt; font-weight: normal; ddo-char-set: 0"
+        Me.txtVendAddress1.Text = "txtVendAddress1"
+        Me.txtVendAddress1.Top = 0.0!
+        Me.txtVendAddress1.Width = 3.0!
+        '
+        'txtVendAddress2
+        '
+        Me.txtVendAddress2.Height = 0.2142857!
+        Me.txtVendAddress2.Left = 4.685001!
+        Me.txtVendAddress2.Name = "txtVendAddress2"
+        Me.txtVendAddress2.Style = "font-size: 11.25pt; font-weight: normal; ddo-char-set: 0"
+        Me.txtVendAddress2.Text = "txtVendAddress2"
+        Me.txtVendAddress2.Top = 0.25!
+        Me.txtVendAddress2.Width = 3.0!
+        '
+        'txtVendCity
+        '
+        Me.txtVendCity.DataField = "VendorCity"
+        Me.txtVendCity.Height = 0.2142857!
+        Me.txtVendCity.Left = 3.1225!
+        Me.txtVendCity.Name = "txtVendCity"
+        Me.txtVendCity.Text = Nothing
+        Me.txtVendCity.Top = 0.25!
+        Me.txtVendCity.Visible = False
+        Me.txtVendCity.Width = 0.2142857!
+        '
+        'txtVendState
+        '
+        Me.txtVendState.DataField = "VendorState"
+        Me.txtVendState.Height = 0.21875!
+        Me.txtVendState.Left = 3.4975!
+        Me.txtVendState.Name = "txtVendState"
+        Me.txtVendState.Text = Nothing
+        Me.txtVendState.Top = 0.25!
+        Me.txtVendState.Visible = False
+        Me.txtVendState.Width = 0.2083333!
+        '
+        'txtVendZip
+        '
+        Me.txtVendZip.DataField = "VendorZip"
+        Me.txtVendZip.Height = 0.21875!
+        Me.txtVendZip.Left = 3.8725!
+        Me.txtVendZip.Name = "txtVendZip"
+        Me.txtVendZip.Text = Nothing
+        Me.txtVendZip.Top = 0.25!
+        Me.txtVendZip.Visible = False
+        Me.txtVendZip.Width = 0.2083333!
+        '
+        'lblTxnDate
+        '
+        Me.lblTxnDate.Height = 0.1875!
+        Me.lblTxnDate.HyperLink = Nothing
+        Me.lblTxnDate.Left = 0.06!
+        Me.lblTxnDate.Name = "lblTxnDate"
+        Me.lblTxnDate.Style = "font-family: Arial Narrow; font-size: 9.75pt; font-weight: bold; text-align: cente" & _
+            "r; ddo-char-set: 0"
+        Me.lblTxnDate.Text = "Sale Date"
+        Me.lblTxnDate.Top = 0.5625!
+        Me.lblTxnDate.Width = 0.75!
+        '
+        'lblSaleCost
+        '
+        Me.lblSaleCost.Height = 0.1875!
+        Me.lblSaleCost.HyperLink = Nothing
+        Me.lblSaleCost.Left = 7.060001!
+        Me.lblSaleCost.Name = "lblSaleCost"
+        Me.lblSaleCost.Style = "font-family: Arial Narrow; font-size: 9.75pt; font-weight: bold; text-align: cente" & _
+            "r; ddo-char-set: 0"
+        Me.lblSaleCost.Text = "Vendor Amount"
+        Me.lblSaleCost.Top = 0.5625!
+        Me.lblSaleCost.Width = 0.875!
+        '
+        'lblPrice
+        '
+        Me.lblPrice.Height = 0.1875!
+        Me.lblPrice.HyperLink = Nothing
+        Me.lblPrice.Left = 6.185001!
+        Me.lblPrice.Name = "lblPrice"
+        Me.lblPrice.Style = "font-family: Arial Narrow; font-size: 9.75pt; font-weight: bold; text-align: cente" & _
+            "r; ddo-char-set: 0"
+        Me.lblPrice.Text = "Price"
+        Me.lblPrice.Top = 0.5625!
+        Me.lblPrice.Width = 0.8125!
+        '
+        'lblQty
+        '
+        Me.lblQty.Height = 0.1875!
+        Me.lblQty.HyperLink = Nothing
+        Me.lblQty.Left = 5.747501!
+        Me.lblQty.Name = "lblQty"
+        Me.lblQty.Style = "font-family: Arial Narrow; font-size: 9.75pt; font-weight: bold; text-align: cente" & _
+            "r; ddo-char-set: 0"
+        Me.lblQty.Text = "Qty"
+        Me.lblQty.Top = 0.5625!
+        Me.lblQty.Width = 0.375!
+        '
+        'lblItemName
+        '
+        Me.lblItemName.Height = 0.1875!
+        Me.lblItemName.HyperLink = Nothing
+        Me.lblItemName.Left = 2.31!
+        Me.lblItemName.Name = "lblItemName"
+        Me.lblItemName.Style = "font-family: Arial Narrow; font-size: 9.75pt; font-weight: bold; text-align: left;" & _
+            " ddo-char-set: 0"
+        Me.lblItemName.Text = "Item Name"
+        Me.lblItemName.Top = 0.5625!
+        Me.lblItemName.Width = 1.3125!
+        '
+        'lblItemNum
+        '
+        Me.lblItemNum.Height = 0.1875!
+        Me.lblItemNum.HyperLink = Nothing
+        Me.lblItemNum.Left = 1.6225!
+        Me.lblItemNum.Name = "lblItemNum"
+        Me.lblItemNum.Style = "font-family: Arial Narrow; font-size: 9.75pt; font-weight: bold; text-align: cente" & _
+            "r; ddo-char-set: 0"
+        Me.lblItemNum.Text = "Item Num"
+        Me.lblItemNum.Top = 0.5625!
+        Me.lblItemNum.Width = 0.625!
+        '
+        'lblDepartmentName
+        '
+        Me.lblDepartmentName.Height = 0.1875!
+        Me.lblDepartmentName.HyperLink = Nothing
+        Me.lblDepartmentName.Left = 0.8724999!
+        Me.lblDepartmentName.Name = "lblDepartmentName"
+        Me.lblDepartmentName.Style = "font-family: Arial Narrow; font-size: 9.75pt; font-weight: bold; text-align: left;" & _
+            " ddo-char-set: 0"
+        Me.lblDepartmentName.Text = "Dept. Name"
+        Me.lblDepartmentName.Top = 0.5625!
+        Me.lblDepartmentName.Width = 0.6875!
+        '
+        'lblItemDescription
+        '
+        Me.lblItemDescription.Height = 0.1875!
+        Me.lblItemDescription.HyperLink = Nothing
+        Me.lblItemDescription.Left = 3.935!
+        Me.lblItemDescription.Name = "lblItemDescription"
+        Me.lblItemDescription.Style = "font-family: Arial Narrow; font-size: 9.75pt; font-weight: bold; text-align: left;" & _
+            " ddo-char-set: 0"
+        Me.lblItemDescription.Text = "Item Description"
+        Me.lblItemDescription.Top = 0.5625!
+        Me.lblItemDescription.Width = 1.75!
+        '
+        'GroupFooter1
+        '
+        Me.GroupFooter1.CanShrink = True
+        Me.GroupFooter1.Controls.AddRange(New DataDynamics.ActiveReports.ARControl() {Me.txtTotCost, Me.lblTotalDue, Me.txtTotQty})
+        Me.GroupFooter1.Height = 0.2083333!
+        Me.GroupFooter1.Name = "GroupFooter1"
+        '
+        'txtTotCost
+        '
+        Me.txtTotCost.Height = 0.1875!
+        Me.txtTotCost.Left = 7.06!
+        Me.txtTotCost.Name = "txtTotCost"
+        Me.txtTotCost.Style = "font-size: 9.75pt; font-weight: bold; text-align: right; ddo-char-set: 0"
+        Me.txtTotCost.Text = "TotCost"
+        Me.txtTotCost.Top = 0.0!
+        Me.txtTotCost.Width = 0.8755!
+        '
+        'lblTotalDue
+        '
+        Me.lblTotalDue.Height = 0.1875!
+        Me.lblTotalDue.HyperLink = Nothing
+        Me.lblTotalDue.Left = 4.659!
+        Me.lblTotalDue.Name = "lblTotalDue"
+        Me.lblTotalDue.Style = "font-size: 9.75pt; font-weight: bold; text-align: right; ddo-char-set: 0"
+        Me.lblTotalDue.Text = "TOTAL:"
+        Me.lblTotalDue.Top = 0.0!
+        Me.lblTotalDue.Width = 1.0625!
+        '
+        'txtTotQty
+        '
+        Me.txtTotQty.Height = 0.187!
+        Me.txtTotQty.Left = 5.765!
+        Me.txtTotQty.Name = "txtTotQty"
+        Me.txtTotQty.Style = "font-size: 9.75pt; font-weight: bold; text-align: right; ddo-char-set: 0"
+        Me.txtTotQty.Text = "Qty"
+        Me.txtTotQty.Top = 0.0!
+        Me.txtTotQty.Width = 0.3571428!
+        '
+        'GroupHeader2
+        '
+        Me.GroupHeader2.CanShrink = True
+        Me.GroupHeader2.DataField = "ClassName"
+        Me.GroupHeader2.Height = 0.0!
+        Me.GroupHeader2.Name = "GroupHeader2"
+        '
+        'GroupFooter2
+        '
+        Me.GroupFooter2.CanShrink = True
+        Me.GroupFooter2.Controls.AddRange(New DataDynamics.ActiveReports.ARControl() {Me.txtSubQty, Me.txtSubCost, Me.lblSubTotalDue, Me.txtClassName})
+        Me.GroupFooter2.Height = 0.21875!
+        Me.GroupFooter2.Name = "GroupFooter2"
+        '
+        'txtSubQty
+        '
+        Me.txtSubQty.Height = 0.187!
+        Me.txtSubQty.Left = 5.765!
+        Me.txtSubQty.Name = "txtSubQty"
+        Me.txtSubQty.Style = "font-size: 9.75pt; font-weight: bold; text-align: right; ddo-char-set: 0"
+        Me.txtSubQty.Text = "Qty"
+        Me.txtSubQty.Top = 0.0009999983!
+        Me.txtSubQty.Width = 0.3571428!
+        '
+        'txtSubCost
+        '
+        Me.txtSubCost.Height = 0.1875!
+        Me.txtSubCost.Left = 7.06!
+        Me.txtSubCost.Name = "txtSubCost"
+        Me.txtSubCost.Style = "font-size: 9.75pt; font-weight: bold; text-align: right; ddo-char-set: 0"
+        Me.txtSubCost.Text = "TotCost"
+        Me.txtSubCost.Top = 0.0!
+        Me.txtSubCost.Width = 0.8755!
+        '
+        'lblSubTotalDue
+        '
+        Me.lblSubTotalDue.Height = 0.1875!
+        Me.lblSubTotalDue.HyperLink = Nothing
+        Me.lblSubTotalDue.Left = 3.872!
+        Me.lblSubTotalDue.Name = "lblSubTotalDue"
+        Me.lblSubTotalDue.Style = "font-size: 9.75pt; font-weight: bold; text-align: right; ddo-char-set: 0"
+        Me.lblSubTotalDue.Text = "Subtotal ClassName"
+        Me.lblSubTotalDue.Top = 0.0!
+        Me.lblSubTotalDue.Width = 1.8495!
+        '
+        'txtClassName
+        '
+        Me.txtClassName.CanGrow = False
+        Me.txtClassName.DataField = "ClassName"
+        Me.txtClassName.Height = 0.1875!
+        Me.txtClassName.Left = 1.685!
+        Me.txtClassName.Name = "txtClassName"
+        Me.txtClassName.Style = "white-space: nowrap"
+        Me.txtClassName.Text = "ClassName"
+        Me.txtClassName.Top = 0.0!
+        Me.txtClassName.Visible = False
+        Me.txtClassName.Width = 1.8125!
+        '
+        'rptSubClassesReport
+        '
+        Me.MasterReport = False
+        Me.PageSettings.PaperHeight = 11.0!
+        Me.PageSettings.PaperWidth = 8.5!
+        Me.PrintWidth = 7.99!
+        Me.Sections.Add(Me.PageHeader1)
+        Me.Sections.Add(Me.GroupHeader1)
+        Me.Sections.Add(Me.GroupHeader2)
+        Me.Sections.Add(Me.Detail1)
+        Me.Sections.Add(Me.GroupFooter2)
+        Me.Sections.Add(Me.GroupFooter1)
+        Me.Sections.Add(Me.PageFooter1)
+        Me.StyleSheet.Add(New DDCssLib.StyleSheetRule("font-family: Arial; font-style: normal; text-decoration: none; font-weight: norma" & _
+                    "l; font-size: 10pt; color: Black; ddo-char-set: 204", "Normal"))
+        Me.StyleSheet.Add(New DDCssLib.StyleSheetRule("font-size: 16pt; font-weight: bold", "Heading1", "Normal"))
+        Me.StyleSheet.Add(New DDCssLib.StyleSheetRule("font-family: Times New Roman; font-size: 14pt; font-weight: bold; font-style: ita" & _
+                    "lic", "Heading2", "Normal"))
+        Me.StyleSheet.Add(New DDCssLib.StyleSheetRule("font-size: 13pt; font-weight: bold", "Heading3", "Normal"))
+        CType(Me.lblMainHeader, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.lblSubHeader, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.lblDetailLines1, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.lblDetailLines2, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.lblDetailLines3, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.lblDetailLines4, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.imgReportImage, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.fldtxnDate, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.txtDepartmentName, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.fldItemNum, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.fldItemName, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.fldQty, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.fldPrice, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.fldSaleCost, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.fldItemDescription, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.fldVendName, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.txtVendAddress1, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.txtVendAddress2, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.txtVendCity, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.txtVendState, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.txtVendZip, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.lblTxnDate, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.lblSaleCost, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.lblPrice, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.lblQty, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.lblItemName, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.lblItemNum, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.lblDepartmentName, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.lblItemDescription, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.txtTotCost, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.lblTotalDue, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.txtTotQty, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.txtSubQty, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.txtSubCost, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.lblSubTotalDue, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.txtClassName, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me, System.ComponentModel.ISupportInitialize).EndInit()
+
+    End Sub
+    Private WithEvents lblMainHeader As DataDynamics.ActiveReports.Label
+    Private WithEvents lblSubHeader As DataDynamics.ActiveReports.Label
+    Private WithEvents lblDetailLines1 As DataDynamics.ActiveReports.Label
+    Private WithEvents lblDetailLines2 As DataDynamics.ActiveReports.Label
+    Private WithEvents lblDetailLines3 As DataDynamics.ActiveReports.Label
+    Private WithEvents lblDetailLines4 As DataDynamics.ActiveReports.Label
+    Private WithEvents imgReportImage As DataDynamics.ActiveReports.Picture
+    Private WithEvents fldtxnDate As DataDynamics.ActiveReports.TextBox
+    Private WithEvents txtDepartmentName As DataDynamics.ActiveReports.TextBox
+    Private WithEvents fldItemNum As DataDynamics.ActiveReports.TextBox
+    Private WithEvents fldItemName As DataDynamics.ActiveReports.TextBox
+    Private WithEvents fldQty As DataDynamics.ActiveReports.TextBox
+    Private WithEvents fldPrice As DataDynamics.ActiveReports.TextBox
+    Private WithEvents fldSaleCost As DataDynamics.ActiveReports.TextBox
+    Private WithEvents fldItemDescription As DataDynamics.ActiveReports.TextBox
+    Private WithEvents GroupHeader1 As DataDynamics.ActiveReports.GroupHeader
+    Private WithEvents GroupFooter1 As DataDynamics.ActiveReports.GroupFooter
+    Private WithEvents GroupHeader2 As DataDynamics.ActiveReports.GroupHeader
+    Private WithEvents GroupFooter2 As DataDynamics.ActiveReports.GroupFooter
+    Private WithEvents txtTotCost As DataDynamics.ActiveReports.TextBox
+    Private WithEvents lblTotalDue As DataDynamics.ActiveReports.Label
+    Private WithEvents txtTotQty As DataDynamics.ActiveReports.TextBox
+    Private WithEvents fldVendName As DataDynamics.ActiveReports.TextBox
+    Private WithEvents txtVendAddress1 As DataDynamics.ActiveReports.TextBox
+    Private WithEvents txtVendAddress2 As DataDynamics.ActiveReports.TextBox
+    Private WithEvents txtVendCity As DataDynamics.ActiveReports.TextBox
+    Private WithEvents txtVendState As DataDynamics.ActiveReports.TextBox
+    Private WithEvents txtVendZip As DataDynamics.ActiveReports.TextBox
+    Private WithEvents lblTxnDate As DataDynamics.ActiveReports.Label
+    Private WithEvents lblSaleCost As DataDynamics.ActiveReports.Label
+    Private WithEvents lblPrice As DataDynamics.ActiveReports.Label
+    Private WithEvents lblQty As DataDynamics.ActiveReports.Label
+    Private WithEvents lblItemName As DataDynamics.ActiveReports.Label
+    Private WithEvents lblItemNum As DataDynamics.ActiveReports.Label
+    Private WithEvents lblDepartmentName As DataDynamics.ActiveReports.Label
+    Private WithEvents lblItemDescription As DataDynamics.ActiveReports.Label
+    Private WithEvents txtSubQty As DataDynamics.ActiveReports.TextBox
+    Private WithEvents txtSubCost As DataDynamics.ActiveReports.TextBox
+    Private WithEvents lblSubTotalDue As DataDynamics.ActiveReports.Label
+    Private WithEvents txtClassName As DataDynamics.ActiveReports.TextBox
+End Class
