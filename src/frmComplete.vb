@@ -1,0 +1,6 @@
+''' <summary>
+''' Setup interview page: setup complete text only, nothing to save.
+''' </summary>
+Public Class frmComplete
+
+End Class

@@ -1,0 +1,6 @@
+''' <summary>
+''' Setup interview page: welcome text only, nothing to save.
+''' </summary>
+Public Class frmWelcome
+
+End Class

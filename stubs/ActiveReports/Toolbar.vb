@@ -1,0 +1,77 @@
+' Stand-in for the DataDynamics ActiveReports report engine: a plain engine written for this
+' program, not the real library. The viewer's toolbar: its tools and the click event data.
+
+Namespace DataDynamics.ActiveReports.Toolbar
+
+    Public Enum ButtonStyle
+        Text = 0
+        TextAndIcon = 1
+    End Enum
+
+    ''' <summary>A toolbar button; Id tells the buttons apart in the viewer's ToolClick.</summary>
+    Public Class Button
+        Public Property Id As Integer
+        Public Property Caption As String = ""
+        Public Property ToolTip As String = ""
+        Public Property ImageIndex As Integer = -1
+        Public Property ButtonStyle As ButtonStyle = ButtonStyle.Text
+    End Class
+
+    ''' <summary>The toolbar's buttons in order; Insert past the end appends.</summary>
+    Public Class ToolsCollection
+        Inherits System.Collections.ObjectModel.Collection(Of Button)
+
+        Friend Event Changed As EventHandler
+
+        Protected Overrides Sub InsertItem(ByVal index As Integer, ByVal item As Button)
+            If index < 0 Then index = 0
+            If index > Count Then index = Count
+            MyBase.InsertItem(index, item)
+            RaiseEvent Changed(Me, EventArgs.Empty)
+        End Sub
+
+        Protected Overrides Sub RemoveItem(ByVal index As Integer)
+            MyBase.RemoveItem(index)
+            RaiseEvent Changed(Me, EventArgs.Empty)
+        End Sub
+
+        Protected Overrides Sub SetItem(ByVal index As Integer, ByVal item As Button)
+            MyBase.SetItem(index, item)
+            RaiseEvent Changed(Me, EventArgs.Empty)
+        End Sub
+
+        Protected Overrides Sub ClearItems()
+            MyBase.ClearItems()
+            RaiseEvent Changed(Me, EventArgs.Empty)
+        End Sub
+    End Class
+
+    Public Class Toolbar
+        Private ReadOnly _tools As New ToolsCollection()
+
+        Public ReadOnly Property Tools As ToolsCollection
+            Get
+                Return _tools
+            End Get
+        End Property
+
+        Public Property Font As System.Drawing.Font
+    End Class
+
+    Public Class ToolClickEventArgs
+        Inherits EventArgs
+
+        Private ReadOnly _tool As Button
+
+        Public Sub New(ByVal tool As Button)
+            _tool = tool
+        End Sub
+
+        Public ReadOnly Property Tool As Button
+            Get
+                Return _tool
+            End Get
+        End Property
+    End Class
+
+End Namespace
