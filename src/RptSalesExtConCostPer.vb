@@ -221,7 +221,7 @@ Public Class rptSalesExtConCostPer
                 ' 5, qty 1: (5 + 40) / 100 = 0.45 > 0.30, so SalesPrice = 70 + 5 = 75, and 75 * 1
                 ' - 5 leaves the capped 70.
                 If ItemMaxCost <> 0 AndAlso (((Disc + (ItemMaxCost - Math.Abs(SalesPrice))) / ItemMaxCost) > DiscMaxPer) Then
-                    SalesPrice = ((1 - DiscMaxPer) * ItemMaxCost) + (Disc / Math.Abs(fldQty.Text))
+                    SalesPrice = ((1 - DiscMaxPer) * ItemMaxCost) + (Disc / Math.Abs(CDbl(fldQty.Text)))
                 End If
             End If
 
@@ -242,7 +242,7 @@ Public Class rptSalesExtConCostPer
                     ' The card fee is per unit: a percent of the unit price net of the per-unit
                     ' discount. Example: 3 percent, price 50, Disc 10, qty 2: 0.03 * (50 - 5) =
                     ' 1.35 per unit.
-                    CreditCardFee = CDbl(getAppSetting("CreditCardFeePercent")) / 100 * (SalesPrice - Disc / Math.Abs(fldQty.Text))
+                    CreditCardFee = CDbl(getAppSetting("CreditCardFeePercent")) / 100 * (SalesPrice - Disc / Math.Abs(CDbl(fldQty.Text)))
                 Else
                     CreditCardFee = 0
                 End If
@@ -323,7 +323,7 @@ Public Class rptSalesExtConCostPer
                 End If
 
             ElseIf SRT = "Return" And CInt(fldQty.Text) <= 0 Then
-                fldQty.Text = Math.Abs(fldQty.Text)
+                fldQty.Text = Math.Abs(CDbl(fldQty.Text))
                 If getAppSetting("HowToCalcPer").ToLower = "inv" Then
                     fldPrice.Text = (Math.Abs(ItemMaxCost) * fldQty.Text)
                 Else
@@ -348,7 +348,7 @@ Public Class rptSalesExtConCostPer
                     End If
                 End If
             ElseIf SRT = "Sales" And CInt(fldQty.Text) < 0 Then
-                fldQty.Text = Math.Abs(fldQty.Text)
+                fldQty.Text = Math.Abs(CDbl(fldQty.Text))
                 If getAppSetting("HowToCalcPer").ToLower = "inv" Then
                     fldPrice.Text = (ItemMaxCost * fldQty.Text)
                 Else
@@ -418,7 +418,7 @@ Public Class rptSalesExtConCostPer
             End If
             ' Each line is rounded to cents before it is summed, so the footer total is built from
             ' the same cents as the printed lines.
-            TotCost += Math.Round(fldSaleCost.Text, 2)
+            TotCost += Math.Round(CDbl(fldSaleCost.Text), 2)
             TotQty += fldQty.Text
             ' Formatting as currency comes after the totals because the totals read the plain
             ' numeric text.

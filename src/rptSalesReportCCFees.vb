@@ -77,7 +77,7 @@ Public Class rptSalesReportCCFees
                     ' discount spread per unit, because the discount is taken off again later. For
                     ' example, with a quantity of 1 the price is 20 * 0.75 + 2 = 17, and 17 - 2 =
                     ' 15 is the capped amount.
-                    If ItemDiscVal > MaxDiscount Then Price = InvPrice * (1 - MaxDiscount) + ItemTotalDiscount / Math.Abs(fldQty.Text)
+                    If ItemDiscVal > MaxDiscount Then Price = InvPrice * (1 - MaxDiscount) + ItemTotalDiscount / Math.Abs(CDbl(fldQty.Text))
                 End If
             End If
             'Override the item totals if past the cut off date and it is set to do this.
@@ -96,7 +96,7 @@ Public Class rptSalesReportCCFees
                     ' The card fee is per unit, taken on the discounted unit price. For example,
                     ' 3% of (17 - 2 / 1) = 0.45. Any other tender, or a setting that is not a
                     ' number, gives no fee.
-                    CCFee = (CDbl(APP_Config.getAppSetting("CreditCardFeePercent")) / 100) * (Price - (ItemTotalDiscount / Math.Abs(fldQty.Text)))
+                    CCFee = (CDbl(APP_Config.getAppSetting("CreditCardFeePercent")) / 100) * (Price - (ItemTotalDiscount / Math.Abs(CDbl(fldQty.Text))))
                 Else
                     CCFee = 0
                 End If
@@ -146,7 +146,7 @@ Public Class rptSalesReportCCFees
                     fldSaleCost.Text = fldSaleCost.Text * fldQty.Text
                 End If
             ElseIf SalesReceiptType = "Return" And CInt(fldQty.Text) <= 0 Then
-                fldQty.Text = Math.Abs(fldQty.Text)
+                fldQty.Text = Math.Abs(CDbl(fldQty.Text))
                 If APP_Config.getAppSetting("HowToCalcPer").ToLower = "inv" Then
                     fldPrice.Text = Math.Abs(InvPrice) * fldQty.Text
                 Else
@@ -158,7 +158,7 @@ Public Class rptSalesReportCCFees
                     fldSaleCost.Text = fldSaleCost.Text * fldQty.Text
                 End If
             ElseIf SalesReceiptType = "Sales" And CInt(fldQty.Text) < 0 Then
-                fldQty.Text = Math.Abs(fldQty.Text)
+                fldQty.Text = Math.Abs(CDbl(fldQty.Text))
                 If APP_Config.getAppSetting("HowToCalcPer").ToLower = "inv" Then
                     fldPrice.Text = InvPrice * fldQty.Text
                 Else
@@ -190,7 +190,7 @@ Public Class rptSalesReportCCFees
             TotCCFees += CCFee
             ' Each line is rounded to cents before summing so the vendor total matches the printed
             ' lines.
-            TotCost += Math.Round(fldSaleCost.Text, 2)
+            TotCost += Math.Round(CDbl(fldSaleCost.Text), 2)
             TotQty += fldQty.Text
             fldPrice.Text = FormatCurrency(fldPrice.Text, 2, True, True, True)
             If fldSaleCost.Text <> "?" Then fldSaleCost.Text = FormatCurrency(fldSaleCost.Text, 2, True, True, True)

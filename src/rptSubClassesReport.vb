@@ -68,7 +68,7 @@ Public Class rptSubClassesReport
             '"?" is shown instead of a value so that we dont try and calc the cost when there is no ConCostPer and ConCost value.
             If (CostPercent = 0 And fldSaleCost.Text = "0") Then
                 fldPrice.Text = FormatCurrency(priceToUse * fldQty.Text, 2, TriState.True, TriState.True, TriState.True)
-                TotPrice += CDec(Math.Round(fldPrice.Text, 2))
+                TotPrice += CDec(Math.Round(CDbl(fldPrice.Text), 2))
                 TotQty += fldQty.Text
                 fldSaleCost.Text = "?"
                 Exit Sub
@@ -309,11 +309,11 @@ Public Class rptSubClassesReport
 
             ' Each line is rounded to 2 places before summing, so the totals equal the sum of the
             ' printed amounts.
-            TotPrice += CDec(Math.Round(fldPrice.Text, 2))
-            TotCost += CDec(Math.Round(fldSaleCost.Text, 2))
+            TotPrice += CDec(Math.Round(CDbl(fldPrice.Text), 2))
+            TotCost += CDec(Math.Round(CDbl(fldSaleCost.Text), 2))
             TotQty += CDec(fldQty.Text)
 
-            SubCost += CDec(Math.Round(fldSaleCost.Text, 2))
+            SubCost += CDec(Math.Round(CDbl(fldSaleCost.Text), 2))
             SubQty += CDec(fldQty.Text)
 
             ' Formatting happens only after the sums, because the sums parse the raw numbers.

@@ -31,8 +31,7 @@ Namespace DataDynamics.ActiveReports
         Private _pageFooter As PageFooter
         Private _groupHeaders As List(Of GroupHeader)
         Private _groupFooters As GroupFooter()
-        Private _openLevels As Integer
-
+        Private _bodyTop As Single
         ''' <summary>Raised first by Run(): the report sets PageSettings and DataSource here.</summary>
         Public Event ReportStart As EventHandler
 
@@ -142,10 +141,9 @@ Namespace DataDynamics.ActiveReports
 
             Dim rowCount As Integer = _dataLayer.RowCount
             _dataLayer.CurrentRow = If(rowCount > 0, 0, -1)
-            _openLevels = 0
 
             ' First page: report header, then the page header.
-            NewPageStart(False)
+            NewPageStart()
             If reportHeader IsNot Nothing Then
                 PrintSection(reportHeader, 0)
             End If
@@ -184,16 +182,14 @@ Namespace DataDynamics.ActiveReports
                 If breakLevel >= 0 Then
                     For k As Integer = breakLevel To levels - 1
                         Dim gh As GroupHeader = _groupHeaders(k)
-                        _openLevels = k
                         BindAndFormat(gh)
                         If gh.NewPage = NewPage.Before AndAlso r > 0 Then
                             EndPage()
-                            NewPageStart(True)
+                            NewPageStart()
                             PrintPageHeader()
                             RepeatHeaders(k)
                         End If
                         Place(gh, k)
-                        _openLevels = k + 1
                     Next
                 End If
 
@@ -207,7 +203,6 @@ Namespace DataDynamics.ActiveReports
                     PrintGroupFooter(k)
                 Next
             End If
-            _openLevels = 0
 
             If reportFooter IsNot Nothing Then PrintSection(reportFooter, 0)
             EndPage()
@@ -220,9 +215,7 @@ Namespace DataDynamics.ActiveReports
 
         Private Sub PrintGroupFooter(ByVal level As Integer)
             Dim gf As GroupFooter = _groupFooters(level)
-            _openLevels = level + 1
             If gf IsNot Nothing Then PrintSection(gf, level + 1)
-            _openLevels = level
         End Sub
 
         ''' <summary>Binds, formats and places a section; openLevels = the group levels that stay open
@@ -248,7 +241,7 @@ Namespace DataDynamics.ActiveReports
             If Not s.Visible Then Return
             If _y + s.Height > _bodyBottom + 0.0001! AndAlso _y > _bodyTop + 0.0001! Then
                 EndPage()
-                NewPageStart(True)
+                NewPageStart()
                 PrintPageHeader()
                 RepeatHeaders(openLevels)
             End If
@@ -256,7 +249,6 @@ Namespace DataDynamics.ActiveReports
             _y += s.Height
         End Sub
 
-        Private _bodyTop As Single
 
         ''' <summary>Prints again, on a continuation page, the open groups' headers that repeat.</summary>
         Private Sub RepeatHeaders(ByVal openLevels As Integer)
@@ -273,7 +265,7 @@ Namespace DataDynamics.ActiveReports
             _bodyTop = _y
         End Sub
 
-        Private Sub NewPageStart(ByVal countPage As Boolean)
+        Private Sub NewPageStart()
             _pageNumber += 1
             _page = New Doc.Page(_pageSettings.PageWidth, _pageSettings.PageHeight)
             _y = 0
@@ -312,11 +304,8 @@ Namespace DataDynamics.ActiveReports
                 Dim parts As String() = text.Replace(vbCrLf, vbLf).Replace(vbCr, vbLf).Split(ChrW(10))
                 For i As Integer = 0 To parts.Length - 1
                     If parts(i) = "" Then Continue For
-                    _page.Items.Add(New Doc.PageText With {
-                        .Left = _pageSettings.Margins.Left + c.Left,
-                        .Top = _pageSettings.Margins.Top + top + c.Top + i * lineHeight,
-                        .Width = c.Width,
-                        .Text = parts(i)})
+                    _page.AddText(New Doc.PageText(_pageSettings.Margins.Left + c.Left,
+                        _pageSettings.Margins.Top + top + c.Top + i * lineHeight, parts(i)))
                 Next
             Next
         End Sub

@@ -13,12 +13,6 @@ Namespace DataDynamics.ActiveReports
             _name = name
         End Sub
 
-        Public ReadOnly Property Name As String
-            Get
-                Return _name
-            End Get
-        End Property
-
         ''' <summary>The current row's value (DBNull for NULL, for a missing column, or when there is
         ''' no current row).</summary>
         Public ReadOnly Property Value As Object
@@ -124,7 +118,7 @@ Namespace DataDynamics.ActiveReports
         Friend Function GetText(ByVal name As String) As String
             Dim v As Object = GetValue(name)
             If v Is DBNull.Value Then Return ""
-            Return Convert.ToString(v, System.Globalization.CultureInfo.CurrentCulture)
+            Return CStr(v)
         End Function
     End Class
 

@@ -11,10 +11,32 @@ Namespace DataDynamics.ActiveReports.Document
     ''' <summary>One printed text: the visible control's text at its place on the page (inches from
     ''' the paper's top-left corner, margins included).</summary>
     Public Class PageText
-        Public Property Left As Single
-        Public Property Top As Single
-        Public Property Width As Single
-        Public Property Text As String = ""
+        Private ReadOnly _left, _top As Single
+        Private ReadOnly _text As String
+
+        Friend Sub New(ByVal left As Single, ByVal top As Single, ByVal text As String)
+            _left = left
+            _top = top
+            _text = If(text, "")
+        End Sub
+
+        Public ReadOnly Property Left As Single
+            Get
+                Return _left
+            End Get
+        End Property
+
+        Public ReadOnly Property Top As Single
+            Get
+                Return _top
+            End Get
+        End Property
+
+        Public ReadOnly Property Text As String
+            Get
+                Return _text
+            End Get
+        End Property
     End Class
 
     ''' <summary>One printed page.</summary>
@@ -26,20 +48,37 @@ Namespace DataDynamics.ActiveReports.Document
 
         Private ReadOnly _items As New List(Of PageText)
 
-        Public Property Width As Single
-        Public Property Height As Single
+        Private ReadOnly _width, _height As Single
 
-        Public Sub New(ByVal width As Single, ByVal height As Single)
-            Me.Width = width
-            Me.Height = height
+        Friend Sub New(ByVal width As Single, ByVal height As Single)
+            _width = width
+            _height = height
         End Sub
 
-        ''' <summary>The texts printed on this page, in printing order.</summary>
-        Public ReadOnly Property Items As List(Of PageText)
+        ''' <summary>Page width in inches (as printed, so Landscape pages are wider than high).</summary>
+        Public ReadOnly Property Width As Single
             Get
-                Return _items
+                Return _width
             End Get
         End Property
+
+        ''' <summary>Page height in inches.</summary>
+        Public ReadOnly Property Height As Single
+            Get
+                Return _height
+            End Get
+        End Property
+
+        ''' <summary>The texts printed on this page, in printing order.</summary>
+        Public ReadOnly Property Items As System.Collections.ObjectModel.ReadOnlyCollection(Of PageText)
+            Get
+                Return _items.AsReadOnly()
+            End Get
+        End Property
+
+        Friend Sub AddText(ByVal text As PageText)
+            _items.Add(text)
+        End Sub
 
         ''' <summary>The page's printed lines, top to bottom; the texts of a line stand at their Left
         ''' positions in fixed-width columns (at least one space apart).</summary>
@@ -96,9 +135,6 @@ Namespace DataDynamics.ActiveReports.Document
     ''' <summary>The result of a report run.</summary>
     Public Class Document
         Private ReadOnly _pages As New PagesCollection()
-
-        Public Sub New()
-        End Sub
 
         Public Sub New(ByVal name As String)
             Me.Name = name

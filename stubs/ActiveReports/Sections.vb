@@ -20,7 +20,6 @@ Namespace DataDynamics.ActiveReports
         Public Property Name As String = ""
         Public Property Height As Single
         Public Property Visible As Boolean = True
-        Public Property CanGrow As Boolean = True
         Public Property CanShrink As Boolean
         Public ReadOnly Property Controls As New ControlCollection()
 
@@ -52,6 +51,7 @@ Namespace DataDynamics.ActiveReports
     Public Class Detail
         Inherits Section
 
+        Public Property CanGrow As Boolean = True
         Public Property ColumnSpacing As Single
     End Class
 

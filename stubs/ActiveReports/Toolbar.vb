@@ -47,7 +47,11 @@ Namespace DataDynamics.ActiveReports.Toolbar
     End Class
 
     Public Class Toolbar
-        Private ReadOnly _tools As New ToolsCollection()
+        Private WithEvents _tools As New ToolsCollection()
+        Private _font As System.Drawing.Font
+
+        ''' <summary>Raised when the tools or the font change, so the viewer redraws its buttons.</summary>
+        Friend Event Changed As EventHandler
 
         Public ReadOnly Property Tools As ToolsCollection
             Get
@@ -56,6 +60,18 @@ Namespace DataDynamics.ActiveReports.Toolbar
         End Property
 
         Public Property Font As System.Drawing.Font
+            Get
+                Return _font
+            End Get
+            Set(ByVal value As System.Drawing.Font)
+                _font = value
+                RaiseEvent Changed(Me, EventArgs.Empty)
+            End Set
+        End Property
+
+        Private Sub Tools_Changed(ByVal sender As Object, ByVal e As EventArgs) Handles _tools.Changed
+            RaiseEvent Changed(Me, EventArgs.Empty)
+        End Sub
     End Class
 
     Public Class ToolClickEventArgs
