@@ -1,15 +1,32 @@
 Public Class StartupTests
 
     <Fact>
-    Public Sub FirstStartCreatesSettingsDatabaseAndShowsNoRefresh()
+    Public Sub FirstStartCreatesSettingsDatabaseAndOpensSetup()
         Dim root As String = UseFreshDataFolder()
+
+        ' The first start opens the setup interview modally over the main window; close it from
+        ' inside its own message loop.
+        Dim interviewOpened As Boolean = False
+        Dim closer As New Timer With {.Interval = 200}
+        AddHandler closer.Tick, Sub()
+                                    For Each f As Form In Application.OpenForms
+                                        If TypeOf f Is frmSetupInterview Then
+                                            interviewOpened = True
+                                            f.Close()
+                                            Exit For
+                                        End If
+                                    Next
+                                End Sub
+        closer.Start()
 
         Dim main As frmMain = Global.QBPOSConsignment.My.MyProject.Forms.frmMain
         main.Show()
+        closer.Stop()
         Try
+            Assert.True(interviewOpened)
             Dim folder As String = Path.Combine(root, "QBPOSConsignment")
             Dim settings As String() = File.ReadAllLines(Path.Combine(folder, APP_Config.SettingsFileName))
-            Assert.Contains("FirstRun=True", settings)
+            Assert.Contains("FirstRun=False", settings)
             Assert.Contains("UseQuickBooksPOS=True", settings)
             Assert.Contains("ReportType=Classic Report", settings)
             Assert.Contains("ImportStartDate=12:00:00 AM", settings)
