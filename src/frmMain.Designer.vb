@@ -123,7 +123,7 @@ Partial Class frmMain
         'lblImportDateCaption
         '
         Me.lblImportDateCaption.AutoSize = True
-        Me.lblImportDateCaption.Location = New System.Drawing.Point(20, 180)
+        Me.lblImportDateCaption.Location = New System.Drawing.Point(20, 220)
         Me.lblImportDateCaption.Name = "lblImportDateCaption"
         Me.lblImportDateCaption.Size = New System.Drawing.Size(90, 13)
         Me.lblImportDateCaption.TabIndex = 9
@@ -132,7 +132,7 @@ Partial Class frmMain
         'lblImportDate
         '
         Me.lblImportDate.AutoSize = True
-        Me.lblImportDate.Location = New System.Drawing.Point(110, 180)
+        Me.lblImportDate.Location = New System.Drawing.Point(110, 220)
         Me.lblImportDate.Name = "lblImportDate"
         Me.lblImportDate.Size = New System.Drawing.Size(130, 13)
         Me.lblImportDate.TabIndex = 10
@@ -141,7 +141,7 @@ Partial Class frmMain
         'lblDateRangeCaption
         '
         Me.lblDateRangeCaption.AutoSize = True
-        Me.lblDateRangeCaption.Location = New System.Drawing.Point(20, 205)
+        Me.lblDateRangeCaption.Location = New System.Drawing.Point(20, 245)
         Me.lblDateRangeCaption.Name = "lblDateRangeCaption"
         Me.lblDateRangeCaption.Size = New System.Drawing.Size(90, 13)
         Me.lblDateRangeCaption.TabIndex = 11
@@ -150,7 +150,7 @@ Partial Class frmMain
         'lblDateRange
         '
         Me.lblDateRange.AutoSize = True
-        Me.lblDateRange.Location = New System.Drawing.Point(110, 205)
+        Me.lblDateRange.Location = New System.Drawing.Point(110, 245)
         Me.lblDateRange.Name = "lblDateRange"
         Me.lblDateRange.Size = New System.Drawing.Size(130, 13)
         Me.lblDateRange.TabIndex = 12
@@ -159,7 +159,7 @@ Partial Class frmMain
         'lblStatus
         '
         Me.lblStatus.AutoSize = False
-        Me.lblStatus.Location = New System.Drawing.Point(20, 245)
+        Me.lblStatus.Location = New System.Drawing.Point(20, 275)
         Me.lblStatus.Name = "lblStatus"
         Me.lblStatus.Size = New System.Drawing.Size(430, 13)
         Me.lblStatus.TabIndex = 13
@@ -167,7 +167,7 @@ Partial Class frmMain
         '
         'pb
         '
-        Me.pb.Location = New System.Drawing.Point(20, 265)
+        Me.pb.Location = New System.Drawing.Point(20, 295)
         Me.pb.Name = "pb"
         Me.pb.Size = New System.Drawing.Size(430, 18)
         Me.pb.TabIndex = 14
@@ -178,7 +178,7 @@ Partial Class frmMain
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.BackColor = System.Drawing.Color.White
-        Me.ClientSize = New System.Drawing.Size(474, 300)
+        Me.ClientSize = New System.Drawing.Size(474, 330)
         Me.Controls.Add(Me.pb)
         Me.Controls.Add(Me.lblStatus)
         Me.Controls.Add(Me.lblDateRange)

@@ -9,6 +9,7 @@ Public Class frmMain
         Try
             Me.Text = String.Format("{0} {1}", Application.ProductName, My.Application.Info.Version.ToString)
             clsUpgradeDB.UpgradeDB()
+            WriteLocalLog("frmMain.Load() --- started " & Me.Text, "Info")
             pb.Visible = False
             Dim oImport As New clsSalesImport
             oImport.UpDateLastImport(CDate(getAppSetting("LastDataImportDate")), CDate(getAppSetting("ImportStartDate")), CDate(getAppSetting("ImportEndDate")))
