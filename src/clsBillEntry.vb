@@ -609,7 +609,12 @@ cont:
                     If BillMemo <> "" Then strReq.AppendFormat("<Memo>{0}</Memo>", clsQBFunctions.XMLEncodeNonAscii(BillMemo))
 
                     If Not objVendorSO.SOTxnID = Nothing Then
-                        Dim strSoreNum As String = objDR("StoreNumber")
+                        ' The store number comes from the first row; the query then runs again so
+                        ' the line loop below still reads every row.
+                        Dim strSoreNum As String = ""
+                        If objDR.Read() Then strSoreNum = objDR("StoreNumber")
+                        objDR.Close()
+                        objDR = objCmd.ExecuteReader
 
                         strReq.Append("<ExpenseLineAdd>")
                         strReq.AppendFormat("<AccountRef><FullName>{0}</FullName></AccountRef>", "Advances Against Deposits")

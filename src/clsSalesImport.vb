@@ -1538,9 +1538,9 @@ Public Class clsSalesImport
                                 ' price, vendor and expense account under SalesAndPurchase.
                                 ' Inventory and assembly items keep them at the top level.
                                 If i1 < 4 Then
-                                    ' For these types COGSAccount receives an account ListID; for
-                                    ' inventory types below it receives the account FullName.
-                                    instInventory.COGSAccount = CStr(IsNullXML(xmlN_Items.SelectSingleNode("SalesAndPurchase/ExpenseAccountRef/ListID"), String.Empty))
+                                    ' For these types COGSAccount receives the expense account's
+                                    ' FullName, as it does for inventory types below.
+                                    instInventory.COGSAccount = CStr(IsNullXML(xmlN_Items.SelectSingleNode("SalesAndPurchase/ExpenseAccountRef/FullName"), String.Empty))
                                     instInventory.VendorListID = CStr(IsNullXML(xmlN_Items.SelectSingleNode("SalesAndPurchase/PrefVendorRef/ListID"), String.Empty))
                                     instInventory.Price = CDec(IsNullXML(xmlN_Items.SelectSingleNode("SalesAndPurchase/SalesPrice"), 0))
                                     instInventory.Desc2 = CStr(IsNullXML(xmlN_Items.SelectSingleNode("SalesAndPurchase/SalesDesc"), String.Empty))
@@ -1725,8 +1725,8 @@ Public Class clsSalesImport
                             instSales.Desc1 = CStr(IsNullXML(xmlSalesDoucmentItemDetail.SelectSingleNode("ItemRef/FullName"), String.Empty))
                             instSales.Desc2 = CStr(IsNullXML(xmlSalesDoucmentItemDetail.SelectSingleNode("Desc"), String.Empty))
                             instSales.Qty = CDbl(IsNullXML(xmlSalesDoucmentItemDetail.SelectSingleNode("Quantity"), 0))
-                            instSales.Price = CDbl(IsNullXML(xmlSalesDoucmentItemDetail.SelectSingleNode("Amount"), 0))
-                            instSales.ExtendedPrice = CDbl(IsNullXML(xmlSalesDoucmentItemDetail.SelectSingleNode("Rate"), 0))
+                            instSales.Price = CDbl(IsNullXML(xmlSalesDoucmentItemDetail.SelectSingleNode("Rate"), 0))
+                            instSales.ExtendedPrice = CDbl(IsNullXML(xmlSalesDoucmentItemDetail.SelectSingleNode("Amount"), 0))
                             instSales.LineNumber = CStr(itemIncrementer)
 
                             instSales.ClassListID = CStr(IsNullXML(xmlSalesDoucmentItemDetail.SelectSingleNode("ClassRef/ListID"), String.Empty))
