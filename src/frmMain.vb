@@ -25,6 +25,7 @@ Public Class frmMain
     Private Sub btnRefreshData_Click(sender As Object, e As EventArgs) Handles btnRefreshData.Click
         Dim frm As New frmImport
         frm.ShowDialog(Me)
+        Me.Enabled = True ' under Mono a dialog that disposes itself leaves its owner disabled
     End Sub
 
     Private Sub btnEnterBills_Click(sender As Object, e As EventArgs) Handles btnEnterBills.Click
@@ -40,6 +41,7 @@ Public Class frmMain
     Private Sub btnSetup_Click(sender As Object, e As EventArgs) Handles btnSetup.Click
         Dim frm As New frmSetupInterview
         frm.ShowDialog(Me)
+        Me.Enabled = True ' under Mono a dialog that disposes itself leaves its owner disabled
     End Sub
 
     ''' <summary>
