@@ -40,8 +40,10 @@ Public Class frmMultiStore
                 StoreClasses.Add(cmb)
             Next
 
-            nStoreCount.Value = CInt(APP_Config.getAppSetting("MultiStoreCount"))
+            ' Rows first follow the current count, so they match even when the stored count is out of
+            ' range and throws; a different count then fires ValueChanged itself.
             nStoreCount_ValueChanged(Me, EventArgs.Empty)
+            nStoreCount.Value = CInt(APP_Config.getAppSetting("MultiStoreCount"))
         Catch ex As Exception
 
         End Try
