@@ -203,7 +203,7 @@ Public Class rptSalesExtConCostPer
             ' With no percentage (ConCostPer 0) and no fixed ConCost, the line shows "?" and exits
             ' before the totals. It adds nothing to the consignor's total.
             If HowToCalcCost = 0 And fldSaleCost.Text = "0" Then
-                If fldQty.Text Is Nothing Then
+                If Not fldQty.Text Is Nothing Then
                     fldPrice.Text = FormatCurrency(SalesPrice * fldQty.Text, 2, TriState.True, TriState.True, TriState.True)
                     TotQty += fldQty.Text
                 End If

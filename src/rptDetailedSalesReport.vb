@@ -64,7 +64,7 @@ Public Class rptDetailedSalesReport
                 ' 0.25, so the price becomes 0.75 * 20 + 1 / qty.
                 If ((dblDiscount + (dblPer - Math.Abs(dblPrice))) / dblPer) > dblCCFeePercent Then
 
-                    fldPrice.Text = (1 - dblCCFeePercent) * dblPer + (dblDiscount / Math.Abs(CDbl(fldQty.Text)))
+                    dblPrice = (1 - dblCCFeePercent) * dblPer + (dblDiscount / Math.Abs(CDbl(fldQty.Text)))
                 End If
             End If
         End If

@@ -102,6 +102,7 @@ Partial Public Class rptPastCutOff
         '
         'fldPrice
         '
+        Me.fldPrice.DataField = "Price"
         Me.fldPrice.Height = 0.2142857!
         Me.fldPrice.Left = 6.071429!
         Me.fldPrice.Name = "fldPrice"

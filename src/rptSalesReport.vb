@@ -462,7 +462,7 @@ Public Class rptSalesReport
 
             ' Rows must come sorted by vendor because GroupHeader1 groups on VendorName. Unsorted
             ' rows would split one vendor across several groups and pages.
-            curQueryStr = curQueryStr & "ORDER BY Inventory.VendorName, txnDate, Inventory.Desc1"
+            curQueryStr = curQueryStr & "ORDER BY VendorName, txnDate, Desc1"
 
             salesDataReader = New SQLiteCommand(curQueryStr, dbConn).ExecuteReader()
             ' The reader stays open and dbConn is not closed here, because the report pulls rows
