@@ -23,12 +23,16 @@ Public Class rptProfitability
         conn.ConnectionString = curDatabase
         conn.Open()
 
-        strSQL = "SELECT SUM(Sales.Qty) AS Qty, SUM(Sales.Price) AS Price, SUM(Sales.ItemTotalDiscount) as ItemTotalDiscount, "
+        strSQL = "SELECT SUM(Sales.Qty) AS Qty, SUM(Sales.Price * Sales.Qty) AS Price, SUM(Sales.ItemTotalDiscount) as ItemTotalDiscount, "
         strSQL &= "Inventory.DepartmentName AS DepartmentName, Inventory.DepartmentCode AS DepartmentCode, Inventory.ConCostPer AS ConCostPer, Inventory.ConCost AS ConCost "
         strSQL &= "FROM Sales INNER JOIN Inventory ON Sales.ItemListID = Inventory.ListID "
+        strSQL &= "WHERE @StartDate <= Sales.txnDate AND @EndDate >= Sales.txnDate "
         strSQL &= "GROUP By Inventory.DepartmentName "
         ' The query is grouped by department, so each detail row is one department.
-        rs2 = New SQLiteCommand(strSQL, conn).ExecuteReader()
+        Dim cmd As New SQLiteCommand(strSQL, conn)
+        cmd.Parameters.AddWithValue("@StartDate", clsQBFunctions.FormatTextDate(rptStartDate))
+        cmd.Parameters.AddWithValue("@EndDate", clsQBFunctions.FormatTextDate(rptEndDate))
+        rs2 = cmd.ExecuteReader()
 
         Me.DataSource = rs2
     End Sub

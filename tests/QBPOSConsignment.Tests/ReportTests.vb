@@ -1,0 +1,232 @@
+Imports System.Reflection
+Imports System.Data.SQLite
+Imports DataDynamics.ActiveReports
+
+''' <summary>
+''' The reports as the main window runs them, on the sample POS company imported for November 2026
+''' (or on rows inserted as the import writes them), read back from the pages the engine printed.
+''' </summary>
+Public Class ReportTests
+
+    ''' <summary>Fresh data folder, the given settings, then the sample company imported for 2026-11.</summary>
+    Private Shared Sub ImportSample(ParamArray settings As String())
+        UseFreshDataFolder()
+        setAppSetting("FirstRun", "False")
+        clsUpgradeDB.UpgradeDB()
+        setAppSetting("QBComputerName", My.Computer.Name)
+        setAppSetting("QBCompanyName", "Sample Store")
+        setAppSetting("QBVersionNumber", "12")
+        setAppSetting("ImportStartDate", "11/1/2026")
+        setAppSetting("ImportEndDate", "11/30/2026")
+        For Each kv As String In settings
+            setAppSetting(kv.Split("="c)(0), kv.Split("="c)(1))
+        Next
+        Assert.True(New clsSalesImport().DoFullPOSImport(#11/1/2026#, #11/30/2026#, False))
+    End Sub
+
+    Private Shared Sub Exec(sql As String)
+        Using conn As New SQLiteConnection(APP_Common.curDatabase)
+            conn.Open()
+            Using cmd As New SQLiteCommand(sql, conn)
+                cmd.ExecuteNonQuery()
+            End Using
+        End Using
+    End Sub
+
+    ''' <summary>Calls a main-window button handler and returns the documents of the viewers it opened
+    ''' (closing them); a modal frmDateSelection is answered with the given end date.</summary>
+    Private Shared Function ClickMain(handler As String, Optional selectionEnd As Date = Nothing) As List(Of Document.Document)
+        Dim main As frmMain = Global.QBPOSConsignment.My.MyProject.Forms.frmMain
+        Dim answer As New Timer With {.Interval = 100}
+        AddHandler answer.Tick, Sub()
+                                    For Each f As Form In Application.OpenForms
+                                        If TypeOf f Is frmDateSelection AndAlso f.Visible Then
+                                            If selectionEnd <> Nothing Then Friendly(f, "dtpEndDate").Value = selectionEnd
+                                            Friendly(f, "cmdContinue").PerformClick()
+                                        End If
+                                    Next
+                                End Sub
+        answer.Start()
+        Try
+            GetType(frmMain).GetMethod(handler, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(main, {main, EventArgs.Empty})
+        Finally
+            answer.Stop()
+        End Try
+        Dim docs As New List(Of Document.Document)
+        For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
+            If TypeOf f Is frmReportViewer Then
+                docs.Add(CType(Friendly(f, "arvViewer"), Viewer.Viewer).Document)
+                f.Close()
+            End If
+        Next
+        Return docs
+    End Function
+
+    Private Shared Function Friendly(o As Object, name As String) As Object
+        Return o.GetType().GetProperty(name, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).GetValue(o)
+    End Function
+
+    Private Shared Function PageText(doc As Document.Document, page As Integer) As String
+        Return String.Join(vbLf, doc.Pages(page - 1).Lines)
+    End Function
+
+    Private Shared Function VendorPages() As String
+        Return String.Join(" ", From i In Enumerable.Range(0, ReportPagesNumbers.Count)
+                                Let nv = CType(ReportPagesNumbers(i.ToString), clsQBFunctions.clsNameValuePair)
+                                Select nv.Name & "=" & nv.Value)
+    End Function
+
+    ''' <summary>Each style, with sales orders and a 3% card fee: one vendor a page, its total as
+    ''' that report computes it (Carlos: 120 credit-card sale at 50% less 3.60; Lena: the sales-order
+    ''' deposit 20 * 60% and the order's sale on its 25 tender * 60%).</summary>
+    <Theory>
+    <InlineData("Classic Report", "$70.00", "$80.40", "$99.00", "Anna Becker=1 Carlos Diaz=2 Lena Fischer=3")>
+    <InlineData("Credit Card Fees", "$70.00", "$80.40", "$99.00", "Anna Becker=1 Carlos Diaz=2 Lena Fischer=3")>
+    <InlineData("Credit Card Without Fees", "$70.00", "$80.40", "$99.00", "Anna Becker=1 Carlos Diaz=2 Lena Fischer=3")>
+    <InlineData("Landscape Report", "$70.00", "$80.40", "$99.00", "Anna Becker=1 Carlos Diaz=2 Lena Fischer=3")>
+    <InlineData("Sales with Departments", "$71.20", "$80.40", "$99.00", "AnnaBecker=1 CarlosDiaz=2 LenaFischer=3")>
+    <InlineData("Windowed Envelopes", "$70.00", "$80.40", "$99.00", "Anna Becker=1 Carlos Diaz=2 Lena Fischer=3")>
+    <InlineData("Sales Without Sales Price", "$70.00", "$80.40", "$99.00", "Anna Becker=1 Carlos Diaz=2 Lena Fischer=3")>
+    <InlineData("Sales with Departments Subtotaled", "$71.20", "$80.40", "$99.00", "AnnaBecker=1 CarlosDiaz=2 LenaFischer=3")>
+    Public Sub SalesReportButtonPrintsTheChosenStylePerVendor(style As String, anna As String, carlos As String, lena As String, pages As String)
+        ImportSample("ReportType=" & style, "ProcessSalesOrders=True", "CreditCardFeePercent=3", "SalesReportTitle=November Payouts")
+        Dim docs = ClickMain("btnSalesReport_Click")
+        Assert.Single(docs)
+        Assert.Equal(3, docs(0).Pages.Count)
+        For Each p In {New With {.N = 1, .V = "Anna Becker", .T = anna}, New With {.N = 2, .V = "Carlos Diaz", .T = carlos}, New With {.N = 3, .V = "Lena Fischer", .T = lena}}
+            Dim text As String = PageText(docs(0), p.N)
+            Assert.Contains(p.V, text)
+            Assert.EndsWith(p.T, docs(0).Pages(p.N - 1).Lines.Last(Function(l) l.Contains("TOTAL")))
+        Next
+        Assert.Equal(pages, VendorPages())
+    End Sub
+
+    ''' <summary>With ShowSelectionBeforeReport the dates picked are used (to 11/10: the coat and
+    ''' scarf, the table, the bookshelf and necklace); IncludeSalesSummary adds the department summary
+    ''' for the same dates.</summary>
+    <Fact>
+    Public Sub SalesReportTakesPickedDatesAndAddsTheSummary()
+        ImportSample("ShowSelectionBeforeReport=True", "IncludeSalesSummary=True", "SalesReportTitle=November Payouts", "StoreDetailLines1=Sample Store")
+        Dim docs = ClickMain("btnSalesReport_Click", #11/10/2026#)
+        Assert.Equal(2, docs.Count)
+        Dim sales = docs.First(Function(d) d.Name = "rptSalesReport")
+        Assert.Contains("November Payouts", PageText(sales, 1))
+        Assert.Contains("Sample Store", PageText(sales, 1))
+        Assert.EndsWith("$42.00", sales.Pages(0).Lines.Last(Function(l) l.Contains("TOTAL DUE")))
+        Assert.EndsWith("$60.00", sales.Pages(1).Lines.Last(Function(l) l.Contains("TOTAL DUE")))
+        Assert.EndsWith("$72.00", sales.Pages(2).Lines.Last(Function(l) l.Contains("TOTAL DUE")))
+        Dim summary = PageText(docs.First(Function(d) d.Name = "rptProfitability"), 1)
+        Assert.Contains("Date: 11/1/2026 to 11/10/2026", summary)
+        Assert.Matches("Clothing\s+2\s+105\.00\s+42\.00", summary)
+        Assert.DoesNotContain("Store Goods", summary)
+    End Sub
+
+    ''' <summary>Separate PDFs: a vendor spilling onto a second page; each file holds its vendor's
+    ''' pages, the ranges built from ReportPagesNumbers as the viewer builds them.</summary>
+    <Fact>
+    Public Sub SeparateExportsHoldEachVendorsPages()
+        ImportSample()
+        For i As Integer = 1 To 60
+            Exec(String.Format("INSERT INTO Sales (ListID, ItemListID, LineNumber, TxnDate, ItemNumber, Desc1, Price, Qty, TenderType, TenderTotal, SalesReceiptType, HistoryDocStatus) VALUES ('X{0}', '5000000000000000301', '1', '2026-11-04', 1001, 'Wool Coat', 80, 1, 'Cash', 80, 'Sales', 'Regular')", i))
+        Next
+        Dim doc = ClickMain("btnSalesReport_Click").Single()
+        Assert.Equal("Anna Becker=1 Carlos Diaz=3 Lena Fischer=4", VendorPages())
+        Dim folder As String = Path.Combine(Path.GetTempPath(), "qbposc-tests", Guid.NewGuid.ToString("N"))
+        Directory.CreateDirectory(folder)
+        Dim export As New Export.Pdf.PdfExport
+        Dim ranges As New List(Of String)
+        For x As Integer = 0 To ReportPagesNumbers.Count - 1
+            Dim start = CType(ReportPagesNumbers(x.ToString), clsQBFunctions.clsNameValuePair)
+            Dim last As String = If(x = ReportPagesNumbers.Count - 1, CStr(doc.Pages.Count), CStr(CType(ReportPagesNumbers(CStr(x + 1)), clsQBFunctions.clsNameValuePair).Value - 1))
+            ranges.Add(start.Value & "-" & last)
+            export.Export(doc, Path.Combine(folder, start.Name & ".pdf"), start.Value & "-" & last)
+        Next
+        Assert.Equal({"1-2", "3-3", "4-4"}, ranges)
+        Dim anna As String = File.ReadAllText(Path.Combine(folder, "Anna Becker.pdf"), Text.Encoding.GetEncoding(28591))
+        Assert.Equal("/Count 2", Text.RegularExpressions.Regex.Match(anna, "/Count \d+").Value)
+        Assert.Contains("$1,990.00", anna)
+        Assert.DoesNotContain("Carlos Diaz", anna)
+        Assert.Contains("$84.00", File.ReadAllText(Path.Combine(folder, "Carlos Diaz.pdf"), Text.Encoding.GetEncoding(28591)))
+    End Sub
+
+    <Fact>
+    Public Sub InventoryListButtonListsConsignedStock()
+        ImportSample()
+        Dim text = PageText(ClickMain("btnInventoryList_Click").Single(), 1)
+        Assert.Matches("Anna Becker\s+40C\s+Silk Scarf\s+2\s+\$25\.00\s+\$10\.00\s+\$20\.00", text)
+        Assert.Matches("Totals:\s+5\s+\$190\.00\s+\$100\.00\s+\$110\.00", text)
+    End Sub
+
+    ''' <summary>Cut-off at 60 days flags the bookshelf (listed in June) and the necklace sold on the
+    ''' sales order; the report prices them from the sale.</summary>
+    <Fact>
+    Public Sub PastCutOffButtonListsItemsSoldPastCutOff()
+        ImportSample("CutOffNumber=60")
+        Dim text = PageText(ClickMain("btnPastCutOff_Click").Single(), 1)
+        Assert.Matches("Lena Fischer\s+1005\s+Pine Bookshelf\s+1\s+\$90\.00", text)
+        Assert.Matches("TOTAL Sales:\s+2\s+\$135\.00", text)
+    End Sub
+
+    <Fact>
+    Public Sub DepartmentSummaryButtonSumsExtendedPrices()
+        ImportSample()
+        Dim text = PageText(ClickMain("btnDepartmentSummary_Click").Single(), 1)
+        Assert.Matches("Clothing\s+2\s+140\.00\s+56\.00\s+40\.00", text)
+        Assert.Matches("Store Goods\s+2\s+5\.00\s+0\.00\s+100\.00", text)
+        Assert.Matches("\s9\s+475\.00\s+233\.00", text)
+    End Sub
+
+    <Fact>
+    Public Sub TransactionsButtonListsBillsOfThePickedDates()
+        ImportSample()
+        Exec("INSERT INTO Transactions (TDate, TType, TDesc, TVendName) VALUES ('2026-11-30', 'Bill', '70', 'Anna Becker'), ('2026-11-30', 'Credit', '-5.5', 'Lena Fischer'), ('2026-12-02', 'Bill', '84', 'Carlos Diaz')")
+        Dim text = PageText(ClickMain("btnTransactions_Click", #11/30/2026#).Single(), 1)
+        Assert.Matches("Anna Becker\s+Bill\s+\$70\.00", text)
+        Assert.Matches("Lena Fischer\s+Credit\s+\(\$5\.50\)", text)
+        Assert.DoesNotContain("Carlos Diaz", text)
+    End Sub
+
+    ''' <summary>The payout of one sale (item at 50%, tag price 100) under each rule.</summary>
+    <Theory>
+    <InlineData("rptSalesReport", "EnableMaxDiscount=True;MaxDiscount=20", "Sales", 1, 70, "Cash", 0, "$40.00")>
+    <InlineData("rptDetailedSalesReport", "EnableMaxDiscount=True;MaxDiscount=20", "Sales", 1, 70, "Cash", 0, "$40.00")>
+    <InlineData("rptSalesReport", "", "Sales", 1, 100, "Cash", 1, "$0.00")>
+    <InlineData("rptSalesReport", "CreditCardFeePercent=3;CCPaymentReductionFrom=Payout", "Sales", 1, 100, "Credit Card", 0, "$47.00")>
+    <InlineData("rptSalesReport", "CreditCardFeePercent=3;CCPaymentReductionFrom=Price", "Sales", 1, 100, "Credit Card", 0, "$48.50")>
+    <InlineData("rptSalesReport", "HowToCalcPer=inv", "Sales", 1, 80, "Cash", 0, "$50.00")>
+    <InlineData("rptSalesReport", "HowToCalcPer=sales", "Sales", 1, 80, "Cash", 0, "$40.00")>
+    <InlineData("rptSalesReport", "", "Return", 1, 100, "Cash", 0, "($50.00)")>
+    <InlineData("rptSalesReport", "", "Sales", -1, 100, "Cash", 0, "($50.00)")>
+    <InlineData("rptSalesReport", "", "Return", -1, 100, "Cash", 0, "$50.00")>
+    Public Sub PayoutRules(report As String, settings As String, receiptType As String, qty As Integer, price As Double, tender As String, pastCutOff As Integer, expected As String)
+        ImportSample(settings.Split({";"c}, StringSplitOptions.RemoveEmptyEntries))
+        Exec("DELETE FROM Sales")
+        Exec("INSERT INTO Inventory (ListID, VendorName, ConCostPer, ConCost, Price, Desc1, ItemNumber, DepartmentName) VALUES ('T1', 'Test Vendor', 50, 0, 100, 'Test Item', 9001, 'Furniture')")
+        Exec(String.Format(Globalization.CultureInfo.InvariantCulture, "INSERT INTO Sales (ListID, ItemListID, LineNumber, TxnDate, ItemNumber, Desc1, Price, Qty, TenderType, TenderTotal, SalesReceiptType, HistoryDocStatus, PastCutOff) VALUES ('S1', 'T1', '1', '2026-11-10', 9001, 'Test Item', {0}, {1}, '{2}', {0}, '{3}', 'Regular', {4})", price, qty, tender, receiptType, pastCutOff))
+        Dim rpt As Object = Activator.CreateInstance(GetType(frmMain).Assembly.GetType("QBPOSConsignment." & report))
+        rpt.rptStartDate = #11/1/2026#
+        rpt.rptEndDate = #11/30/2026#
+        rpt.Run()
+        Dim doc As Document.Document = rpt.Document
+        Assert.Equal(1, doc.Pages.Count)
+        Assert.EndsWith(expected, doc.Pages(0).Lines.Last(Function(l) l.Contains("TOTAL DUE")))
+    End Sub
+
+    ''' <summary>Items with no payout percent (flat-rate costing) are listed with their sale price:
+    ''' past cut-off at price * qty, Sales Without Sales Price counting them in the quantity.</summary>
+    <Fact>
+    Public Sub ItemsWithoutPercentStillCount()
+        ImportSample("CutOffNumber=60")
+        setAppSetting("HowToCalcCost", "flatrate")
+        Exec("UPDATE Inventory SET ConCostPer = 0 WHERE ListID = '5000000000000000305'")
+        Dim cutOff As New rptPastCutOff With {.rptStartDate = #11/1/2026#, .rptEndDate = #11/30/2026#}
+        cutOff.Run()
+        Assert.Matches("TOTAL Sales:\s+2\s+\$135\.00", PageText(cutOff.Document, 1))
+        Dim noPrice As New RptSalesExtConCostPer With {.rptStartDate = #11/1/2026#, .rptEndDate = #11/30/2026#}
+        noPrice.Run()
+        Dim lena = noPrice.Document.Pages.First(Function(p) p.Lines.Any(Function(l) l.Contains("Lena Fischer")))
+        Assert.Matches("Pine Bookshelf\s+SS-1005\s+1\s+\?", String.Join(vbLf, lena.Lines))
+        Assert.Matches("TOTAL DUE:\s+3\s", lena.Lines.Last(Function(l) l.Contains("TOTAL DUE")))
+    End Sub
+
+End Class
