@@ -25,6 +25,9 @@ Public Class frmMain
     Private Sub btnRefreshData_Click(sender As Object, e As EventArgs) Handles btnRefreshData.Click
         Dim frm As New frmImport
         frm.ShowDialog(Me)
+        ' frmImport hides itself during its own modal loop and shows its result box while hidden;
+        ' under Mono the owner then stays disabled after the dialog ends, so enable it again.
+        Me.Enabled = True
     End Sub
 
     Private Sub btnEnterBills_Click(sender As Object, e As EventArgs) Handles btnEnterBills.Click
