@@ -163,6 +163,7 @@ Public Class FinancialTests
         Assert.Equal({"Anna Becker", "Carlos Diaz", "Lena Fischer"}, bills.Keys.OrderBy(Function(k) k))
         Assert.Equal({"Oak Side Table|60.00|Main Street Store", "Leather Boots|24.00|Main Street Store"}, bills("Carlos Diaz"))
         Assert.Equal({"Pine Bookshelf|45.00|Mall Store", "Silver Necklace|27.00|Mall Store", "Silver Necklace|27.00|Main Street Store"}, bills("Lena Fischer"))
+        Assert.Equal({"Silk Scarf|10.00|Main Street Store"}, Entered("VendorCredit")("Anna Becker"))   ' the POS return of qty 1
         Assert.Equal(0L, QueryScalar("SELECT COUNT(*) FROM Sales JOIN Inventory ON Inventory.ListID = Sales.ItemListID WHERE Done = 0 AND ConCostPer <> 0"))
         Assert.Equal(3L, QueryScalar("SELECT COUNT(*) FROM Transactions WHERE TType = 'Bill'"))
         Assert.Contains("All Vendor Bills have allready been inserted.", EnterBills().Single())

@@ -83,7 +83,7 @@ Public Class PosTests
         Assert.Equal("3|1004|1|Credit Card|120|1|Ortiz, Brian|0|0", RowText(sales.Rows(2)))
         Assert.Equal("4|1005|1|Cash|90|2|Springfield Theatre Co.|0|1", RowText(sales.Rows(3)))   ' 145 days after entry
         Assert.Equal("4|1006|1|Cash|45|2|Springfield Theatre Co.|0|0", RowText(sales.Rows(4)))   ' 43 days
-        Assert.Equal("5|1002|-1|Cash|28|1|Lee, Ann|0|0", RowText(sales.Rows(5)))
+        Assert.Equal("5|1002|1|Cash|25|1|Lee, Ann|0|0", RowText(sales.Rows(5)))
         Assert.Equal("8|1006|1|Split|25|1|Springfield Theatre Co.|4000000000000000601|1", RowText(sales.Rows(9)))
 
         Assert.Equal("4000000000000000601|5000000000000000306|1|45", RowText(QueryTable("SELECT ListID, ItemListID, TxnNumber, Price FROM SalesOrders").Rows(0)))

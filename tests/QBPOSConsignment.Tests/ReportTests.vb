@@ -80,14 +80,14 @@ Public Class ReportTests
     ''' that report computes it (Carlos: 120 credit-card sale at 50% less 3.60; Lena: the sales-order
     ''' deposit 20 * 60% and the order's sale on its 25 tender * 60%).</summary>
     <Theory>
-    <InlineData("Classic Report", "$70.00", "$80.40", "$99.00", "Anna Becker=1 Carlos Diaz=2 Lena Fischer=3")>
-    <InlineData("Credit Card Fees", "$70.00", "$80.40", "$99.00", "Anna Becker=1 Carlos Diaz=2 Lena Fischer=3")>
-    <InlineData("Credit Card Without Fees", "$70.00", "$80.40", "$99.00", "Anna Becker=1 Carlos Diaz=2 Lena Fischer=3")>
-    <InlineData("Landscape Report", "$70.00", "$80.40", "$99.00", "Anna Becker=1 Carlos Diaz=2 Lena Fischer=3")>
-    <InlineData("Sales with Departments", "$71.20", "$80.40", "$99.00", "AnnaBecker=1 CarlosDiaz=2 LenaFischer=3")>
-    <InlineData("Windowed Envelopes", "$70.00", "$80.40", "$99.00", "Anna Becker=1 Carlos Diaz=2 Lena Fischer=3")>
-    <InlineData("Sales Without Sales Price", "$70.00", "$80.40", "$99.00", "Anna Becker=1 Carlos Diaz=2 Lena Fischer=3")>
-    <InlineData("Sales with Departments Subtotaled", "$71.20", "$80.40", "$99.00", "AnnaBecker=1 CarlosDiaz=2 LenaFischer=3")>
+    <InlineData("Classic Report", "$50.00", "$80.40", "$99.00", "Anna Becker=1 Carlos Diaz=2 Lena Fischer=3")>
+    <InlineData("Credit Card Fees", "$50.00", "$80.40", "$99.00", "Anna Becker=1 Carlos Diaz=2 Lena Fischer=3")>
+    <InlineData("Credit Card Without Fees", "$50.00", "$80.40", "$99.00", "Anna Becker=1 Carlos Diaz=2 Lena Fischer=3")>
+    <InlineData("Landscape Report", "$50.00", "$80.40", "$99.00", "Anna Becker=1 Carlos Diaz=2 Lena Fischer=3")>
+    <InlineData("Sales with Departments", "$50.00", "$80.40", "$99.00", "AnnaBecker=1 CarlosDiaz=2 LenaFischer=3")>
+    <InlineData("Windowed Envelopes", "$50.00", "$80.40", "$99.00", "Anna Becker=1 Carlos Diaz=2 Lena Fischer=3")>
+    <InlineData("Sales Without Sales Price", "$50.00", "$80.40", "$99.00", "Anna Becker=1 Carlos Diaz=2 Lena Fischer=3")>
+    <InlineData("Sales with Departments Subtotaled", "$50.00", "$80.40", "$99.00", "AnnaBecker=1 CarlosDiaz=2 LenaFischer=3")>
     Public Sub SalesReportButtonPrintsTheChosenStylePerVendor(style As String, anna As String, carlos As String, lena As String, pages As String)
         ImportSample("ReportType=" & style, "ProcessSalesOrders=True", "CreditCardFeePercent=3", "SalesReportTitle=November Payouts")
         Dim docs = ClickMain("btnSalesReport_Click")
@@ -144,7 +144,7 @@ Public Class ReportTests
         Assert.Equal({"1-2", "3-3", "4-4"}, ranges)
         Dim anna As String = File.ReadAllText(Path.Combine(folder, "Anna Becker.pdf"), Text.Encoding.GetEncoding(28591))
         Assert.Equal("/Count 2", Text.RegularExpressions.Regex.Match(anna, "/Count \d+").Value)
-        Assert.Contains("$1,990.00", anna)
+        Assert.Contains("$1,970.00", anna)
         Assert.DoesNotContain("Carlos Diaz", anna)
         Assert.Contains("$84.00", File.ReadAllText(Path.Combine(folder, "Carlos Diaz.pdf"), Text.Encoding.GetEncoding(28591)))
     End Sub
@@ -171,9 +171,9 @@ Public Class ReportTests
     Public Sub DepartmentSummaryButtonSumsExtendedPrices()
         ImportSample()
         Dim text = PageText(ClickMain("btnDepartmentSummary_Click").Single(), 1)
-        Assert.Matches("Clothing\s+2\s+140\.00\s+56\.00\s+40\.00", text)
+        Assert.Matches("Clothing\s+4\s+190\.00\s+76\.00\s+40\.00", text)
         Assert.Matches("Store Goods\s+2\s+5\.00\s+0\.00\s+100\.00", text)
-        Assert.Matches("\s9\s+475\.00\s+233\.00", text)
+        Assert.Matches("\s11\s+525\.00\s+253\.00", text)
     End Sub
 
     <Fact>

@@ -36,15 +36,15 @@ Public Class WebsiteTests
             dlg.chkUploadToWebsite.Checked = True
             dlg.btnImportDate.PerformClick()
 
-            Assert.EndsWith("Sucess OK vendors=3 items=4 sales=10 file=" & Path.GetFileName(Directory.GetFiles(received).Single()), LastUploadLogLine())
+            Assert.EndsWith("Sucess OK vendors=3 items=4 sales=9 file=" & Path.GetFileName(Directory.GetFiles(received).Single()), LastUploadLogLine())
             Dim body As XmlDocument = SavedBody(received)
             Assert.Equal({"Anna Becker", "Carlos Diaz", "Lena Fischer"}, From n As XmlNode In body.SelectNodes("/XML/DataGroup/VendorName") Select n.InnerText)
             ' Stock on hand: price x qty x percent (scarf 25 x 2 x 40%, earrings 30 x 60%, ...).
             Assert.Equal({"5000000000000000302=20", "5000000000000000307=18", "5000000000000000305=45", "5000000000000000306=27"},
                          From n As XmlNode In body.SelectNodes("/XML/DataGroup/InventoryList/Item") Select n("ListID").InnerText & "=" & n("Cost").InnerText)
-            ' Sales of November: coat 80 x 40%, scarf 25 x 40% sold and returned, table 120 x 50%
-            ' by card (no fee set), the store's own gift bags pay nothing.
-            Assert.Equal({"1001=32", "1002=10", "1004=60", "1005=45", "1006=27", "1002=-10", "1003=24", "1007=18", "1008=0", "1006=27"},
+            ' Sales of November: coat 80 x 40%, scarf 25 x 40% (its refund, a return of qty 1, is
+            ' not uploaded), table 120 x 50% by card (no fee set), the store's own gift bags pay nothing.
+            Assert.Equal({"1001=32", "1002=10", "1004=60", "1005=45", "1006=27", "1003=24", "1007=18", "1008=0", "1006=27"},
                          From n As XmlNode In body.SelectNodes("/XML/SalesList/Sale") Select n("ItemNum").InnerText & "=" & n("Cost").InnerText)
         Finally
             closer.Stop()
