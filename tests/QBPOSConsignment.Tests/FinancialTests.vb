@@ -34,27 +34,12 @@ Public Class FinancialTests
         End If
     End Sub
 
-    ''' <summary>Runs the action while closing every message box it shows; returns their texts.</summary>
+    ''' <summary>Runs the action while closing every message box it shows; returns "title: text" of each.</summary>
     Private Shared Function ClosingMessages(action As Action) As List(Of String)
-        Dim seen As New List(Of String)
-        Dim closer As New Timer With {.Interval = 100}
-        AddHandler closer.Tick, Sub()
-                                    For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
-                                        If f.GetType.FullName.Contains("MessageBox") Then
-                                            Dim field = f.GetType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
-                                            seen.Add(f.Text & ": " & If(field Is Nothing, "", CStr(field.GetValue(f))))
-                                            f.Close()
-                                        End If
-                                    Next
-                                End Sub
-        closer.Start()
-        Try
+        Using ui As New DialogDriver()
             action()
-        Finally
-            closer.Stop()
-            closer.Dispose()
-        End Try
-        Return seen
+            Return ui.Titles.Zip(ui.Messages, Function(t, m) t & ": " & m).ToList()
+        End Using
     End Function
 
     Private Shared Function EnterBills(Optional classRef As String = "") As List(Of String)

@@ -37,21 +37,14 @@ Public Class ReportTests
     ''' (closing them); a modal frmDateSelection is answered with the given end date.</summary>
     Private Shared Function ClickMain(handler As String, Optional selectionEnd As Date = Nothing) As List(Of Document.Document)
         Dim main As frmMain = Global.QBPOSConsignment.My.MyProject.Forms.frmMain
-        Dim answer As New Timer With {.Interval = 100}
-        AddHandler answer.Tick, Sub()
-                                    For Each f As Form In Application.OpenForms
-                                        If TypeOf f Is frmDateSelection AndAlso f.Visible Then
-                                            If selectionEnd <> Nothing Then Friendly(f, "dtpEndDate").Value = selectionEnd
-                                            Friendly(f, "cmdContinue").PerformClick()
-                                        End If
-                                    Next
-                                End Sub
-        answer.Start()
-        Try
+        Using New DialogDriver(Function(f)
+                                   If TypeOf f IsNot frmDateSelection OrElse Not f.Visible Then Return False
+                                   If selectionEnd <> Nothing Then Friendly(f, "dtpEndDate").Value = selectionEnd
+                                   Friendly(f, "cmdContinue").PerformClick()
+                                   Return True
+                               End Function)
             GetType(frmMain).GetMethod(handler, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(main, {main, EventArgs.Empty})
-        Finally
-            answer.Stop()
-        End Try
+        End Using
         Dim docs As New List(Of Document.Document)
         For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
             If TypeOf f Is frmReportViewer Then

@@ -8,7 +8,7 @@ Public Class SetupInterviewTests
     Public Sub SaveAndExitWritesEveryPageAndReopeningShowsIt()
         FreshStart()
         setAppSetting("FirstRun", False)
-        Using watcher As New DialogCloser
+        Using watcher As New DialogDriver With {.AnyModal = True}
             Dim frm As frmSetupInterview = OpenSetup()
             ' Later launches open on Company; Back walks to Welcome, Next through every page.
             frm.btnBack.PerformClick()
@@ -53,7 +53,7 @@ Public Class SetupInterviewTests
             Finally
                 frm.Dispose()
             End Try
-            Assert.Empty(watcher.Closed)
+            Assert.Empty(watcher.Titles)
         End Using
         ' Load, the page set-up and the check images log what they swallow.
         Assert.False(File.Exists(APP_Common.LogFile) AndAlso File.ReadAllText(APP_Common.LogFile).Contains("frmSetupInterview"))
@@ -65,7 +65,7 @@ Public Class SetupInterviewTests
     Public Sub OnlyTheFirstLaunchStaysOnWelcome(firstRun As String, openPage As String)
         FreshStart()
         setAppSetting("FirstRun", firstRun)
-        Using watcher As New DialogCloser
+        Using watcher As New DialogDriver With {.AnyModal = True}
             Dim frm As frmSetupInterview = OpenSetup()
             Try
                 Assert.Equal(openPage, FrontPage(frm).Name)
@@ -123,10 +123,10 @@ Public Class SetupInterviewTests
     Public Sub MultistoreOffersTheActiveClassesOfTheFinancialFile()
         Dim root As String = FreshStart()
         setAppSetting("QBWFileLoc", Path.Combine(root, "QuickBooksData", "Sample Company.qbw"))
-        Using watcher As New DialogCloser, page As New frmMultiStore
+        Using watcher As New DialogDriver With {.AnyModal = True}, page As New frmMultiStore
             page.Show()
             Assert.Equal({"Main Street Store", "Mall Store"}, ClassBox(page, 1).Items.Cast(Of String))
-            Assert.Empty(watcher.Closed)
+            Assert.Empty(watcher.Titles)
         End Using
     End Sub
 
@@ -152,28 +152,5 @@ Public Class SetupInterviewTests
     Private Shared Function ClassBox(page As frmMultiStore, store As Integer) As ComboBox
         Return CType(page.pStores.Controls("cmbStoreClass" & store), ComboBox)
     End Function
-
-    ''' <summary>Closes any modal dialog (a MsgBox is one under Mono) and notes its title.</summary>
-    Private Class DialogCloser
-        Implements IDisposable
-        Public ReadOnly Closed As New List(Of String)
-        Private ReadOnly Ticker As New Timer With {.Interval = 200}
-
-        Public Sub New()
-            AddHandler Ticker.Tick, Sub()
-                                        For Each f As Form In Application.OpenForms.Cast(Of Form).ToList
-                                            If f.Modal Then
-                                                Closed.Add(f.Text)
-                                                f.Close()
-                                            End If
-                                        Next
-                                    End Sub
-            Ticker.Start()
-        End Sub
-
-        Public Sub Dispose() Implements IDisposable.Dispose
-            Ticker.Dispose()
-        End Sub
-    End Class
 
 End Class

@@ -7,21 +7,15 @@ Public Class StartupTests
         ' The first start opens the setup interview modally over the main window; close it from
         ' inside its own message loop.
         Dim interviewOpened As Boolean = False
-        Dim closer As New Timer With {.Interval = 200}
-        AddHandler closer.Tick, Sub()
-                                    For Each f As Form In Application.OpenForms
-                                        If TypeOf f Is frmSetupInterview Then
-                                            interviewOpened = True
-                                            f.Close()
-                                            Exit For
-                                        End If
-                                    Next
-                                End Sub
-        closer.Start()
-
         Dim main As frmMain = Global.QBPOSConsignment.My.MyProject.Forms.frmMain
-        main.Show()
-        closer.Stop()
+        Using New DialogDriver(Function(f)
+                                   If TypeOf f IsNot frmSetupInterview Then Return False
+                                   interviewOpened = True
+                                   f.Close()
+                                   Return True
+                               End Function)
+            main.Show()
+        End Using
         Try
             Assert.True(interviewOpened)
             Dim folder As String = Path.Combine(root, "QBPOSConsignment")

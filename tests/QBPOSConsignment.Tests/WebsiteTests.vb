@@ -1,7 +1,6 @@
 Imports System.Data.SQLite
 Imports System.Net
 Imports System.Net.Sockets
-Imports System.Reflection
 Imports System.Xml
 
 ''' <summary>
@@ -28,7 +27,7 @@ Public Class WebsiteTests
         Dim received As String = Path.Combine(root, "site")
         Dim site As Process = StartSite("shop", "pw", received)
         Dim dlg As New frmImport
-        Dim closer As Timer = CloseMessageBoxes(Nothing)
+        Dim ui As New DialogDriver()
         Try
             ' The Refresh Data dialog with the upload box ticked, as the user presses it.
             dlg.Show()
@@ -47,7 +46,7 @@ Public Class WebsiteTests
             Assert.Equal({"1001=32", "1002=10", "1004=60", "1005=45", "1006=27", "1003=24", "1007=18", "1008=0", "1006=27"},
                          From n As XmlNode In body.SelectNodes("/XML/SalesList/Sale") Select n("ItemNum").InnerText & "=" & n("Cost").InnerText)
         Finally
-            closer.Stop()
+            ui.Dispose()
             dlg.Dispose()
             StopSite(site)
         End Try
@@ -62,16 +61,15 @@ Public Class WebsiteTests
         setAppSetting("WebsiteUsername", "shop")
         setAppSetting("WebsitePassword", "wrong")
         Dim site As Process = StartSite("shop", "pw", received)
-        Dim shown As New List(Of String)
-        Dim closer As Timer = CloseMessageBoxes(shown)
+        Dim ui As New DialogDriver()
         Try
             clsQBFunctions.Updatewebsitedata(Nov1, Nov30)
 
-            Assert.Contains("401", Assert.Single(shown))
+            Assert.Contains("401", Assert.Single(ui.Messages))
             Assert.EndsWith("UpdateWebsitedata() --- Sucess ", LastUploadLogLine())
             Assert.Empty(Directory.GetFiles(received))
         Finally
-            closer.Stop()
+            ui.Dispose()
             StopSite(site)
         End Try
     End Sub
@@ -142,22 +140,6 @@ Public Class WebsiteTests
         End Try
         site.Dispose()
     End Sub
-
-    ''' <summary>Closes every message box shown while it runs, noting its text when asked.</summary>
-    Private Function CloseMessageBoxes(shown As List(Of String)) As Timer
-        Dim closer As New Timer With {.Interval = 200}
-        AddHandler closer.Tick, Sub()
-                                    For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
-                                        If f.GetType().Name = "MessageBoxForm" Then
-                                            Dim text = f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
-                                            If shown IsNot Nothing Then shown.Add(If(text?.GetValue(f), f.Text))
-                                            f.Close()
-                                        End If
-                                    Next
-                                End Sub
-        closer.Start()
-        Return closer
-    End Function
 
     Private Function LastUploadLogLine() As String
         Return File.ReadAllLines(APP_Common.LogFile).Last(Function(l) l.Contains("UpdateWebsitedata()"))
