@@ -9,14 +9,13 @@ Imports QuickBooksStandIn
 
 Namespace Interop.QBPOSXMLRPLIB
     Public Class RequestProcessor
+        Inherits HostProcessor
+
         ''' <summary>The qbposXML message set versions this stand-in understands (last = newest).</summary>
         Private Shared ReadOnly SupportedVersions As String() = {"1.0", "2.0", "3.0"}
 
-        Private _connected As Boolean
-        Private ReadOnly _sessions As New Dictionary(Of String, Session)(StringComparer.Ordinal)
-
-        Public Sub OpenConnection(appID As String, appName As String)
-            _connected = True
+        Public Sub New()
+            MyBase.New("QuickBooks Point of Sale")
         End Sub
 
         ''' <summary>
@@ -24,7 +23,7 @@ Namespace Interop.QBPOSXMLRPLIB
         ''' "Computer Name=POS1;Company Data=Sample Store;Version=12" and returns its ticket.
         ''' </summary>
         Public Function BeginSession(connStr As String) As String
-            If Not _connected Then Throw New InvalidOperationException("OpenConnection must be called before BeginSession.")
+            CheckConnected()
             Dim companyName As String = Nothing
             For Each part As String In If(connStr, "").Split(";"c)
                 Dim eq As Integer = part.IndexOf("="c)
@@ -45,24 +44,8 @@ Namespace Interop.QBPOSXMLRPLIB
                                             CompanyFolder.DataFolder() & ". Companies there: " &
                                             If(known.Count = 0, "none", String.Join(", ", known.ToArray())) & ".")
             End If
-            Dim ticket As String = "{" & Guid.NewGuid().ToString() & "}"
-            _sessions(ticket) = New Session(CompanyFile.Open(file, HostKind.PointOfSale))
-            Return ticket
+            Return OpenSession(file, HostKind.PointOfSale)
         End Function
-
-        Public Function ProcessRequest(ticket As String, xml As String) As String
-            Return RequestEngine.Process(SessionFor(ticket), xml)
-        End Function
-
-        Public Sub EndSession(ticket As String)
-            SessionFor(ticket)
-            _sessions.Remove(ticket)
-        End Sub
-
-        Public Sub CloseConnection()
-            _sessions.Clear()
-            _connected = False
-        End Sub
 
         ''' <summary>
         ''' Lists the companies of the data folder as
@@ -112,12 +95,5 @@ Namespace Interop.QBPOSXMLRPLIB
             End Get
         End Property
 
-        Private Function SessionFor(ticket As String) As Session
-            Dim s As Session = Nothing
-            If ticket Is Nothing OrElse Not _sessions.TryGetValue(ticket, s) Then
-                Throw New InvalidOperationException("The ticket """ & ticket & """ names no open QuickBooks Point of Sale session.")
-            End If
-            Return s
-        End Function
     End Class
 End Namespace

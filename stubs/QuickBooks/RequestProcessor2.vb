@@ -18,15 +18,14 @@ Namespace Interop.QBXMLRP2
     End Enum
 
     Public Class RequestProcessor2
-        Private _connected As Boolean
-        Private ReadOnly _sessions As New Dictionary(Of String, Session)(StringComparer.Ordinal)
+        Inherits HostProcessor
 
-        Public Sub OpenConnection(appID As String, appName As String)
-            _connected = True
+        Public Sub New()
+            MyBase.New("QuickBooks")
         End Sub
 
         Public Sub OpenConnection2(appID As String, appName As String, connType As QBXMLRPConnectionType)
-            _connected = True
+            OpenConnection(appID, appName)
         End Sub
 
         ''' <summary>
@@ -35,7 +34,7 @@ Namespace Interop.QBXMLRP2
         ''' the data folder, as QuickBooks attaches to the file it has open.
         ''' </summary>
         Public Function BeginSession(path As String, mode As QBFileMode) As String
-            If Not _connected Then Throw New InvalidOperationException("OpenConnection must be called before BeginSession.")
+            CheckConnected()
             Dim file As String
             If String.IsNullOrEmpty(If(path, "").Trim()) Then
                 Dim all As List(Of String) = CompanyFolder.FinancialCompanyFiles()
@@ -53,36 +52,13 @@ Namespace Interop.QBXMLRP2
                                                 CompanyFolder.DataFolder() & ").")
                 End If
             End If
-            Dim ticket As String = "{" & Guid.NewGuid().ToString() & "}"
-            _sessions(ticket) = New Session(CompanyFile.Open(file, HostKind.Financial))
-            Return ticket
+            Return OpenSession(file, HostKind.Financial)
         End Function
-
-        Public Function ProcessRequest(ticket As String, xml As String) As String
-            Return RequestEngine.Process(SessionFor(ticket), xml)
-        End Function
-
-        Public Sub EndSession(ticket As String)
-            SessionFor(ticket)
-            _sessions.Remove(ticket)
-        End Sub
-
-        Public Sub CloseConnection()
-            _sessions.Clear()
-            _connected = False
-        End Sub
 
         ''' <summary>The full path of the session's company file.</summary>
         Public Function GetCurrentCompanyFileName(ticket As String) As String
             Return SessionFor(ticket).Company.FilePath
         End Function
 
-        Private Function SessionFor(ticket As String) As Session
-            Dim s As Session = Nothing
-            If ticket Is Nothing OrElse Not _sessions.TryGetValue(ticket, s) Then
-                Throw New InvalidOperationException("The ticket """ & ticket & """ names no open QuickBooks session.")
-            End If
-            Return s
-        End Function
     End Class
 End Namespace
