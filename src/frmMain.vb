@@ -32,11 +32,13 @@ Public Class frmMain
     Private Sub btnEnterBills_Click(sender As Object, e As EventArgs) Handles btnEnterBills.Click
         Dim frm As New frmInsertBills
         frm.ShowDialog(Me)
+        Me.Enabled = True ' under Mono a dialog that disposes itself leaves its owner disabled
     End Sub
 
     Private Sub btnQtyAdjustment_Click(sender As Object, e As EventArgs) Handles btnQtyAdjustment.Click
         Dim frm As New frmQtyAdjustment
         frm.ShowDialog(Me)
+        Me.Enabled = True ' under Mono a dialog that disposes itself leaves its owner disabled
     End Sub
 
     Private Sub btnSetup_Click(sender As Object, e As EventArgs) Handles btnSetup.Click
@@ -57,6 +59,7 @@ Public Class frmMain
             If CBool(getAppSetting("ShowSelectionBeforeReport")) Then
                 Dim sel As New frmDateSelection(startDate, endDate, CInt(getAppSetting("MultiStoreCount")) > 1)
                 sel.ShowDialog(Me)
+                Me.Enabled = True ' the same for a dialog that hides itself
                 If sel.StartDate = Nothing Then Return
                 startDate = sel.StartDate
                 endDate = sel.EndDate
@@ -109,6 +112,7 @@ Public Class frmMain
     Private Sub btnTransactions_Click(sender As Object, e As EventArgs) Handles btnTransactions.Click
         Dim sel As New frmDateSelection(CDate(getAppSetting("ImportStartDate")), Today, False)
         sel.ShowDialog(Me)
+        Me.Enabled = True ' the same for a dialog that hides itself
         If sel.StartDate = Nothing Then Return
         Dim rpt As New rptTransactions
         rpt.BillImportStartDate = sel.StartDate

@@ -338,10 +338,10 @@ Public Partial Class rptDepartmentSalesReport
     '----------------------------------------------------------------------------------------------------------
     Private Sub GroupHeader1_Format(sender As Object, e As System.EventArgs) Handles GroupHeader1.Format
         If Me.DataLayer.Fields("VendorName").Value IsNot DBNull.Value Then
-            ' An entry is added only when the vendor differs from the name in the last entry,
-            ' since the header also repeats on each page of a group. The stored name keeps only
-            ' letters, digits, underscore and dot.
-            If APP_Config.ReportPagesNumbers.Count = 0 OrElse APP_Config.ReportPagesNumbers(CStr(ReportPageIndex - 1)).Name <> Me.DataLayer.Fields("VendorName").Value Then
+            ' An entry is added only when the cleaned vendor name differs from the name in the last
+            ' entry, since the header also repeats on each page of a group. The stored name keeps
+            ' only letters, digits, underscore and dot.
+            If APP_Config.ReportPagesNumbers.Count = 0 OrElse APP_Config.ReportPagesNumbers(CStr(ReportPageIndex - 1)).Name <> New Regex("[^A-Za-z0-9_.]*").Replace(clsQBFunctions.IsNull(Me.DataLayer.Fields("VendorName").Value, String.Empty), String.Empty) Then
                 Dim PageNumberName As clsQBFunctions.clsNameValuePair
                 Dim InvNUM As String = clsQBFunctions.IsNull(Me.DataLayer.Fields("VendorName").Value, String.Empty)
                 Dim InvNUMClean As String

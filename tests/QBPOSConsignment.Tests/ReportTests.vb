@@ -34,8 +34,8 @@ Public Class ReportTests
     End Sub
 
     ''' <summary>Calls a main-window button handler and returns the documents of the viewers it opened
-    ''' (closing them); a modal frmDateSelection is answered with the given end date.</summary>
-    Private Shared Function ClickMain(handler As String, Optional selectionEnd As Date = Nothing) As List(Of Document.Document)
+    ''' (closing them, after onViewer had each); a modal frmDateSelection is answered with the given end date.</summary>
+    Private Shared Function ClickMain(handler As String, Optional selectionEnd As Date = Nothing, Optional onViewer As Action(Of Form) = Nothing) As List(Of Document.Document)
         Dim main As frmMain = Global.QBPOSConsignment.My.MyProject.Forms.frmMain
         Using New DialogDriver(Function(f)
                                    If TypeOf f IsNot frmDateSelection OrElse Not f.Visible Then Return False
@@ -43,12 +43,16 @@ Public Class ReportTests
                                    Friendly(f, "cmdContinue").PerformClick()
                                    Return True
                                End Function)
+            main.Show()
             GetType(frmMain).GetMethod(handler, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(main, {main, EventArgs.Empty})
         End Using
+        Assert.True(main.Enabled)   ' the main window takes clicks again after a date prompt
+        main.Dispose()
         Dim docs As New List(Of Document.Document)
         For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
             If TypeOf f Is frmReportViewer Then
                 docs.Add(CType(Friendly(f, "arvViewer"), Viewer.Viewer).Document)
+                onViewer?.Invoke(f)
                 f.Close()
             End If
         Next
@@ -114,33 +118,53 @@ Public Class ReportTests
         Assert.DoesNotContain("Store Goods", summary)
     End Sub
 
-    ''' <summary>Separate PDFs: a vendor spilling onto a second page; each file holds its vendor's
-    ''' pages, the ranges built from ReportPagesNumbers as the viewer builds them.</summary>
-    <Fact>
-    Public Sub SeparateExportsHoldEachVendorsPages()
-        ImportSample()
+    ''' <summary>The viewer's Save Separate PDFs and Excel Sheets, with a vendor spilling onto a
+    ''' second page: one file a vendor, named as that style names it, holding its own pages.</summary>
+    <Theory>
+    <InlineData("Classic Report", "Anna Becker", "Carlos Diaz", "Lena Fischer")>
+    <InlineData("Sales with Departments", "AnnaBecker", "CarlosDiaz", "LenaFischer")>
+    Public Sub SeparateExportsHoldEachVendorsPages(style As String, anna As String, carlos As String, lena As String)
+        ImportSample("ReportType=" & style)
         For i As Integer = 1 To 60
             Exec(String.Format("INSERT INTO Sales (ListID, ItemListID, LineNumber, TxnDate, ItemNumber, Desc1, Price, Qty, TenderType, TenderTotal, SalesReceiptType, HistoryDocStatus) VALUES ('X{0}', '5000000000000000301', '1', '2026-11-04', 1001, 'Wool Coat', 80, 1, 'Cash', 80, 'Sales', 'Regular')", i))
         Next
-        Dim doc = ClickMain("btnSalesReport_Click").Single()
-        Assert.Equal("Anna Becker=1 Carlos Diaz=3 Lena Fischer=4", VendorPages())
         Dim folder As String = Path.Combine(Path.GetTempPath(), "qbposc-tests", Guid.NewGuid.ToString("N"))
         Directory.CreateDirectory(folder)
-        Dim export As New Export.Pdf.PdfExport
-        Dim ranges As New List(Of String)
-        For x As Integer = 0 To ReportPagesNumbers.Count - 1
-            Dim start = CType(ReportPagesNumbers(x.ToString), clsQBFunctions.clsNameValuePair)
-            Dim last As String = If(x = ReportPagesNumbers.Count - 1, CStr(doc.Pages.Count), CStr(CType(ReportPagesNumbers(CStr(x + 1)), clsQBFunctions.clsNameValuePair).Value - 1))
-            ranges.Add(start.Value & "-" & last)
-            export.Export(doc, Path.Combine(folder, start.Name & ".pdf"), start.Value & "-" & last)
+        ClickMain("btnSalesReport_Click", onViewer:=Sub(viewer)
+                                                        For Each caption As String In {"Save Separate PDFs", "Save Separate Excel Sheets"}
+                                                            Using New DialogDriver(Function(f) ChooseFolder(f, folder))
+                                                                ToolButton(viewer, caption).PerformClick()
+                                                            End Using
+                                                        Next
+                                                    End Sub)
+        Assert.Equal(anna & "=1 " & carlos & "=3 " & lena & "=4", VendorPages())
+        Assert.Equal(6, Directory.GetFiles(folder).Length)
+        Dim read = Function(vendor As String, ext As String) File.ReadAllText(Path.Combine(folder, "2026-11-30 Consignment Payout Report " & vendor & ext), Text.Encoding.GetEncoding(28591))
+        For Each ext As String In {".pdf", ".xls"}
+            Assert.Contains("$1,970.00", read(anna, ext))
+            Assert.DoesNotContain("Carlos Diaz", read(anna, ext))
+            Assert.Contains("$84.00", read(carlos, ext))
         Next
-        Assert.Equal({"1-2", "3-3", "4-4"}, ranges)
-        Dim anna As String = File.ReadAllText(Path.Combine(folder, "Anna Becker.pdf"), Text.Encoding.GetEncoding(28591))
-        Assert.Equal("/Count 2", Text.RegularExpressions.Regex.Match(anna, "/Count \d+").Value)
-        Assert.Contains("$1,970.00", anna)
-        Assert.DoesNotContain("Carlos Diaz", anna)
-        Assert.Contains("$84.00", File.ReadAllText(Path.Combine(folder, "Carlos Diaz.pdf"), Text.Encoding.GetEncoding(28591)))
+        Assert.Equal("/Count 2", Text.RegularExpressions.Regex.Match(read(anna, ".pdf"), "/Count \d+").Value)
     End Sub
+
+    ''' <summary>Chooses the folder in the viewer's folder dialog and presses OK.</summary>
+    Private Shared Function ChooseFolder(f As Form, folder As String) As Boolean
+        Dim owner As FieldInfo = f.GetType().GetField("owner", BindingFlags.NonPublic Or BindingFlags.Instance)
+        If owner Is Nothing OrElse Not f.Visible Then Return False
+        CType(owner.GetValue(f), FolderBrowserDialog).SelectedPath = folder
+        f.DialogResult = DialogResult.OK
+        Return True
+    End Function
+
+    Private Shared Function ToolButton(parent As Control, caption As String) As Button
+        For Each c As Control In parent.Controls
+            If TypeOf c Is Button AndAlso c.Text = caption Then Return CType(c, Button)
+            Dim inner As Button = ToolButton(c, caption)
+            If inner IsNot Nothing Then Return inner
+        Next
+        Return Nothing
+    End Function
 
     <Fact>
     Public Sub InventoryListButtonListsConsignedStock()
