@@ -35,9 +35,7 @@ Public Module APP_Common
     ''' <summary>Appends one dated line to the log file; never throws.</summary>
     Public Sub WriteLocalLog(ByVal message As String, ByVal level As String)
         Try
-            SyncLock GetType(APP_Common)
-                File.AppendAllText(LogFile, String.Format("{0:yyyy-MM-dd HH:mm:ss} [{1}] {2}{3}", Now, level, message, Environment.NewLine))
-            End SyncLock
+            File.AppendAllText(LogFile, String.Format("{0:yyyy-MM-dd HH:mm:ss} [{1}] {2}{3}", Now, level, message, Environment.NewLine))
         Catch ex As Exception
         End Try
     End Sub

@@ -117,35 +117,31 @@ Public Module APP_Config
     End Sub
 
     Public Function getAppSetting(ByVal key As String) As String
-        SyncLock GetType(APP_Config)
-            LoadSettings()
-            Dim value As String = Nothing
-            If Settings.TryGetValue(key, value) Then Return value
-            Return ""
-        End SyncLock
+        LoadSettings()
+        Dim value As String = Nothing
+        If Settings.TryGetValue(key, value) Then Return value
+        Return ""
     End Function
 
     ''' <summary>
     ''' Stores the value as text and rewrites the file at once, keeping its comments and order.
     ''' </summary>
     Public Sub setAppSetting(ByVal key As String, ByVal value As Object)
-        SyncLock GetType(APP_Config)
-            LoadSettings()
-            Dim text As String = If(value Is Nothing, "", CStr(value)).Replace(vbCr, " ").Replace(vbLf, " ")
-            Dim lines As New List(Of String)(IO.File.ReadAllLines(SettingsFile))
-            Dim found As Boolean = False
-            For i As Integer = 0 To lines.Count - 1
-                Dim pos As Integer = lines(i).IndexOf("="c)
-                If Not lines(i).StartsWith("#") AndAlso pos > 0 AndAlso String.Equals(lines(i).Substring(0, pos).Trim, key, StringComparison.OrdinalIgnoreCase) Then
-                    lines(i) = key & "=" & text
-                    found = True
-                End If
-            Next
-            If Not found Then lines.Add(key & "=" & text)
-            IO.File.WriteAllLines(SettingsFile, lines)
-            Settings(key) = text
-            SettingsLoadedAt = IO.File.GetLastWriteTimeUtc(SettingsFile)
-        End SyncLock
+        LoadSettings()
+        Dim text As String = If(value Is Nothing, "", CStr(value)).Replace(vbCr, " ").Replace(vbLf, " ")
+        Dim lines As New List(Of String)(IO.File.ReadAllLines(SettingsFile))
+        Dim found As Boolean = False
+        For i As Integer = 0 To lines.Count - 1
+            Dim pos As Integer = lines(i).IndexOf("="c)
+            If Not lines(i).StartsWith("#") AndAlso pos > 0 AndAlso String.Equals(lines(i).Substring(0, pos).Trim, key, StringComparison.OrdinalIgnoreCase) Then
+                lines(i) = key & "=" & text
+                found = True
+            End If
+        Next
+        If Not found Then lines.Add(key & "=" & text)
+        IO.File.WriteAllLines(SettingsFile, lines)
+        Settings(key) = text
+        SettingsLoadedAt = IO.File.GetLastWriteTimeUtc(SettingsFile)
     End Sub
 
 End Module

@@ -475,7 +475,10 @@ Public Class rptSubClassesReport
                 ' The constant '0' keeps deposit rows out of the cut-off zeroing and the
                 ' sales-order lookup.
                 SQL = SQL + "SalesOrders.Price AS Price, Inventory.Price AS InvPrice, Inventory.DepartmentName AS DepartmentName, '0' AS PastCutOff, '0' AS SOTxnID, "
-                SQL = SQL + "SalesOrders.ItemTotalDiscount AS ItemTotalDiscount, SalesOrders.SalesReceiptType AS SalesReceiptType, SalesOrders.ALU AS ALU, SalesOrders.TotalWeight AS TotalWeight, " & If(CBool(APP_Config.getAppSetting("UseQuickBooksPOS")), "", "'' AS ClassName, ")
+                SQL = SQL + "SalesOrders.ItemTotalDiscount AS ItemTotalDiscount, SalesOrders.SalesReceiptType AS SalesReceiptType, SalesOrders.ALU AS ALU, SalesOrders.TotalWeight AS TotalWeight, "
+                If APP_Config.getAppSetting("UseQuickBooksPOS") = False Then
+                    SQL = SQL + "'' AS ClassName, "
+                End If
                 SQL = SQL + "VendorName, VendorStreet, ConCostPer, ConCost, VendorCity, VendorState, VendorZip "
                 SQL = SQL + "FROM SalesOrders INNER JOIN Inventory ON SalesOrders.ItemListID = Inventory.ListID "
                 SQL = SQL + "INNER JOIN Deposits ON SalesOrders.ListID = Deposits.SalesOrderListID "
@@ -491,9 +494,9 @@ Public Class rptSubClassesReport
             ' VendorName must sort first and ClassName second, because a group breaks whenever its
             ' field changes, so unsorted rows would split a vendor or class.
             If APP_Config.getAppSetting("UseQuickBooksPOS") Then
-                SQL = SQL + "ORDER BY VendorName, txnDate, Desc1"
+                SQL = SQL + "ORDER BY Inventory.VendorName, txnDate, Desc1"
             Else
-                SQL = SQL + "ORDER BY VendorName, ClassName, txnDate, Desc1"
+                SQL = SQL + "ORDER BY Inventory.VendorName, ClassName, txnDate, Inventory.Desc1"
             End If
             ' The reader stays open as the data source, so the connection has to stay open while
             ' the report runs.
