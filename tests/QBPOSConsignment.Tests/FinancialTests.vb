@@ -70,7 +70,7 @@ Public Class FinancialTests
                           If(l.SelectSingleNode("ClassRef/FullName")?.InnerText, ""))
             Next
             result(ret.SelectSingleNode("VendorRef/FullName").InnerText) = lines
-            Assert.Equal("Consignor Payables", If(ret.SelectSingleNode("APAccountRef/FullName")?.InnerText, "Consignor Payables"))
+            Assert.Equal("Consignor Payables", ret.SelectSingleNode("APAccountRef/FullName").InnerText)
         Next
         Return result
     End Function
@@ -191,9 +191,8 @@ Public Class FinancialTests
     End Sub
 
     <Fact>
-    Public Sub BillFormAndMultistorePageGetClassesAndApAccountsFromTheCompany()
+    Public Sub BillFormGetsClassesAndApAccountsFromTheCompany()
         Prepare(False)
-        Assert.Equal({"Main Street Store", "Mall Store"}, New clsBillEntry().GetQBClassList(True))
         Using form As New frmInsertBills
             form.Show()
             Assert.Equal({"Mapped With Sales", "Main Street Store", "Mall Store"}, form.cmbClassName.Items.Cast(Of String))

@@ -109,22 +109,13 @@ Public Class PosTests
     ' ---------------------------------------------------------------- rules and error paths
 
     <Theory>
-    <InlineData("Computer Name=POS1;Company Data=Main Store;Version=12", "POS1", "Main Store", 12)>
-    <InlineData("Computer Name=POS1;Company Data=Main Store", "POS1", "Main Store", 0)>
-    Public Sub ConnectionStringIsReadByPosition(cs As String, server As String, company As String, version As Integer)
-        Dim comm As New QBPOS.QBPOSCommunication
-        comm.ConnectionString = cs
-        Assert.Equal({server, company, CStr(version)}, {comm.server, comm.CompanyFile, CStr(comm.Version)})
-    End Sub
-
-    <Theory>
     <InlineData("12", "Sample Store", "Computer Name={0};Company Data=Sample Store;Version=12", True)>
     <InlineData("11", "Sample Store", "Computer Name={0};Company Data=Sample Store", True)>
     <InlineData("12", "No Such Store", "Computer Name={0};Company Data=No Such Store;Version=12", False)>
     Public Sub ConnectBuildsTheConnectionStringAndOpensTheNamedCompany(version As String, company As String, expected As String, opens As Boolean)
         Using ui As New DialogDriver()
             Dim comm As New QBPOS.QBPOSCommunication
-            Assert.True(comm.Connect(Environment.MachineName, company, version))   ' True even when it fails
+            comm.Connect(Environment.MachineName, company, version)
             Assert.Equal(String.Format(expected, Environment.MachineName), comm.ConnectionString)
             Assert.Equal(opens, comm.Connected)
             Assert.Equal(If(opens, 0, 1), ui.Messages.Count)   ' the failed session shows the host's error

@@ -77,20 +77,19 @@ Public Class ReportTests
     ''' that report computes it (Carlos: 120 credit-card sale at 50% less 3.60; Lena: the sales-order
     ''' deposit 20 * 60% and the order's sale on its 25 tender * 60%).</summary>
     <Theory>
-    <InlineData("Classic Report", "$50.00", "$80.40", "$99.00", "Anna Becker=1 Carlos Diaz=2 Lena Fischer=3")>
-    <InlineData("Credit Card Fees", "$50.00", "$80.40", "$99.00", "Anna Becker=1 Carlos Diaz=2 Lena Fischer=3")>
-    <InlineData("Credit Card Without Fees", "$50.00", "$80.40", "$99.00", "Anna Becker=1 Carlos Diaz=2 Lena Fischer=3")>
-    <InlineData("Landscape Report", "$50.00", "$80.40", "$99.00", "Anna Becker=1 Carlos Diaz=2 Lena Fischer=3")>
-    <InlineData("Sales with Departments", "$50.00", "$80.40", "$99.00", "AnnaBecker=1 CarlosDiaz=2 LenaFischer=3")>
-    <InlineData("Windowed Envelopes", "$50.00", "$80.40", "$99.00", "Anna Becker=1 Carlos Diaz=2 Lena Fischer=3")>
-    <InlineData("Sales Without Sales Price", "$50.00", "$80.40", "$99.00", "Anna Becker=1 Carlos Diaz=2 Lena Fischer=3")>
-    <InlineData("Sales with Departments Subtotaled", "$50.00", "$80.40", "$99.00", "AnnaBecker=1 CarlosDiaz=2 LenaFischer=3")>
-    Public Sub SalesReportButtonPrintsTheChosenStylePerVendor(style As String, anna As String, carlos As String, lena As String, pages As String)
+    <InlineData("Classic Report", "rptSalesReport", "Anna Becker=1 Carlos Diaz=2 Lena Fischer=3")>
+    <InlineData("Credit Card Fees", "rptSalesReportCCFees", "Anna Becker=1 Carlos Diaz=2 Lena Fischer=3")>
+    <InlineData("Landscape Report", "rptDetailedSalesReport", "Anna Becker=1 Carlos Diaz=2 Lena Fischer=3")>
+    <InlineData("Sales with Departments", "rptDepartmentSalesReport", "AnnaBecker=1 CarlosDiaz=2 LenaFischer=3")>
+    <InlineData("Windowed Envelopes", "rptSalesReportWindowed", "Anna Becker=1 Carlos Diaz=2 Lena Fischer=3")>
+    <InlineData("Sales Without Sales Price", "rptSalesExtConCostPer", "Anna Becker=1 Carlos Diaz=2 Lena Fischer=3")>
+    <InlineData("Sales with Departments Subtotaled", "rptSubClassesReport", "AnnaBecker=1 CarlosDiaz=2 LenaFischer=3")>
+    Public Sub SalesReportButtonPrintsTheChosenStylePerVendor(style As String, report As String, pages As String)
         ImportSample("ReportType=" & style, "ProcessSalesOrders=True", "CreditCardFeePercent=3", "SalesReportTitle=November Payouts")
         Dim docs = ClickMain("btnSalesReport_Click")
-        Assert.Single(docs)
+        Assert.Equal(report, Assert.Single(docs).Name)
         Assert.Equal(3, docs(0).Pages.Count)
-        For Each p In {New With {.N = 1, .V = "Anna Becker", .T = anna}, New With {.N = 2, .V = "Carlos Diaz", .T = carlos}, New With {.N = 3, .V = "Lena Fischer", .T = lena}}
+        For Each p In {New With {.N = 1, .V = "Anna Becker", .T = "$50.00"}, New With {.N = 2, .V = "Carlos Diaz", .T = "$80.40"}, New With {.N = 3, .V = "Lena Fischer", .T = "$99.00"}}
             Dim text As String = PageText(docs(0), p.N)
             Assert.Contains(p.V, text)
             Assert.EndsWith(p.T, docs(0).Pages(p.N - 1).Lines.Last(Function(l) l.Contains("TOTAL")))

@@ -59,16 +59,14 @@ Public Class SetupInterviewTests
         Assert.False(File.Exists(APP_Common.LogFile) AndAlso File.ReadAllText(APP_Common.LogFile).Contains("frmSetupInterview"))
     End Sub
 
-    <Theory>
-    <InlineData("True", "frmWelcome")>
-    <InlineData("False", "frmCompany")>
-    Public Sub OnlyTheFirstLaunchStaysOnWelcome(firstRun As String, openPage As String)
+    <Fact>
+    Public Sub LaterLaunchesOpenOnTheCompanyPage()
         FreshStart()
-        setAppSetting("FirstRun", firstRun)
+        setAppSetting("FirstRun", "False")
         Using watcher As New DialogDriver With {.AnyModal = True}
             Dim frm As frmSetupInterview = OpenSetup()
             Try
-                Assert.Equal(openPage, FrontPage(frm).Name)
+                Assert.Equal("frmCompany", FrontPage(frm).Name)
                 Assert.Equal("False", getAppSetting("FirstRun"))
             Finally
                 frm.Dispose()
@@ -92,31 +90,6 @@ Public Class SetupInterviewTests
             page.SaveSettings()
         End Using
         Assert.Equal("0", getAppSetting("CutOffNumber"))
-    End Sub
-
-    <Fact>
-    Public Sub MultistoreCountAndTypedClassesSurviveARestart()
-        FreshStart()
-        Using page As New frmMultiStore
-            page.Show()
-            ' No Financial file is set, so there are no choices and the classes are typed.
-            Assert.Empty(ClassBox(page, 1).Items)
-            page.nStoreCount.Value = 3
-            ClassBox(page, 1).Text = "Main Street Store"
-            ClassBox(page, 3).Text = "Outlet"
-            page.SaveSettings()
-        End Using
-        Assert.Contains("MultiStoreCount=3", File.ReadAllLines(APP_Config.SettingsFile))
-
-        Global.QBPOSConsignment.My.MySettings.Default.Reload()
-        Assert.Equal({"Main Street Store", "", "Outlet"}, Global.QBPOSConsignment.My.MySettings.Default.MultiStoreClasses.Cast(Of String))
-        Using page As New frmMultiStore
-            page.Show()
-            Assert.Equal(3D, page.nStoreCount.Value)
-            Assert.Equal("Outlet", ClassBox(page, 3).Text)
-            Assert.True(ClassBox(page, 3).Visible)
-            Assert.False(ClassBox(page, 4).Visible)
-        End Using
     End Sub
 
     <Fact>

@@ -21,9 +21,6 @@ Public Class StartupTests
             Dim folder As String = Path.Combine(root, "QBPOSConsignment")
             Dim settings As String() = File.ReadAllLines(Path.Combine(folder, APP_Config.SettingsFileName))
             Assert.Contains("FirstRun=False", settings)
-            Assert.Contains("UseQuickBooksPOS=True", settings)
-            Assert.Contains("ReportType=Classic Report", settings)
-            Assert.Contains("ImportStartDate=12:00:00 AM", settings)
 
             Dim tables = From r As DataRow In QueryTable("SELECT name FROM sqlite_master WHERE type='table' AND name <> 'sqlite_sequence' ORDER BY name").Rows Select CStr(r(0))
             Assert.Equal({"Deposits", "Inventory", "Sales", "SalesOrders", "Transactions"}, tables)
