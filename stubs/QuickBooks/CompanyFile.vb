@@ -35,13 +35,14 @@ Namespace QuickBooksStandIn
             Return Path.Combine(dllFolder, "QuickBooksData")
         End Function
 
-        ''' <summary>Full paths of the Point of Sale company files, sorted by name.</summary>
-        Public Shared Function PosCompanyFiles() As List(Of String)
+        ''' <summary>Full paths of the company files whose names end in suffix (PosSuffix or
+        ''' FinancialExtension), sorted by name.</summary>
+        Public Shared Function CompanyFiles(suffix As String) As List(Of String)
             Dim found As New List(Of String)
             Dim folder As String = DataFolder()
             If Directory.Exists(folder) Then
                 For Each f As String In Directory.GetFiles(folder)
-                    If f.EndsWith(PosSuffix, StringComparison.OrdinalIgnoreCase) Then found.Add(f)
+                    If f.EndsWith(suffix, StringComparison.OrdinalIgnoreCase) Then found.Add(f)
                 Next
             End If
             found.Sort(StringComparer.OrdinalIgnoreCase)
@@ -55,22 +56,10 @@ Namespace QuickBooksStandIn
 
         ''' <summary>The file of the Point of Sale company named in "Company Data=", or Nothing.</summary>
         Public Shared Function FindPosCompany(companyName As String) As String
-            For Each f As String In PosCompanyFiles()
+            For Each f As String In CompanyFiles(PosSuffix)
                 If String.Equals(PosCompanyName(f), companyName.Trim(), StringComparison.OrdinalIgnoreCase) Then Return f
             Next
             Return Nothing
-        End Function
-
-        Public Shared Function FinancialCompanyFiles() As List(Of String)
-            Dim found As New List(Of String)
-            Dim folder As String = DataFolder()
-            If Directory.Exists(folder) Then
-                For Each f As String In Directory.GetFiles(folder)
-                    If f.EndsWith(FinancialExtension, StringComparison.OrdinalIgnoreCase) Then found.Add(f)
-                Next
-            End If
-            found.Sort(StringComparer.OrdinalIgnoreCase)
-            Return found
         End Function
 
         ''' <summary>
@@ -87,7 +76,7 @@ Namespace QuickBooksStandIn
             Dim parts As String() = candidate.Split("\"c, "/"c)
             Dim fileName As String = parts(parts.Length - 1)
             If fileName = "" Then Return Nothing
-            For Each f As String In FinancialCompanyFiles()
+            For Each f As String In CompanyFiles(FinancialExtension)
                 If String.Equals(Path.GetFileName(f), fileName, StringComparison.OrdinalIgnoreCase) Then Return f
             Next
             Return Nothing
@@ -95,9 +84,8 @@ Namespace QuickBooksStandIn
     End Class
 
     ''' <summary>
-    ''' One company file in memory. All sessions of this process share one instance per file
-    ''' (lock it while working); a change on disk by someone else is picked up by Refresh, and
-    ''' every write is saved at once.
+    ''' One company file in memory. All sessions of this process share one instance per file; a
+    ''' change on disk by someone else is picked up by Refresh, and every write is saved at once.
     ''' </summary>
     Friend NotInheritable Class CompanyFile
         Private Shared ReadOnly Opened As New Dictionary(Of String, CompanyFile)(StringComparer.OrdinalIgnoreCase)
@@ -116,14 +104,12 @@ Namespace QuickBooksStandIn
 
         Public Shared Function Open(filePath As String, kind As HostKind) As CompanyFile
             Dim full As String = Path.GetFullPath(filePath)
-            SyncLock Opened
-                Dim company As CompanyFile = Nothing
-                If Not Opened.TryGetValue(full, company) Then
-                    company = New CompanyFile(full, kind)
-                    Opened(full) = company
-                End If
-                Return company
-            End SyncLock
+            Dim company As CompanyFile = Nothing
+            If Not Opened.TryGetValue(full, company) Then
+                company = New CompanyFile(full, kind)
+                Opened(full) = company
+            End If
+            Return company
         End Function
 
         Public ReadOnly Property Document As XmlDocument

@@ -52,12 +52,6 @@ Namespace QuickBooksStandIn
 
         Public Shared ReadOnly OK As New RsStatus("0", "Info", "Status OK")
         Public Shared ReadOnly NoMatch As New RsStatus("1", "Info", "A query request did not find a matching object in QuickBooks")
-
-        Public ReadOnly Property IsError As Boolean
-            Get
-                Return Severity = "Error"
-            End Get
-        End Property
     End Class
 
     Friend NotInheritable Class RequestEngine
@@ -65,8 +59,6 @@ Namespace QuickBooksStandIn
         Private Const CodeNotFound As String = "3120"     ' object named by ListID/TxnID is not there
         Private Const CodeBadReference As String = "3140" ' a ...Ref names no record
         Private Const CodeBadIterator As String = "3170"  ' Continue with an unknown or spent iterator
-        Private Const CodeDataExtExists As String = "3180"
-        Private Const CodeEditSequence As String = "3200"
         Private Const CodeBadRequest As String = "3000"   ' unknown request kind or missing element
 
         Private ReadOnly _session As Session
@@ -125,15 +117,13 @@ Namespace QuickBooksStandIn
             Dim msgsRs As XmlElement = _out.CreateElement(rsSetName)
             outRoot.AppendChild(msgsRs)
 
-            SyncLock _company
-                _company.Refresh()
-                For Each rq As XmlElement In ChildElements(msgsRq)
-                    If Not rq.Name.EndsWith("Rq", StringComparison.Ordinal) Then Continue For
-                    Dim rs As XmlElement = Answer(rq)
-                    msgsRs.AppendChild(rs)
-                    If stopOnError AndAlso rs.GetAttribute("statusSeverity") = "Error" Then Exit For
-                Next
-            End SyncLock
+            _company.Refresh()
+            For Each rq As XmlElement In ChildElements(msgsRq)
+                If Not rq.Name.EndsWith("Rq", StringComparison.Ordinal) Then Continue For
+                Dim rs As XmlElement = Answer(rq)
+                msgsRs.AppendChild(rs)
+                If stopOnError AndAlso rs.GetAttribute("statusSeverity") = "Error" Then Exit For
+            Next
 
             Return "<?xml version=""1.0"" ?>" & outRoot.OuterXml
         End Function
@@ -145,8 +135,6 @@ Namespace QuickBooksStandIn
             Try
                 If name.EndsWith("QueryRq", StringComparison.Ordinal) AndAlso name.Length > 7 Then
                     AnswerQuery(rq, rs, name.Substring(0, name.Length - 7))
-                ElseIf name = "DataExtAddRq" OrElse name = "DataExtModRq" Then
-                    AnswerDataExt(rq, rs, name = "DataExtAddRq")
                 ElseIf name.EndsWith("AddRq", StringComparison.Ordinal) AndAlso name.Length > 5 Then
                     AnswerAdd(rq, rs, name.Substring(0, name.Length - 5))
                 ElseIf name.EndsWith("ModRq", StringComparison.Ordinal) AndAlso name.Length > 5 Then
@@ -258,11 +246,9 @@ Namespace QuickBooksStandIn
                 If Not any Then Return False
             End If
 
-            ' RefNumber (Point of Sale numbers its documents as SalesReceiptNumber and the like).
             Dim refNumbers As List(Of String) = ChildTexts(rq, "RefNumber")
             If refNumbers.Count > 0 Then
                 Dim mine As String = ChildText(record, "RefNumber")
-                If mine Is Nothing Then mine = ChildText(record, record.Name.Substring(0, record.Name.Length - 3) & "Number")
                 Dim ok As Boolean = False
                 If mine IsNot Nothing Then
                     For Each r As String In refNumbers
@@ -488,19 +474,6 @@ Namespace QuickBooksStandIn
         ' Adds
         ' =====================================================================================
 
-        Private Shared ReadOnly ListKinds As New HashSet(Of String)(StringComparer.Ordinal) From {
-            "Account", "Class", "Customer", "Vendor", "Employee", "OtherName", "Department", "PaymentMethod",
-            "Terms", "StandardTerms", "DateDrivenTerms", "SalesTaxCode", "ShipMethod", "PriceLevel", "SalesRep",
-            "ItemInventory", "ItemNonInventory", "ItemService", "ItemOtherCharge", "ItemInventoryAssembly",
-            "ItemDiscount", "ItemPayment", "ItemSalesTax", "ItemSubtotal", "ItemGroup", "ItemSalesTaxGroup",
-            "Company", "Currency", "JobType", "VendorType", "CustomerType", "CustomerMsg", "ToDo"}
-
-        Private Function IsListKind(kind As String) As Boolean
-            Dim existing As List(Of XmlElement) = _company.Records(kind & "Ret")
-            If existing.Count > 0 Then Return ChildElement(existing(0), "ListID") IsNot Nothing
-            Return ListKinds.Contains(kind)
-        End Function
-
         Private Sub AnswerAdd(rq As XmlElement, rs As XmlElement, kind As String)
             Dim addEl As XmlElement = ChildElement(rq, kind & "Add")
             If addEl Is Nothing Then
@@ -515,23 +488,20 @@ Namespace QuickBooksStandIn
 
             Dim doc As XmlDocument = _company.Document
             Dim record As XmlElement = doc.CreateElement(kind & "Ret")
-            Dim isList As Boolean = IsListKind(kind)
             Dim stamp As String = QbText.Now()
-            AppendText(record, If(isList, "ListID", "TxnID"), _company.NewId())
+            AppendText(record, "TxnID", _company.NewId())
             AppendText(record, "TimeCreated", stamp)
             AppendText(record, "TimeModified", stamp)
             If Not IsPos Then
                 AppendText(record, "EditSequence", EditSequenceNow())
-                If Not isList Then AppendText(record, "TxnNumber", _company.NextTxnNumber())
+                AppendText(record, "TxnNumber", _company.NextTxnNumber())
             End If
 
             For Each child As XmlElement In ChildElements(addEl)
                 If child.Name.EndsWith("Add", StringComparison.Ordinal) AndAlso child.Name.Length > 3 Then
                     record.AppendChild(LineFromAdd(child))
-                ElseIf child.Name.EndsWith("Ref", StringComparison.Ordinal) Then
-                    record.AppendChild(CompletedRef(child))
                 Else
-                    record.AppendChild(doc.ImportNode(child, True))
+                    record.AppendChild(StoredField(child))
                 End If
             Next
 
@@ -545,9 +515,6 @@ Namespace QuickBooksStandIn
                         InsertAfter(record, refEl, "VendorRef")
                     End If
                 End If
-            End If
-            If isList AndAlso ChildElement(record, "IsActive") Is Nothing AndAlso Not IsPos Then
-                InsertAfter(record, MakeText("IsActive", "true"), "Name")
             End If
             SetTotals(record, kind)
 
@@ -564,71 +531,40 @@ Namespace QuickBooksStandIn
             Return Nothing
         End Function
 
-        ''' <summary>"...LineAdd" (or a Point of Sale "...ItemAdd") becomes "...LineRet" / "...ItemRet".</summary>
+        ''' <summary>
+        ''' "...LineAdd" becomes "...LineRet". An amount the request left out is the quantity times
+        ''' the rate (or cost / price).
+        ''' </summary>
         Private Function LineFromAdd(lineAdd As XmlElement) As XmlElement
             Dim doc As XmlDocument = _company.Document
             Dim line As XmlElement = doc.CreateElement(lineAdd.Name.Substring(0, lineAdd.Name.Length - 3) & "Ret")
             If Not IsPos Then AppendText(line, "TxnLineID", _company.NewId())
-            CopyLineFields(lineAdd, line)
-            Return line
-        End Function
-
-        Private Sub CopyLineFields(source As XmlElement, line As XmlElement)
-            Dim doc As XmlDocument = _company.Document
-            For Each child As XmlElement In ChildElements(source)
-                If child.Name = "TxnLineID" Then Continue For
-                Dim replacement As XmlElement
-                If child.Name.EndsWith("Ref", StringComparison.Ordinal) Then
-                    replacement = CompletedRef(child)
-                Else
-                    replacement = DirectCast(doc.ImportNode(child, True), XmlElement)
-                End If
-                Dim existing As XmlElement = ChildElement(line, child.Name)
-                If existing IsNot Nothing Then
-                    line.ReplaceChild(replacement, existing)
-                Else
-                    line.AppendChild(replacement)
-                End If
+            For Each child As XmlElement In ChildElements(lineAdd)
+                line.AppendChild(StoredField(child))
             Next
-            ' An amount the request left out is the quantity times the rate (or cost / price).
-            If IsPos Then
-                If ChildElement(line, "ExtendedPrice") Is Nothing Then
-                    Dim qty, price As Decimal
-                    If QbText.TryAmount(ChildText(line, "Qty"), qty) AndAlso QbText.TryAmount(ChildText(line, "Price"), price) Then
-                        line.AppendChild(MakeText("ExtendedPrice", QbText.Amount(qty * price)))
-                    End If
-                End If
-            ElseIf ChildElement(line, "Amount") Is Nothing Then
+            If ChildElement(line, "Amount") Is Nothing Then
                 Dim qty, rate As Decimal
                 Dim rateText As String = If(ChildText(line, "Rate"), If(ChildText(line, "Cost"), ChildText(line, "SalesPrice")))
                 If QbText.TryAmount(ChildText(line, "Quantity"), qty) AndAlso QbText.TryAmount(rateText, rate) Then
                     line.AppendChild(MakeText("Amount", QbText.Amount(qty * rate)))
                 End If
             End If
-        End Sub
+            Return line
+        End Function
+
+        ''' <summary>A field of a request as the record keeps it: a "...Ref" completed, anything else copied.</summary>
+        Private Function StoredField(field As XmlElement) As XmlElement
+            If field.Name.EndsWith("Ref", StringComparison.Ordinal) Then Return CompletedRef(field)
+            Return DirectCast(_company.Document.ImportNode(field, True), XmlElement)
+        End Function
 
         ''' <summary>The totals a transaction carries, summed from its lines.</summary>
         Private Sub SetTotals(record As XmlElement, kind As String)
             Dim lines As New List(Of XmlElement)
             For Each child As XmlElement In ChildElements(record)
-                If child.Name.EndsWith("LineRet", StringComparison.Ordinal) OrElse (IsPos AndAlso child.Name = kind & "ItemRet") Then lines.Add(child)
+                If child.Name.EndsWith("LineRet", StringComparison.Ordinal) Then lines.Add(child)
             Next
             If lines.Count = 0 Then Return
-
-            If IsPos Then
-                Dim subtotal As Decimal = 0D
-                For Each l As XmlElement In lines
-                    Dim v As Decimal
-                    If QbText.TryAmount(ChildText(l, "ExtendedPrice"), v) Then subtotal += v
-                Next
-                Dim discount, tax As Decimal
-                QbText.TryAmount(ChildText(record, "Discount"), discount)
-                QbText.TryAmount(ChildText(record, "TaxAmount"), tax)
-                PutBeforeLines(record, "ItemsCount", lines.Count.ToString(CultureInfo.InvariantCulture))
-                PutBeforeLines(record, "Subtotal", QbText.Amount(subtotal))
-                PutBeforeLines(record, "Total", QbText.Amount(subtotal - discount + tax))
-                Return
-            End If
 
             Dim sum As Decimal = 0D
             For Each l As XmlElement In lines
@@ -641,17 +577,6 @@ Namespace QuickBooksStandIn
                     If ChildElement(record, "IsPaid") Is Nothing Then PutBeforeLines(record, "IsPaid", "false")
                 Case "VendorCredit"
                     PutBeforeLines(record, "CreditAmount", QbText.Amount(sum))
-                Case "Check", "CreditCardCharge", "CreditCardCredit"
-                    PutBeforeLines(record, "Amount", QbText.Amount(sum))
-                Case "Invoice", "SalesReceipt", "CreditMemo", "Estimate", "SalesOrder"
-                    Dim tax As Decimal
-                    QbText.TryAmount(ChildText(record, "SalesTaxTotal"), tax)
-                    PutBeforeLines(record, "Subtotal", QbText.Amount(sum))
-                    PutBeforeLines(record, "TotalAmount", QbText.Amount(sum + tax))
-                    If kind = "Invoice" Then PutBeforeLines(record, "BalanceRemaining", QbText.Amount(sum + tax))
-                    If kind = "CreditMemo" Then PutBeforeLines(record, "CreditRemaining", QbText.Amount(sum + tax))
-                Case "PurchaseOrder"
-                    PutBeforeLines(record, "TotalAmount", QbText.Amount(sum))
             End Select
         End Sub
 
@@ -675,53 +600,18 @@ Namespace QuickBooksStandIn
                 SetStatus(rs, New RsStatus(CodeNotFound, "Error", "Object """ & id & """ specified in the request cannot be found."), rq)
                 Return
             End If
-            Dim seq As String = ChildText(modEl, "EditSequence")
-            Dim currentSeq As String = ChildText(record, "EditSequence")
-            If seq IsNot Nothing AndAlso currentSeq IsNot Nothing AndAlso seq.Trim() <> currentSeq.Trim() Then
-                SetStatus(rs, New RsStatus(CodeEditSequence, "Error", "The provided edit sequence """ & seq.Trim() & """ is out-of-date."), rq)
-                Return
-            End If
             Dim bad As RsStatus = CheckRefs(modEl, kind)
             If bad IsNot Nothing Then
                 SetStatus(rs, bad, rq)
                 Return
             End If
 
-            ' Work on a copy, so a failing line leaves the record as it was.
+            ' Work on a copy, so a failure part way leaves the record as it was.
             Dim work As XmlElement = DirectCast(record.CloneNode(True), XmlElement)
-            Dim doc As XmlDocument = _company.Document
             Dim storeChanged As Boolean = False
-            Dim linesChanged As Boolean = False
             For Each child As XmlElement In ChildElements(modEl)
                 If child.Name = idName OrElse child.Name = "EditSequence" Then Continue For
-                If child.Name.EndsWith("Mod", StringComparison.Ordinal) AndAlso child.Name.Length > 3 Then
-                    Dim lineName As String = child.Name.Substring(0, child.Name.Length - 3) & "Ret"
-                    Dim lineId As String = If(ChildText(child, "TxnLineID"), "-1").Trim()
-                    If lineId = "-1" Then
-                        Dim line As XmlElement = doc.CreateElement(lineName)
-                        If Not IsPos Then AppendText(line, "TxnLineID", _company.NewId())
-                        CopyLineFields(child, line)
-                        work.AppendChild(line)
-                    Else
-                        Dim line As XmlElement = Nothing
-                        For Each l As XmlElement In ChildElements(work)
-                            If l.Name = lineName AndAlso If(ChildText(l, "TxnLineID"), "").Trim() = lineId Then line = l : Exit For
-                        Next
-                        If line Is Nothing Then
-                            SetStatus(rs, New RsStatus(CodeNotFound, "Error", "Object """ & lineId & """ specified in the request cannot be found."), rq)
-                            Return
-                        End If
-                        CopyLineFields(child, line)
-                    End If
-                    linesChanged = True
-                    Continue For
-                End If
-                Dim replacement As XmlElement
-                If child.Name.EndsWith("Ref", StringComparison.Ordinal) Then
-                    replacement = CompletedRef(child)
-                Else
-                    replacement = DirectCast(doc.ImportNode(child, True), XmlElement)
-                End If
+                Dim replacement As XmlElement = StoredField(child)
                 Dim existing As XmlElement = ChildElement(work, child.Name)
                 If existing IsNot Nothing Then
                     work.ReplaceChild(replacement, existing)
@@ -744,7 +634,6 @@ Namespace QuickBooksStandIn
                     qoh.InnerText = QbText.Quantity(total)
                 End If
             End If
-            If linesChanged Then SetTotals(work, kind)
             Dim tm As XmlElement = ChildElement(work, "TimeModified")
             If tm IsNot Nothing Then tm.InnerText = QbText.Now() Else InsertBeforeTail(work, MakeText("TimeModified", QbText.Now()))
             Dim es As XmlElement = ChildElement(work, "EditSequence")
@@ -772,79 +661,6 @@ Namespace QuickBooksStandIn
             If previous IsNot Nothing AndAlso Long.TryParse(previous.Trim(), prev) AndAlso prev >= seconds Then seconds = prev + 1
             Return seconds.ToString(CultureInfo.InvariantCulture)
         End Function
-
-        ' =====================================================================================
-        ' Custom fields (DataExtAdd / DataExtMod)
-        ' =====================================================================================
-
-        Private Sub AnswerDataExt(rq As XmlElement, rs As XmlElement, isAdd As Boolean)
-            Dim body As XmlElement = ChildElement(rq, If(isAdd, "DataExtAdd", "DataExtMod"))
-            If body Is Nothing Then
-                SetStatus(rs, New RsStatus(CodeBadRequest, "Error", "The request " & rq.Name & " has no " & If(isAdd, "DataExtAdd", "DataExtMod") & " element."), rq)
-                Return
-            End If
-            Dim owner As String = If(ChildText(body, "OwnerID"), "0").Trim()
-            Dim extName As String = If(ChildText(body, "DataExtName"), "").Trim()
-            Dim extValue As String = If(ChildText(body, "DataExtValue"), "")
-
-            ' The object: ListDataExtType + ListObjRef, or TxnDataExtType + TxnID.
-            Dim objKind As String = If(ChildText(body, "ListDataExtType"), ChildText(body, "TxnDataExtType"))
-            Dim objRef As XmlElement = ChildElement(body, "ListObjRef")
-            Dim wantedId As String = Nothing
-            Dim wantedName As String = Nothing
-            If objRef IsNot Nothing Then
-                wantedId = ChildText(objRef, "ListID")
-                wantedName = ChildText(objRef, "FullName")
-            Else
-                wantedId = ChildText(body, "TxnID")
-            End If
-            Dim target As XmlElement = Nothing
-            If objKind IsNot Nothing Then
-                For Each r As XmlElement In _company.RecordsOfKind(objKind.Trim())
-                    If wantedId IsNot Nothing Then
-                        Dim id As String = wantedId.Trim()
-                        If If(ChildText(r, "ListID"), "").Trim() = id OrElse If(ChildText(r, "TxnID"), "").Trim() = id Then target = r : Exit For
-                    ElseIf wantedName IsNot Nothing AndAlso NameMatches(r, wantedName) Then
-                        target = r : Exit For
-                    End If
-                Next
-            End If
-            If target Is Nothing Then
-                SetStatus(rs, New RsStatus(CodeNotFound, "Error", "Object """ & If(wantedId, If(wantedName, "")) & """ specified in the request cannot be found."), rq)
-                Return
-            End If
-
-            Dim existing As XmlElement = Nothing
-            For Each d As XmlElement In ChildElements(target)
-                If d.Name = "DataExtRet" AndAlso SameOwner(If(ChildText(d, "OwnerID"), "0"), owner) AndAlso
-                   String.Equals(If(ChildText(d, "DataExtName"), "").Trim(), extName, StringComparison.OrdinalIgnoreCase) Then
-                    existing = d : Exit For
-                End If
-            Next
-
-            If isAdd Then
-                If existing IsNot Nothing Then
-                    SetStatus(rs, New RsStatus(CodeDataExtExists, "Error", "Extension error (Data extension field (" & owner & ", " & extName & ") already exists)"), rq)
-                    Return
-                End If
-                existing = _company.Document.CreateElement("DataExtRet")
-                AppendText(existing, "OwnerID", owner)
-                AppendText(existing, "DataExtName", extName)
-                AppendText(existing, "DataExtType", "STR255TYPE")
-                AppendText(existing, "DataExtValue", extValue)
-                target.AppendChild(existing)
-            Else
-                If existing Is Nothing Then
-                    SetStatus(rs, New RsStatus(CodeNotFound, "Error", "Extension error (Data extension field (" & owner & ", " & extName & ") does not exist)"), rq)
-                    Return
-                End If
-                Dim v As XmlElement = ChildElement(existing, "DataExtValue")
-                If v Is Nothing Then AppendText(existing, "DataExtValue", extValue) Else v.InnerText = extValue
-            End If
-            _company.Save()
-            SetStatus(rs, RsStatus.OK, rq)
-            rs.AppendChild(_out.ImportNode(existing, True))
-        End Sub
 
         ' =====================================================================================
         ' XML helpers

@@ -37,7 +37,7 @@ Namespace Interop.QBPOSXMLRPLIB
             Dim file As String = CompanyFolder.FindPosCompany(companyName)
             If file Is Nothing Then
                 Dim known As New List(Of String)
-                For Each f As String In CompanyFolder.PosCompanyFiles()
+                For Each f As String In CompanyFolder.CompanyFiles(CompanyFolder.PosSuffix)
                     known.Add(CompanyFolder.PosCompanyName(f))
                 Next
                 Throw New ArgumentException("QuickBooks Point of Sale could not find the company data """ & companyName & """ in " &
@@ -57,16 +57,14 @@ Namespace Interop.QBPOSXMLRPLIB
             Dim doc As New XmlDocument()
             Dim root As XmlElement = doc.CreateElement("POSServers")
             doc.AppendChild(root)
-            For Each f As String In CompanyFolder.PosCompanyFiles()
+            For Each f As String In CompanyFolder.CompanyFiles(CompanyFolder.PosSuffix)
                 Dim version As String = "12"
                 Dim practice As Boolean = False
                 Try
                     Dim company As CompanyFile = CompanyFile.Open(f, HostKind.PointOfSale)
-                    SyncLock company
-                        company.Refresh()
-                        version = company.Setting("Version", "12")
-                        practice = String.Equals(company.Setting("Practice", "false"), "true", StringComparison.OrdinalIgnoreCase)
-                    End SyncLock
+                    company.Refresh()
+                    version = company.Setting("Version", "12")
+                    practice = String.Equals(company.Setting("Practice", "false"), "true", StringComparison.OrdinalIgnoreCase)
                 Catch ex As InvalidOperationException
                     Continue For
                 End Try

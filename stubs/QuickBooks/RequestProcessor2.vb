@@ -37,7 +37,7 @@ Namespace Interop.QBXMLRP2
             CheckConnected()
             Dim file As String
             If String.IsNullOrEmpty(If(path, "").Trim()) Then
-                Dim all As List(Of String) = CompanyFolder.FinancialCompanyFiles()
+                Dim all As List(Of String) = CompanyFolder.CompanyFiles(CompanyFolder.FinancialExtension)
                 If all.Count = 0 Then
                     Throw New InvalidOperationException("Could not start QuickBooks.")
                 ElseIf all.Count > 1 Then
