@@ -63,37 +63,17 @@ Namespace DataDynamics.ActiveReports
     End Class
 
     ''' <summary>Text that the engine fills from the current row when DataField is set.</summary>
-    ''' <remarks>Text is typed Object because the reports pass it straight to numeric methods
-    ''' (e.g. Math.Abs(fldQty.Text)), which only compiles late-bound. Whatever is assigned is kept
-    ''' as its plain text (CStr; DBNull gives ""), so comparisons such as Text &lt;&gt; "?" stay
-    ''' string comparisons.</remarks>
     Public Class TextBox
         Inherits ARControl
 
-        Private _text As String = ""
-
-        Public Property Text As Object
-            Get
-                Return _text
-            End Get
-            Set(ByVal value As Object)
-                If value Is Nothing Then
-                    _text = Nothing
-                ElseIf value Is DBNull.Value Then
-                    _text = ""
-                Else
-                    _text = CStr(value)
-                End If
-            End Set
-        End Property
-
+        Public Property Text As String = ""
         Public Property DataField As String = ""
         Public Property Style As String = ""
         Public Property CanGrow As Boolean = True
 
         Friend Overrides ReadOnly Property PrintedText As String
             Get
-                Return _text
+                Return Text
             End Get
         End Property
     End Class

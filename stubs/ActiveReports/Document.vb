@@ -69,13 +69,6 @@ Namespace DataDynamics.ActiveReports.Document
             End Get
         End Property
 
-        ''' <summary>The texts printed on this page, in printing order.</summary>
-        Public ReadOnly Property Items As System.Collections.ObjectModel.ReadOnlyCollection(Of PageText)
-            Get
-                Return _items.AsReadOnly()
-            End Get
-        End Property
-
         Friend Sub AddText(ByVal text As PageText)
             _items.Add(text)
         End Sub

@@ -5,32 +5,10 @@ Imports Doc = DataDynamics.ActiveReports.Document
 
 Namespace DataDynamics.ActiveReports.Export
 
-    ''' <summary>Shared helpers of the exports.</summary>
-    Friend Module ExportFiles
-        ''' <summary>The caller builds Windows paths ("folder\name.pdf"); on Unix the backslashes
-        ''' become slashes so the file lands in the chosen folder.</summary>
-        Friend Function LocalPath(ByVal path As String) As String
-            If System.IO.Path.DirectorySeparatorChar = "/"c Then Return path.Replace("\"c, "/"c)
-            Return path
-        End Function
-
-        Friend Sub WriteFile(ByVal path As String, ByVal write As Action(Of System.IO.Stream))
-            Using fs As New System.IO.FileStream(LocalPath(path), System.IO.FileMode.Create, System.IO.FileAccess.Write)
-                write(fs)
-            End Using
-        End Sub
-    End Module
-
-End Namespace
-
-Namespace DataDynamics.ActiveReports.Export.Pdf
-
-    ''' <summary>Writes a PDF 1.4 file: one PDF page per document page, each printed line in Courier.</summary>
-    Public Class PdfExport
+    ''' <summary>What the exports share: a document's pages into a stream or a file; each export
+    ''' writes the chosen pages its own way.</summary>
+    Public MustInherit Class DocumentExport
         Implements IDisposable
-
-        Private Const FontSize As Single = 8.0!
-        Private Const MinLineGap As Single = 9.0!
 
         ''' <summary>Every page of the document into the stream (left open).</summary>
         Public Sub Export(ByVal document As Doc.Document, ByVal stream As System.IO.Stream)
@@ -40,11 +18,34 @@ Namespace DataDynamics.ActiveReports.Export.Pdf
         ''' <summary>The pages in range ("a-b", 1-based, inclusive) into a new file at path.</summary>
         Public Sub Export(ByVal document As Doc.Document, ByVal filePath As String, ByVal pageRange As String)
             Dim pages As List(Of Integer) = document.PageIndexes(pageRange)
-            ExportFiles.WriteFile(filePath, Sub(s) Write(document, pages, s))
+            Using fs As New System.IO.FileStream(LocalPath(filePath), System.IO.FileMode.Create, System.IO.FileAccess.Write)
+                Write(document, pages, fs)
+            End Using
         End Sub
 
         Public Sub Dispose() Implements IDisposable.Dispose
         End Sub
+
+        Protected MustOverride Sub Write(ByVal document As Doc.Document, ByVal pageIndexes As List(Of Integer), ByVal stream As System.IO.Stream)
+
+        ''' <summary>The caller builds Windows paths ("folder\name.pdf"); on Unix the backslashes
+        ''' become slashes so the file lands in the chosen folder.</summary>
+        Private Shared Function LocalPath(ByVal path As String) As String
+            If System.IO.Path.DirectorySeparatorChar = "/"c Then Return path.Replace("\"c, "/"c)
+            Return path
+        End Function
+    End Class
+
+End Namespace
+
+Namespace DataDynamics.ActiveReports.Export.Pdf
+
+    ''' <summary>Writes a PDF 1.4 file: one PDF page per document page, each printed line in Courier.</summary>
+    Public Class PdfExport
+        Inherits DocumentExport
+
+        Private Const FontSize As Single = 8.0!
+        Private Const MinLineGap As Single = 9.0!
 
         Private Shared Function Num(ByVal v As Single) As String
             Return v.ToString("0.##", System.Globalization.CultureInfo.InvariantCulture)
@@ -70,7 +71,7 @@ Namespace DataDynamics.ActiveReports.Export.Pdf
             Return sb.ToString()
         End Function
 
-        Private Shared Sub Write(ByVal document As Doc.Document, ByVal pageIndexes As List(Of Integer), ByVal stream As System.IO.Stream)
+        Protected Overrides Sub Write(ByVal document As Doc.Document, ByVal pageIndexes As List(Of Integer), ByVal stream As System.IO.Stream)
             Dim latin1 As System.Text.Encoding = System.Text.Encoding.GetEncoding(28591)
             Dim pages As New List(Of Doc.Page)
             For Each i As Integer In pageIndexes
@@ -144,23 +145,9 @@ Namespace DataDynamics.ActiveReports.Export.Xls
 
     ''' <summary>Writes the pages' lines as rows of tab-separated cells (UTF-8 text).</summary>
     Public Class XlsExport
-        Implements IDisposable
+        Inherits DocumentExport
 
-        ''' <summary>Every page of the document into the stream (left open).</summary>
-        Public Sub Export(ByVal document As Doc.Document, ByVal stream As System.IO.Stream)
-            Write(document, document.PageIndexes(""), stream)
-        End Sub
-
-        ''' <summary>The pages in range ("a-b", 1-based, inclusive) into a new file at path.</summary>
-        Public Sub Export(ByVal document As Doc.Document, ByVal filePath As String, ByVal pageRange As String)
-            Dim pages As List(Of Integer) = document.PageIndexes(pageRange)
-            ExportFiles.WriteFile(filePath, Sub(s) Write(document, pages, s))
-        End Sub
-
-        Public Sub Dispose() Implements IDisposable.Dispose
-        End Sub
-
-        Private Shared Sub Write(ByVal document As Doc.Document, ByVal pageIndexes As List(Of Integer), ByVal stream As System.IO.Stream)
+        Protected Overrides Sub Write(ByVal document As Doc.Document, ByVal pageIndexes As List(Of Integer), ByVal stream As System.IO.Stream)
             Dim sb As New System.Text.StringBuilder()
             For Each i As Integer In pageIndexes
                 For Each row As List(Of Doc.PageText) In document.Pages(i).GetRows()

@@ -29,21 +29,6 @@ Namespace DataDynamics.ActiveReports.Toolbar
             MyBase.InsertItem(index, item)
             RaiseEvent Changed(Me, EventArgs.Empty)
         End Sub
-
-        Protected Overrides Sub RemoveItem(ByVal index As Integer)
-            MyBase.RemoveItem(index)
-            RaiseEvent Changed(Me, EventArgs.Empty)
-        End Sub
-
-        Protected Overrides Sub SetItem(ByVal index As Integer, ByVal item As Button)
-            MyBase.SetItem(index, item)
-            RaiseEvent Changed(Me, EventArgs.Empty)
-        End Sub
-
-        Protected Overrides Sub ClearItems()
-            MyBase.ClearItems()
-            RaiseEvent Changed(Me, EventArgs.Empty)
-        End Sub
     End Class
 
     Public Class Toolbar
