@@ -18,7 +18,7 @@
 '
 ' Answers: 200 text/plain "OK vendors=N items=N sales=N file=NAME" (the program logs the body
 ' after "Sucess "); 401 for bad or missing credentials (GetResponse throws a WebException, which
-' the program shows in a MsgBox); 405 for anything but POST.
+' the program shows in a MsgBox).
 Imports System.IO
 Imports System.Net
 Imports System.Text
@@ -79,11 +79,6 @@ Module ReportingWebsite
     Private Sub Handle(ctx As HttpListenerContext, n As Integer, user As String, pass As String, folder As String)
         Dim req = ctx.Request
         Dim head As String = Stamp() & " #" & n & " " & req.HttpMethod & " " & req.Url.AbsolutePath
-        If req.HttpMethod <> "POST" Then
-            Console.WriteLine(head & " -> 405")
-            Answer(ctx, 405, "Only POST is accepted")
-            Return
-        End If
 
         Dim raw As Byte()
         Using ms As New MemoryStream()
@@ -124,11 +119,9 @@ Module ReportingWebsite
         Answer(ctx, 200, result)
     End Sub
 
-    ' The program sends the credentials unescaped; its unused test form escapes them. Accept both.
+    ' The program sends the credentials unescaped.
     Private Function Same(sent As String, expected As String) As Boolean
-        If sent Is Nothing Then Return False
-        If sent = expected Then Return True
-        Return sent.Replace("&lt;", "<").Replace("&gt;", ">").Replace("&quot;", """").Replace("&apos;", "'").Replace("&amp;", "&") = expected
+        Return sent IsNot Nothing AndAlso sent = expected
     End Function
 
     Private Function Between(s As String, a As String, b As String) As String
