@@ -341,12 +341,12 @@ Public Partial Class rptDepartmentSalesReport
             ' An entry is added only when the cleaned vendor name differs from the name in the last
             ' entry, since the header also repeats on each page of a group. The stored name keeps
             ' only letters, digits, underscore and dot.
-            If APP_Config.ReportPagesNumbers.Count = 0 OrElse APP_Config.ReportPagesNumbers(CStr(ReportPageIndex - 1)).Name <> New Regex("[^A-Za-z0-9_.]*").Replace(clsQBFunctions.IsNull(Me.DataLayer.Fields("VendorName").Value, String.Empty), String.Empty) Then
+            Dim InvNUM As String = clsQBFunctions.IsNull(Me.DataLayer.Fields("VendorName").Value, String.Empty)
+            Dim InvNUMClean As String
+            Dim Reg As Regex = New Regex("[^A-Za-z0-9_.]*")
+            InvNUMClean = Reg.Replace(InvNUM, String.Empty)
+            If APP_Config.ReportPagesNumbers.Count = 0 OrElse APP_Config.ReportPagesNumbers(CStr(ReportPageIndex - 1)).Name <> InvNUMClean Then
                 Dim PageNumberName As clsQBFunctions.clsNameValuePair
-                Dim InvNUM As String = clsQBFunctions.IsNull(Me.DataLayer.Fields("VendorName").Value, String.Empty)
-                Dim InvNUMClean As String
-                Dim Reg As Regex = New Regex("[^A-Za-z0-9_.]*")
-                InvNUMClean = Reg.Replace(InvNUM, String.Empty)
                 If APP_Config.ReportPagesNumbers.Count = 0 Then
                     PageNumberName = New clsQBFunctions.clsNameValuePair(Me.PageNumber, InvNUMClean)
                 Else
