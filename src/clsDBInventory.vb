@@ -725,6 +725,7 @@ Public Class clsDBInventory
                     xml_request.Append("<IncludeRetElement>CompanyName</IncludeRetElement>")
                     xml_request.Append("<IncludeRetElement>VendorAddress</IncludeRetElement>")
                     xml_request.Append("<IncludeRetElement>Email</IncludeRetElement>")
+                    xml_request.Append("<OwnerID>0</OwnerID>")
                     xml_request.Append("</VendorQueryRq></QBXMLMsgsRq></QBXML>")
                     QBXML_Current_Step = 8
                     xmlResponse = InstQBPOS.ReturnQueryResponseString(xml_request.ToString())

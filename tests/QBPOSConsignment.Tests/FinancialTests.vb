@@ -109,6 +109,9 @@ Public Class FinancialTests
                       "3001|Silk Scarf|1|25|Return|Main Street Store|Anna Becker"}, rows)
         Assert.Equal("Consignment Payouts", QueryScalar("SELECT CogsAccount FROM Inventory WHERE Desc1 = 'Vintage Lamp'"))
         Assert.Equal(35.0, QueryScalar("SELECT ConCost FROM Inventory WHERE Desc1 = 'Pine Bookshelf'"))
+        ' Only the vendor with an empty regconsign custom field is a drop vendor.
+        Dim drops = QueryTable("SELECT DISTINCT VendorName, VendorDrop FROM Inventory ORDER BY VendorName")
+        Assert.Equal({"Anna Becker|0", "Carlos Diaz|0", "Lena Fischer|1"}, From r As DataRow In drops.Rows Select String.Join("|", r.ItemArray.Select(Function(v) CStr(v))))
     End Sub
 
     <Fact>
