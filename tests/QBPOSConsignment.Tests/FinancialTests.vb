@@ -98,7 +98,7 @@ Public Class FinancialTests
         Import(False)
 
         Dim sales = QueryTable("SELECT s.TxnNumber, s.Desc1, s.Qty, s.Price, s.SalesReceiptType, s.ClassName, i.VendorName FROM Sales s JOIN Inventory i ON i.ListID = s.ItemListID ORDER BY s.TxnNumber, s.Desc1")
-        Dim rows = (From r As DataRow In sales.Rows Select String.Join("|", r.ItemArray.Select(Function(v) CStr(v)))).ToList()
+        Dim rows = (From r As DataRow In sales.Rows Select RowText(r)).ToList()
         Assert.Equal({"1000|Pearl Earrings|1|30|Sales|Main Street Store|Anna Becker",
                       "1001|Silk Scarf|1|25|Sales|Main Street Store|Anna Becker",
                       "1001|Wool Coat|1|80|Sales|Main Street Store|Anna Becker",
@@ -111,7 +111,7 @@ Public Class FinancialTests
         Assert.Equal(35.0, QueryScalar("SELECT ConCost FROM Inventory WHERE Desc1 = 'Pine Bookshelf'"))
         ' Only the vendor with an empty regconsign custom field is a drop vendor.
         Dim drops = QueryTable("SELECT DISTINCT VendorName, VendorDrop FROM Inventory ORDER BY VendorName")
-        Assert.Equal({"Anna Becker|0", "Carlos Diaz|0", "Lena Fischer|1"}, From r As DataRow In drops.Rows Select String.Join("|", r.ItemArray.Select(Function(v) CStr(v))))
+        Assert.Equal({"Anna Becker|0", "Carlos Diaz|0", "Lena Fischer|1"}, From r As DataRow In drops.Rows Select RowText(r))
     End Sub
 
     <Fact>

@@ -216,10 +216,6 @@ Public Class PosTests
         Return True
     End Function
 
-    Private Shared Function RowText(row As DataRow) As String
-        Return String.Join("|", row.ItemArray.Select(Function(v) If(IsDBNull(v), "", CStr(v))))
-    End Function
-
     Private Shared Sub SelectItem(form As frmQtyAdjustment, desc As String)
         form.cmbItem.SelectedItem = form.cmbItem.Items.Cast(Of Object).First(Function(o) o.ToString() = desc)
     End Sub

@@ -44,4 +44,9 @@ Public Module TestData
         Return table
     End Function
 
+    ' A row as its values joined by "|", NULL as "".
+    Public Function RowText(row As DataRow) As String
+        Return String.Join("|", row.ItemArray.Select(Function(v) If(IsDBNull(v), "", CStr(v))))
+    End Function
+
 End Module
