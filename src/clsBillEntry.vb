@@ -123,6 +123,10 @@ Public Class clsBillEntry
                         frmMain.pb.Value = count
                     End If
 
+                    ' The deposits keep no done mark, so an order whose deposit bill QuickBooks
+                    ' already holds for this vendor is not billed again.
+                    If GetBillTotalByRefNum(QBFSComm, "SO" & objVendorSO.SONum, objVendorSO.VendorName) <> 0 Then GoTo cont
+
                     Dim strReq As New StringBuilder
                     strReq.AppendFormat("<?xml version=""1.0"" ?><?qbxml version=""{0}"" ?>", APP_Config.QBXMLVersion)
                     strReq.Append("<QBXML><QBXMLMsgsRq onError = ""stopOnError"">")
@@ -144,8 +148,8 @@ Public Class clsBillEntry
                         .CommandType = CommandType.Text
                         .CommandText = strSQL.ToString
                         .Parameters.Clear()
-                        .Parameters.AddWithValue("@VendorName", clsQBFunctions.Clean4SQL(objVendorSO.VendorName))
-                        .Parameters.AddWithValue("@SOListID", clsQBFunctions.Clean4SQL(CStr(objVendorSO.SOTxnID)))
+                        .Parameters.AddWithValue("@VendorName", objVendorSO.VendorName)
+                        .Parameters.AddWithValue("@SOListID", CStr(objVendorSO.SOTxnID))
                         objDR = .ExecuteReader
                     End With
 
@@ -246,7 +250,7 @@ Public Class clsBillEntry
                                     strReq.Append("<ClassRef><FullName>")
                                     ' Store numbers start at 1 and the class list starts at 0, so
                                     ' store 1 uses the first entry.
-                                    strReq.Append(My.Settings.MultiStoreClasses.Item(objDR("StoreNumber") - 1))
+                                    strReq.Append(clsQBFunctions.XMLEncodeNonAscii(My.Settings.MultiStoreClasses.Item(objDR("StoreNumber") - 1)))
                                     strReq.Append("</FullName></ClassRef>")
                                 End If
                             Else
@@ -260,6 +264,10 @@ Public Class clsBillEntry
                             strReq.Append("</ExpenseLineAdd>")
 
                         Catch err As Exception
+                            ' A line that cannot be built keeps the whole bill out, so the deposit
+                            ' is not billed short.
+                            bolNoRows = True
+                            MsgBox("Error With a Bill insert from deposit : " & err.Message)
                         End Try
 
                     End While
@@ -279,6 +287,7 @@ Public Class clsBillEntry
                             Dim ix As Integer
                             ix = MsgBox("Quickbooks did not respond to the last command it was sent, this is probably caused by an error. Please correct this error, The current vendor is " & objVendorSO.VendorName & ". No bill has been inserted for this vendor because of the error. Would you like to continue inserting bills anyway?", vbYesNo, "Error")
                             If ix = vbNo Then
+                                QBFSComm.Close()
                                 Return BillEntriesWereEntered
                             Else
                                 ' Jumping to cont skips the status parsing but still resets the
@@ -324,7 +333,7 @@ Public Class clsBillEntry
                             ' Rows are marked done only after QuickBooks reports a successful add.
                             ' A failed vendor therefore keeps Done = 0 and is selected again on
                             ' the next run, and marking earlier would drop its sales from billing.
-                            MarkBillsDone(objVendorSO, "Sales")
+                            MarkBillsDone(objVendorSO, "Sales", SalesReceiptStartDate, SalesReceiptEndDate)
 
                             EnterTransactionLog(objVendorSO.VendorName, "Bill", BillPriceDue)
 
@@ -351,6 +360,7 @@ Public Class clsBillEntry
                                     ' far. Yes suppresses further prompts for this response, and
                                     ' No shows the next one.
                                     If ix = vbCancel Then
+                                        QBFSComm.Close()
                                         Return BillEntriesWereEntered
                                     ElseIf ix = vbYes Then
                                         BailOut = True
@@ -632,7 +642,7 @@ cont:
                         If CInt(APP_Config.getAppSetting("MultiStoreCount")) > 1 Then
                             If IsNumeric(strSoreNum) AndAlso CInt(strSoreNum) > 0 AndAlso My.Settings.MultiStoreClasses.Item(CInt(strSoreNum) - 1) <> String.Empty Then
                                 strReq.Append("<ClassRef><FullName>")
-                                strReq.Append(My.Settings.MultiStoreClasses.Item(strSoreNum - 1))
+                                strReq.Append(clsQBFunctions.XMLEncodeNonAscii(My.Settings.MultiStoreClasses.Item(strSoreNum - 1)))
                                 strReq.Append("</FullName></ClassRef>")
                             End If
                         Else
@@ -811,7 +821,7 @@ cont:
                                     If My.Settings.MultiStoreClasses Is Nothing = False AndAlso My.Settings.MultiStoreClasses.Item(objDR("StoreNumber") - 1) <> String.Empty Then
                                         strReq.Append("<ClassRef><FullName>")
                                         Try
-                                            strReq.Append(My.Settings.MultiStoreClasses.Item(objDR("StoreNumber") - 1))
+                                            strReq.Append(clsQBFunctions.XMLEncodeNonAscii(My.Settings.MultiStoreClasses.Item(objDR("StoreNumber") - 1)))
                                         Catch docerr As Exception
 
                                         End Try
@@ -844,6 +854,8 @@ cont:
 
                         Catch err As Exception
                             WriteLocalLog("clsBillEntry.EnterBill - Unable TO Write Expense line() " & objVendorSO.VendorName & objVendorSO.VendorListID & " --- ", "Error")
+                            ' The bill is not sent without this line, so the vendor's rows stay open.
+                            bolNoRows = True
 
                         End Try
 
@@ -856,8 +868,8 @@ cont:
                     frmMain.lblStatus.Text = "Entering Vendor Bills... Submitting Request"
                     ' DoEvents lets the status label repaint before the blocking QuickBooks call.
                     System.Windows.Forms.Application.DoEvents()
-                    ' A vendor whose detail query returned no rows gets no request at all, and the
-                    ' skip is written to the local log.
+                    ' A vendor whose detail query returned no rows, or a line that could not be
+                    ' built, gets no request at all, and the skip is written to the local log.
                     If bolNoRows <> True Then
                         WriteLocalLog("clsBillEntry.EnterBill.Request --- " & strReq.ToString(), "Info")
                         Dim BillAddResponseXML As System.Xml.XmlDocument = QBFSComm.ProcessRequest(strReq.ToString)
@@ -872,6 +884,7 @@ cont:
                                 Dim ix As Integer
                                 ix = MsgBox("Quickbooks did not respond to the last command it was sent, this is probably caused by an error. Please correct this error, The current vendor is " & objVendorSO.VendorName & objVendorSO.VendorListID & ". No bill has been inserted for this vendor because of the error. Would you like to continue inserting bills anyway?", vbYesNo, "Error")
                                 If ix = vbNo Then
+                                    QBFSComm.Close()
                                     Return BillEntriesWereEntered
                                 Else
                                     GoTo cont
@@ -911,7 +924,7 @@ cont:
                                 ' Marking comes after the add succeeds so that a rejected bill
                                 ' leaves its sales open for the next run. The log entry records
                                 ' BillPriceDue for this vendor only.
-                                MarkBillsDone(objVendorSO, "Sales")
+                                MarkBillsDone(objVendorSO, "Sales", SalesReceiptStartDate, SalesReceiptEndDate)
 
                                 EnterTransactionLog(objVendorSO.VendorName, "Bill", BillPriceDue)
 
@@ -932,6 +945,7 @@ cont:
                                         End If
 
                                         If ix = vbCancel Then
+                                            QBFSComm.Close()
                                             Return BillEntriesWereEntered
                                         ElseIf ix = vbYes Then
                                             BailOut = True
@@ -1024,7 +1038,7 @@ cont:
             objVendorNPair = New VendorSOPair
             If Not objDR("VendorName") Is DBNull.Value Then
                 objVendorNPair.VendorName = objDR("VendorName")
-                objVendorNPair.VendorListID = objDR("VendorListID")
+                objVendorNPair.VendorListID = clsQBFunctions.IsNull(objDR("VendorListID"), "")
                 objColl.Add(objVendorNPair)
             Else
                 MsgBox("There is an item in the QBPOS Database that is marked as a consignment Item, yet has no vendor selected. Ability Consignment is unable to generate a return for this item. Please ensure all items have a vendor selected.")
@@ -1039,247 +1053,253 @@ cont:
             Return False
         End If
 
-        frmMain.lblStatus.Text = "Entering Vendor Credits In QuickBooks..."
-        ' Here Maximum is the full count, so the bar reaches its end on the last vendor.
-        frmMain.pb.Maximum = objColl.Count
+        Try
+            frmMain.lblStatus.Text = "Entering Vendor Credits In QuickBooks..."
+            ' Here Maximum is the full count, so the bar reaches its end on the last vendor.
+            frmMain.pb.Maximum = objColl.Count
 
-        For Each objVendorSO As clsBillEntry.VendorSOPair In objColl
+            For Each objVendorSO As clsBillEntry.VendorSOPair In objColl
 
-            count += 1
+                count += 1
 
-            If count <= frmMain.pb.Maximum Then
-                frmMain.pb.Value = count
-            End If
-
-            Dim strReq As New StringBuilder
-            strReq.AppendFormat("<?xml version=""1.0"" ?><?qbxml version=""{0}"" ?>", APP_Config.QBXMLVersion)
-            strReq.Append("<QBXML><QBXMLMsgsRq onError = ""stopOnError"">")
-            strReq.Append("<VendorCreditAddRq><VendorCreditAdd>")
-            If CBool(APP_Config.getAppSetting("UseQuickBooksPOS")) = True Then
-                strReq.AppendFormat("<VendorRef><FullName>{0}</FullName></VendorRef>", clsQBFunctions.XMLEncodeNonAscii(Left(objVendorSO.VendorName, 41)))
-            Else
-                strReq.AppendFormat("<VendorRef><ListID>{0}</ListID></VendorRef>", clsQBFunctions.XMLEncodeNonAscii(Left(objVendorSO.VendorListID, 41)))
-            End If
-            If APAccountRef <> "" Then strReq.AppendFormat("<APAccountRef><FullName>{0}</FullName></APAccountRef>", clsQBFunctions.XMLEncodeNonAscii(APAccountRef))
-            strReq.AppendFormat("<TxnDate>{0}</TxnDate>", clsQBFunctions.FormatTextDate(BillEntryDte))
-            If RefNumber <> "" Then strReq.AppendFormat("<RefNumber>{0}</RefNumber>", clsQBFunctions.XMLEncodeNonAscii(RefNumber))
-            If BillMemo <> "" Then strReq.AppendFormat("<Memo>{0}</Memo>", clsQBFunctions.XMLEncodeNonAscii(BillMemo))
-
-
-            strSQL = New StringBuilder
-            If CBool(APP_Config.getAppSetting("UseQuickBooksPOS")) = True Then
-                strSQL.Append("SELECT Sales.StoreNumber, Sales.Desc1, Sales.Qty, Sales.ItemTotalDiscount, Sales.Price, Sales.PastCutOff, Sales.TenderType, Sales.TxnDate, Sales.CustomerName, ")
-                strSQL.Append("Inventory.CogsAccount, Inventory.VendorListID, Inventory.ConCostPer, Inventory.ConCost, Inventory.Price as InvPrice, Sales.ClassListID as ClassListID ")
-            Else
-                strSQL.Append("SELECT Sales.StoreNumber, Inventory.Desc1, Sales.Qty, Sales.ItemTotalDiscount, Sales.Price, Sales.PastCutOff, Sales.TenderType, Sales.TxnDate, Sales.CustomerName, ")
-                strSQL.Append("Inventory.CogsAccount, Inventory.VendorListID, Inventory.ConCostPer, Inventory.ConCost, Inventory.Price as InvPrice, Sales.ClassListID as ClassListID ")
-            End If
-            strSQL.Append("FROM Inventory INNER JOIN Sales ON Inventory.ListID = Sales.ItemListID ")
-            strSQL.Append("WHERE ")
-            strSQL.Append("@StartDate <= Sales.txnDate AND @EndDate >= Sales.txnDate AND ")
-            strSQL.Append("(Inventory.VendorName = @VendorName) AND (Sales.Done=0) AND ")
-            If CBool(APP_Config.getAppSetting("HideCutOffItems")) = True Then
-                strSQL.Append("(Sales.PastCutOff = 0) AND ")
-            End If
-            strSQL.Append("(((Sales.SalesReceiptType = 'Return') AND (Sales.HistoryDocStatus = 'Regular') AND (Sales.Qty > 0)) ")
-            strSQL.Append(" OR ((Sales.SalesReceiptType = 'Sales') AND (Sales.HistoryDocStatus = 'Regular') AND (Sales.Qty < 0)));")
-
-            objCmd = New SQLiteCommand
-            With objCmd
-                .Connection = conn
-                .CommandType = CommandType.Text
-                .CommandText = strSQL.ToString
-                .Parameters.AddWithValue("@StartDate", clsQBFunctions.FormatTextDate(SalesReceiptStartDate))
-                .Parameters.AddWithValue("@EndDate", clsQBFunctions.FormatTextDate(SalesReceiptEndDate))
-                .Parameters.AddWithValue("@VendorName", objVendorSO.VendorName)
-                objDR = .ExecuteReader
-            End With
-
-            While objDR.Read
-
-                Dim CurDiscount As Double
-                Dim CurInvPrice As Double
-                Dim CurPrice As Double
-
-                Dim CurDate As Date
-                Dim CreditCardFee As Double
-
-                CurDate = clsQBFunctions.IsNull(objDR("TxnDate"), Date.MinValue)
-
-                CurDiscount = clsQBFunctions.IsNull(objDR("ItemTotalDiscount"), 0)
-                CurPrice = objDR("Price")
-                CurInvPrice = objDR("InvPrice")
-                If CBool(APP_Config.getAppSetting("EnableMaxDiscount")) Then
-                    Dim objMaxDiscountPercent As Double
-                    objMaxDiscountPercent = (APP_Config.getAppSetting("MaxDiscount") / 100)
-
-                    If CurInvPrice <> 0 AndAlso (CurDiscount + (CurInvPrice - CurPrice)) / CurInvPrice > objMaxDiscountPercent Then
-                        CurPrice = ((1 - objMaxDiscountPercent) * CurInvPrice) + (CurDiscount / Math.Abs(CDbl(objDR("Qty"))))
-                    End If
+                If count <= frmMain.pb.Maximum Then
+                    frmMain.pb.Value = count
                 End If
 
-                If IsNumeric(APP_Config.getAppSetting("CreditCardFeePercent")) Then
-                    If clsQBFunctions.IsNull(objDR("TenderType"), "") = "Credit Card" Then
-                        CreditCardFee = ((APP_Config.getAppSetting("CreditCardFeePercent") / 100) * (CurPrice - (objDR("ItemTotalDiscount") / Math.Abs(CDbl(objDR("Qty"))))))
+                Dim strReq As New StringBuilder
+                strReq.AppendFormat("<?xml version=""1.0"" ?><?qbxml version=""{0}"" ?>", APP_Config.QBXMLVersion)
+                strReq.Append("<QBXML><QBXMLMsgsRq onError = ""stopOnError"">")
+                strReq.Append("<VendorCreditAddRq><VendorCreditAdd>")
+                If CBool(APP_Config.getAppSetting("UseQuickBooksPOS")) = True Then
+                    strReq.AppendFormat("<VendorRef><FullName>{0}</FullName></VendorRef>", clsQBFunctions.XMLEncodeNonAscii(Left(objVendorSO.VendorName, 41)))
+                Else
+                    strReq.AppendFormat("<VendorRef><ListID>{0}</ListID></VendorRef>", clsQBFunctions.XMLEncodeNonAscii(Left(objVendorSO.VendorListID, 41)))
+                End If
+                If APAccountRef <> "" Then strReq.AppendFormat("<APAccountRef><FullName>{0}</FullName></APAccountRef>", clsQBFunctions.XMLEncodeNonAscii(APAccountRef))
+                strReq.AppendFormat("<TxnDate>{0}</TxnDate>", clsQBFunctions.FormatTextDate(BillEntryDte))
+                If RefNumber <> "" Then strReq.AppendFormat("<RefNumber>{0}</RefNumber>", clsQBFunctions.XMLEncodeNonAscii(RefNumber))
+                If BillMemo <> "" Then strReq.AppendFormat("<Memo>{0}</Memo>", clsQBFunctions.XMLEncodeNonAscii(BillMemo))
 
+
+                strSQL = New StringBuilder
+                If CBool(APP_Config.getAppSetting("UseQuickBooksPOS")) = True Then
+                    strSQL.Append("SELECT Sales.StoreNumber, Sales.Desc1, Sales.Qty, Sales.ItemTotalDiscount, Sales.Price, Sales.PastCutOff, Sales.TenderType, Sales.TxnDate, Sales.CustomerName, ")
+                    strSQL.Append("Inventory.CogsAccount, Inventory.VendorListID, Inventory.ConCostPer, Inventory.ConCost, Inventory.Price as InvPrice, Sales.ClassListID as ClassListID ")
+                Else
+                    strSQL.Append("SELECT Sales.StoreNumber, Inventory.Desc1, Sales.Qty, Sales.ItemTotalDiscount, Sales.Price, Sales.PastCutOff, Sales.TenderType, Sales.TxnDate, Sales.CustomerName, ")
+                    strSQL.Append("Inventory.CogsAccount, Inventory.VendorListID, Inventory.ConCostPer, Inventory.ConCost, Inventory.Price as InvPrice, Sales.ClassListID as ClassListID ")
+                End If
+                strSQL.Append("FROM Inventory INNER JOIN Sales ON Inventory.ListID = Sales.ItemListID ")
+                strSQL.Append("WHERE ")
+                strSQL.Append("@StartDate <= Sales.txnDate AND @EndDate >= Sales.txnDate AND ")
+                strSQL.Append("(Inventory.VendorName = @VendorName) AND (Sales.Done=0) AND ")
+                If CBool(APP_Config.getAppSetting("HideCutOffItems")) = True Then
+                    strSQL.Append("(Sales.PastCutOff = 0) AND ")
+                End If
+                strSQL.Append("(((Sales.SalesReceiptType = 'Return') AND (Sales.HistoryDocStatus = 'Regular') AND (Sales.Qty > 0)) ")
+                strSQL.Append(" OR ((Sales.SalesReceiptType = 'Sales') AND (Sales.HistoryDocStatus = 'Regular') AND (Sales.Qty < 0)));")
+
+                objCmd = New SQLiteCommand
+                With objCmd
+                    .Connection = conn
+                    .CommandType = CommandType.Text
+                    .CommandText = strSQL.ToString
+                    .Parameters.AddWithValue("@StartDate", clsQBFunctions.FormatTextDate(SalesReceiptStartDate))
+                    .Parameters.AddWithValue("@EndDate", clsQBFunctions.FormatTextDate(SalesReceiptEndDate))
+                    .Parameters.AddWithValue("@VendorName", objVendorSO.VendorName)
+                    objDR = .ExecuteReader
+                End With
+
+                While objDR.Read
+
+                    Dim CurDiscount As Double
+                    Dim CurInvPrice As Double
+                    Dim CurPrice As Double
+
+                    Dim CurDate As Date
+                    Dim CreditCardFee As Double
+
+                    CurDate = clsQBFunctions.IsNull(objDR("TxnDate"), Date.MinValue)
+
+                    CurDiscount = clsQBFunctions.IsNull(objDR("ItemTotalDiscount"), 0)
+                    CurPrice = objDR("Price")
+                    CurInvPrice = objDR("InvPrice")
+                    If CBool(APP_Config.getAppSetting("EnableMaxDiscount")) Then
+                        Dim objMaxDiscountPercent As Double
+                        objMaxDiscountPercent = (APP_Config.getAppSetting("MaxDiscount") / 100)
+
+                        If CurInvPrice <> 0 AndAlso (CurDiscount + (CurInvPrice - CurPrice)) / CurInvPrice > objMaxDiscountPercent Then
+                            CurPrice = ((1 - objMaxDiscountPercent) * CurInvPrice) + (CurDiscount / Math.Abs(CDbl(objDR("Qty"))))
+                        End If
+                    End If
+
+                    If IsNumeric(APP_Config.getAppSetting("CreditCardFeePercent")) Then
+                        If clsQBFunctions.IsNull(objDR("TenderType"), "") = "Credit Card" Then
+                            CreditCardFee = ((APP_Config.getAppSetting("CreditCardFeePercent") / 100) * (CurPrice - (objDR("ItemTotalDiscount") / Math.Abs(CDbl(objDR("Qty"))))))
+
+                        Else
+                            CreditCardFee = 0
+                        End If
                     Else
                         CreditCardFee = 0
                     End If
-                Else
-                    CreditCardFee = 0
-                End If
 
-                'Fill Expense Rows For Bill  
-                strReq.Append("<ExpenseLineAdd>")
-                strReq.AppendFormat("<AccountRef><FullName>{0}</FullName></AccountRef>", clsQBFunctions.XMLEncodeNonAscii(objDR("CogsAccount")))
+                    'Fill Expense Rows For Bill  
+                    strReq.Append("<ExpenseLineAdd>")
+                    strReq.AppendFormat("<AccountRef><FullName>{0}</FullName></AccountRef>", clsQBFunctions.XMLEncodeNonAscii(objDR("CogsAccount")))
 
-                If LCase(APP_Config.getAppSetting("CCPaymentReductionFrom")) = "price" Then
-                    If APP_Config.getAppSetting("HowToCalcPer").ToLower = "inv" Then
-                        CurInvPrice = CurInvPrice - CreditCardFee
-                    Else
-                        CurPrice = CurPrice - CreditCardFee
-                    End If
-                End If
-
-                If clsQBFunctions.IsNull(objDR("PastCutOff"), 0) = 1 Then
-                    PriceString = 0
-                ElseIf objDR("ConCost") = 0 Then
-                    If APP_Config.getAppSetting("HowToCalcPer").ToLower = "inv" Then
-                        ' Credit amounts use the absolute qty so that each credit line is positive
-                        ' whatever the sign of the row. In "inv" mode it is list price times qty
-                        ' times the percentage.
-                        PriceString = (Math.Abs(CDbl(objDR("Qty"))) * CurInvPrice) * (objDR("ConCostPer") / 100)
-                    Else
-                        PriceString = (((Math.Abs(CDbl(objDR("Qty"))) * CurPrice) - objDR("ItemTotalDiscount")) * (objDR("ConCostPer") / 100))
-                    End If
-
-                Else
-                    ' A nonzero ConCost is a flat amount per unit, and the percentage is not
-                    ' applied.
-                    PriceString = Math.Abs(CDbl(objDR("Qty"))) * objDR("ConCost")
-                End If
-
-                If LCase(APP_Config.getAppSetting("CCPaymentReductionFrom")) = "payout" Then
-                    ' In "payout" mode the fee for every unit is taken off the credit line.
-                    PriceString = PriceString - (CreditCardFee * Math.Abs(CDbl(objDR("Qty"))))
-                End If
-
-                strReq.AppendFormat("<Amount>{0}</Amount>", FormatNumber(PriceString, 2, TriState.True, TriState.False, TriState.False))
-                ' The logged credit total adds up the line values before they are formatted to two
-                ' places.
-                CurrentBillTotal = CDbl(PriceString) + CurrentBillTotal
-
-                If Math.Abs(objDR("Qty")) <> 1 Then
-                    strReq.AppendFormat("<Memo>{0} X{1}, {2}</Memo>", clsQBFunctions.XMLEncodeNonAscii(objDR("Desc1")), Math.Abs(objDR("Qty")), CurDate.ToShortDateString)
-                Else
-                    strReq.AppendFormat("<Memo>{0}, {1}</Memo>", clsQBFunctions.XMLEncodeNonAscii(objDR("Desc1")), CurDate.ToShortDateString)
-                End If
-
-                Dim customerName As String = String.Empty
-                If LinkBillLinesToCustomer Then
-                    customerName = clsQBFunctions.XMLEncodeNonAscii(objDR("CustomerName"))
-                    If customerName <> String.Empty Then
-                        strReq.AppendFormat("<CustomerRef><FullName>{0}</FullName></CustomerRef>", customerName)
-                    End If
-                End If
-
-                If CInt(APP_Config.getAppSetting("MultiStoreCount")) > 1 Then
-                    If IsNumeric(objDR("StoreNumber")) AndAlso CInt(objDR("StoreNumber")) > 0 AndAlso My.Settings.MultiStoreClasses.Count >= CInt(objDR("StoreNumber")) AndAlso My.Settings.MultiStoreClasses.Item(objDR("StoreNumber") - 1) <> String.Empty Then
-                        strReq.AppendFormat("<ClassRef><FullName>{0}</FullName></ClassRef>", My.Settings.MultiStoreClasses.Item(objDR("StoreNumber") - 1))
-                    End If
-                Else
-                    If ClassRefName <> String.Empty Then
-                        If ClassRefName = "Mapped With Sales" Then
-                            strReq.AppendFormat("<ClassRef><ListID>{0}</ListID></ClassRef>", objDR("ClassListID"))
+                    If LCase(APP_Config.getAppSetting("CCPaymentReductionFrom")) = "price" Then
+                        If APP_Config.getAppSetting("HowToCalcPer").ToLower = "inv" Then
+                            CurInvPrice = CurInvPrice - CreditCardFee
                         Else
-                            strReq.AppendFormat("<ClassRef><FullName>{0}</FullName></ClassRef>", clsQBFunctions.XMLEncodeNonAscii(ClassRefName))
+                            CurPrice = CurPrice - CreditCardFee
                         End If
                     End If
-                End If
-                If LinkBillLinesToCustomer AndAlso customerName <> String.Empty Then
-                    strReq.AppendFormat("<BillableStatus>NotBillable</BillableStatus>", customerName)
-                End If
-                strReq.Append("</ExpenseLineAdd>")
-            End While
 
-            objDR.Close()
-            objDR.Dispose()
-
-            strReq.Append("</VendorCreditAdd></VendorCreditAddRq></QBXMLMsgsRq></QBXML>")
-
-
-            Dim BillAddResponseXMLList As System.Xml.XmlNodeList = QBFSComm.ProcessRequest(strReq.ToString).SelectNodes("//QBXML/QBXMLMsgsRs/VendorCreditAddRs")
-            If BillAddResponseXMLList.Count = 0 Then
-                Dim ix As Integer
-                ix = MsgBox("Quickbooks did not respond to the last command it was sent, this is probably caused by an error. Please correct this error, The current vendor is " & objVendorSO.VendorName & ". No vendor credit has been inserted for this vendor because of the error. Would you like to continue inserting vendor credits anyway?", vbYesNo, "Error")
-                If ix = vbNo Then
-                    Return BillEntriesWereEntered
-                Else
-                    GoTo cont
-                End If
-            End If
-
-            ProcessError = ""
-            Dim ErrorFlag As Boolean
-            Dim BailOut As Boolean
-
-            For i As Integer = 0 To BillAddResponseXMLList.Item(0).Attributes.Count - 1
-                Dim strAttributeName As String
-                strAttributeName = BillAddResponseXMLList.Item(0).Attributes.Item(i).Name.ToLower
-                Select Case strAttributeName
-                    Case "iteratorid"
-                    Case "iteratorremainingcount"
-                    Case "retcount"
-                    Case "statuscode"
-                    Case "statusseverity"
-                        If BillAddResponseXMLList.Item(0).Attributes.Item(i).InnerText.ToLower = "error" Then
-                            ErrorFlag = False
+                    If clsQBFunctions.IsNull(objDR("PastCutOff"), 0) = 1 Then
+                        PriceString = 0
+                    ElseIf objDR("ConCost") = 0 Then
+                        If APP_Config.getAppSetting("HowToCalcPer").ToLower = "inv" Then
+                            ' Credit amounts use the absolute qty so that each credit line is positive
+                            ' whatever the sign of the row. In "inv" mode it is list price times qty
+                            ' times the percentage.
+                            PriceString = (Math.Abs(CDbl(objDR("Qty"))) * CurInvPrice) * (objDR("ConCostPer") / 100)
                         Else
-                            ErrorFlag = True
+                            PriceString = (((Math.Abs(CDbl(objDR("Qty"))) * CurPrice) - objDR("ItemTotalDiscount")) * (objDR("ConCostPer") / 100))
                         End If
-                    Case "statusmessage"
-                        ProcessError = BillAddResponseXMLList.Item(0).Attributes.Item(i).InnerText
-                    Case "requestid"
-                End Select
 
-            Next
+                    Else
+                        ' A nonzero ConCost is a flat amount per unit, and the percentage is not
+                        ' applied.
+                        PriceString = Math.Abs(CDbl(objDR("Qty"))) * objDR("ConCost")
+                    End If
 
-            If ErrorFlag = True Then
-                BillEntriesWereEntered = True
+                    If LCase(APP_Config.getAppSetting("CCPaymentReductionFrom")) = "payout" Then
+                        ' In "payout" mode the fee for every unit is taken off the credit line.
+                        PriceString = PriceString - (CreditCardFee * Math.Abs(CDbl(objDR("Qty"))))
+                    End If
 
-                ' Credits mark the mirror set of rows ("Return" type) and are logged as "Credit"
-                ' with the total for this vendor only.
-                MarkBillsDone(objVendorSO, "Return")
+                    strReq.AppendFormat("<Amount>{0}</Amount>", FormatNumber(PriceString, 2, TriState.True, TriState.False, TriState.False))
+                    ' The logged credit total adds up the line values before they are formatted to two
+                    ' places.
+                    CurrentBillTotal = CDbl(PriceString) + CurrentBillTotal
 
-                EnterTransactionLog(objVendorSO.VendorName, "Credit", CurrentBillTotal)
+                    If Math.Abs(objDR("Qty")) <> 1 Then
+                        strReq.AppendFormat("<Memo>{0} X{1}, {2}</Memo>", clsQBFunctions.XMLEncodeNonAscii(objDR("Desc1")), Math.Abs(objDR("Qty")), CurDate.ToShortDateString)
+                    Else
+                        strReq.AppendFormat("<Memo>{0}, {1}</Memo>", clsQBFunctions.XMLEncodeNonAscii(objDR("Desc1")), CurDate.ToShortDateString)
+                    End If
 
-            Else
-                Dim ix As Integer
-                For Each ErrRecord As System.Xml.XmlNode In BillAddResponseXMLList
-                    If BailOut = False Then
-                        If ErrRecord.Attributes.Item(0).InnerText = "3140" Then
-                            If InStr(ProcessError, "There is an invalid reference to QuickBooks Account """" in the Bill.") > 0 Then
-                                ix = MsgBox("Please be sure that you have connected your QuickBooks© to your QuickBooks Point Of Sale©, this can be done by going to Financial in the top menu of QuickBooks Point Of Sale©. If this is not turned on you will have to refresh your data with step 1 after doing so. Quickbooks© Error: " & ProcessError & vbCrLf & "Would you like to suppress additional errors for this bill insert?", vbYesNoCancel, ErrRecord.Attributes.Item(1).InnerText & "-" & ErrRecord.Attributes.Item(0).InnerText)
+                    Dim customerName As String = String.Empty
+                    If LinkBillLinesToCustomer Then
+                        customerName = clsQBFunctions.XMLEncodeNonAscii(objDR("CustomerName"))
+                        If customerName <> String.Empty Then
+                            strReq.AppendFormat("<CustomerRef><FullName>{0}</FullName></CustomerRef>", customerName)
+                        End If
+                    End If
+
+                    If CInt(APP_Config.getAppSetting("MultiStoreCount")) > 1 Then
+                        If IsNumeric(objDR("StoreNumber")) AndAlso CInt(objDR("StoreNumber")) > 0 AndAlso My.Settings.MultiStoreClasses.Count >= CInt(objDR("StoreNumber")) AndAlso My.Settings.MultiStoreClasses.Item(objDR("StoreNumber") - 1) <> String.Empty Then
+                            strReq.AppendFormat("<ClassRef><FullName>{0}</FullName></ClassRef>", clsQBFunctions.XMLEncodeNonAscii(My.Settings.MultiStoreClasses.Item(objDR("StoreNumber") - 1)))
+                        End If
+                    Else
+                        If ClassRefName <> String.Empty Then
+                            If ClassRefName = "Mapped With Sales" Then
+                                strReq.AppendFormat("<ClassRef><ListID>{0}</ListID></ClassRef>", objDR("ClassListID"))
                             Else
-                                ix = MsgBox("QuickBooks© is unable to find the Vendor, AP Account, or Class you specified for this bill insert. Please see the following error for details on what account is the problem and correct your settings or vendor name as necessary. Quickbooks© Error: " & ProcessError & vbCrLf & "Would you like to suppress additional errors for this bill insert?", vbYesNoCancel, ErrRecord.Attributes.Item(1).InnerText & "-" & ErrRecord.Attributes.Item(0).InnerText)
+                                strReq.AppendFormat("<ClassRef><FullName>{0}</FullName></ClassRef>", clsQBFunctions.XMLEncodeNonAscii(ClassRefName))
                             End If
-                        Else
-                            ix = MsgBox(ProcessError & vbCrLf & "Would you like to suppress additional errors for this Vendor Credit insert?", vbYesNoCancel, ErrRecord.Attributes.Item(1).InnerText & "-" & ErrRecord.Attributes.Item(0).InnerText)
-                        End If
-
-                        If ix = vbCancel Then
-                            Return BillEntriesWereEntered
-                        ElseIf ix = vbYes Then
-                            BailOut = True
                         End If
                     End If
-                Next
-            End If
-cont:
-            CurrentBillTotal = 0
-        Next
+                    If LinkBillLinesToCustomer AndAlso customerName <> String.Empty Then
+                        strReq.AppendFormat("<BillableStatus>NotBillable</BillableStatus>", customerName)
+                    End If
+                    strReq.Append("</ExpenseLineAdd>")
+                End While
 
-        QBFSComm.Close()
+                objDR.Close()
+                objDR.Dispose()
+
+                strReq.Append("</VendorCreditAdd></VendorCreditAddRq></QBXMLMsgsRq></QBXML>")
+
+
+                Dim BillAddResponseXMLList As System.Xml.XmlNodeList = QBFSComm.ProcessRequest(strReq.ToString).SelectNodes("//QBXML/QBXMLMsgsRs/VendorCreditAddRs")
+                If BillAddResponseXMLList.Count = 0 Then
+                    Dim ix As Integer
+                    ix = MsgBox("Quickbooks did not respond to the last command it was sent, this is probably caused by an error. Please correct this error, The current vendor is " & objVendorSO.VendorName & ". No vendor credit has been inserted for this vendor because of the error. Would you like to continue inserting vendor credits anyway?", vbYesNo, "Error")
+                    If ix = vbNo Then
+                        Return BillEntriesWereEntered
+                    Else
+                        GoTo cont
+                    End If
+                End If
+
+                ProcessError = ""
+                Dim ErrorFlag As Boolean
+                Dim BailOut As Boolean
+
+                For i As Integer = 0 To BillAddResponseXMLList.Item(0).Attributes.Count - 1
+                    Dim strAttributeName As String
+                    strAttributeName = BillAddResponseXMLList.Item(0).Attributes.Item(i).Name.ToLower
+                    Select Case strAttributeName
+                        Case "iteratorid"
+                        Case "iteratorremainingcount"
+                        Case "retcount"
+                        Case "statuscode"
+                        Case "statusseverity"
+                            If BillAddResponseXMLList.Item(0).Attributes.Item(i).InnerText.ToLower = "error" Then
+                                ErrorFlag = False
+                            Else
+                                ErrorFlag = True
+                            End If
+                        Case "statusmessage"
+                            ProcessError = BillAddResponseXMLList.Item(0).Attributes.Item(i).InnerText
+                        Case "requestid"
+                    End Select
+
+                Next
+
+                If ErrorFlag = True Then
+                    BillEntriesWereEntered = True
+
+                    ' Credits mark the mirror set of rows ("Return" type) and are logged as "Credit"
+                    ' with the total for this vendor only.
+                    MarkBillsDone(objVendorSO, "Return", SalesReceiptStartDate, SalesReceiptEndDate)
+
+                    EnterTransactionLog(objVendorSO.VendorName, "Credit", CurrentBillTotal)
+
+                Else
+                    Dim ix As Integer
+                    For Each ErrRecord As System.Xml.XmlNode In BillAddResponseXMLList
+                        If BailOut = False Then
+                            If ErrRecord.Attributes.Item(0).InnerText = "3140" Then
+                                If InStr(ProcessError, "There is an invalid reference to QuickBooks Account """" in the Bill.") > 0 Then
+                                    ix = MsgBox("Please be sure that you have connected your QuickBooks© to your QuickBooks Point Of Sale©, this can be done by going to Financial in the top menu of QuickBooks Point Of Sale©. If this is not turned on you will have to refresh your data with step 1 after doing so. Quickbooks© Error: " & ProcessError & vbCrLf & "Would you like to suppress additional errors for this bill insert?", vbYesNoCancel, ErrRecord.Attributes.Item(1).InnerText & "-" & ErrRecord.Attributes.Item(0).InnerText)
+                                Else
+                                    ix = MsgBox("QuickBooks© is unable to find the Vendor, AP Account, or Class you specified for this bill insert. Please see the following error for details on what account is the problem and correct your settings or vendor name as necessary. Quickbooks© Error: " & ProcessError & vbCrLf & "Would you like to suppress additional errors for this bill insert?", vbYesNoCancel, ErrRecord.Attributes.Item(1).InnerText & "-" & ErrRecord.Attributes.Item(0).InnerText)
+                                End If
+                            Else
+                                ix = MsgBox(ProcessError & vbCrLf & "Would you like to suppress additional errors for this Vendor Credit insert?", vbYesNoCancel, ErrRecord.Attributes.Item(1).InnerText & "-" & ErrRecord.Attributes.Item(0).InnerText)
+                            End If
+
+                            If ix = vbCancel Then
+                                Return BillEntriesWereEntered
+                            ElseIf ix = vbYes Then
+                                BailOut = True
+                            End If
+                        End If
+                    Next
+                End If
+cont:
+                CurrentBillTotal = 0
+            Next
+        Catch err As Exception
+            MsgBox("Unable To Continue With Vendor Credit Insert: " & err.Message)
+            WriteLocalLog("clsBillEntry.EnterReturns() --- " & err.Message, "Error")
+        Finally
+            ' The connection is closed on every way out of the loop.
+            QBFSComm.Close()
+        End Try
 
         Return BillEntriesWereEntered
     End Function
@@ -1434,31 +1454,37 @@ cont:
     End Function
 
     ''' <summary>
-    ''' Sets Done = 1 on the Sales rows of every inventory item that belongs to the vendor. When the
-    ''' SOTxnID is not "ALL", only items sold on that sales order are included. Any other SaleType
-    ''' returns without changing anything. The result is True when the updates ran and False when an
-    ''' exception was logged.
+    ''' Sets Done = 1 on the Sales rows in the date range of every inventory item that belongs to the
+    ''' vendor. When the SOTxnID is not "ALL", only items and rows of that sales order are included.
+    ''' Any other SaleType returns without changing anything. The result is True when the updates ran
+    ''' and False when an exception was logged.
     ''' </summary>
-    Private Function MarkBillsDone(ByVal Vendor As VendorSOPair, ByVal SaleType As String) As Boolean
+    Private Function MarkBillsDone(ByVal Vendor As VendorSOPair, ByVal SaleType As String, ByVal StartDate As DateTime, ByVal EndDate As DateTime) As Boolean
 
         Try
             Dim SOTxnID As String = Vendor.SOTxnID
-            If SOTxnID Is Nothing Then SOTxnID = 0
+            ' Credits, and bills while sales orders are not processed, take the vendor's rows of
+            ' every order, as their queries do.
+            If SaleType = "Return" OrElse Not CBool(APP_Config.getAppSetting("ProcessSalesOrders")) Then SOTxnID = "ALL"
 
             Dim strSQL As New Text.StringBuilder
 
             If SaleType = "Sales" Then
-                ' The update is keyed only by item and receipt type, not by the date range or
-                ' vendor used to build the bill, so every matching row for those items is marked.
+                ' The update is keyed by item, receipt type and the date range used to build the
+                ' bill (and its sales order unless "ALL"), so only the rows the bill carried are
+                ' marked.
                 strSQL.Append("UPDATE Sales SET Done = 1 WHERE Sales.ItemListID = @ListID AND ")
+                strSQL.Append("@StartDate <= Sales.txnDate AND @EndDate >= Sales.txnDate AND ")
+                If SOTxnID <> "ALL" Then strSQL.Append("Sales.SOTxnID = @SOTxnID AND ")
                 strSQL.Append("(((Sales.SalesReceiptType = 'Sales') AND (Sales.HistoryDocStatus = 'Regular') AND (Sales.Qty > 0)) ")
                 strSQL.Append(" OR ((Sales.SalesReceiptType = 'Deposit') AND (Sales.HistoryDocStatus = 'Regular') AND (Sales.Qty > 0))")
                 strSQL.Append(" OR ((Sales.SalesReceiptType = 'Return') AND (Sales.HistoryDocStatus = 'Regular') AND (Sales.Qty < 0)));")
 
             ElseIf SaleType = "Return" Then
+                ' The rows EnterReturns credits; deposit rows are left for the bills.
                 strSQL.Append("UPDATE Sales SET Done = 1 WHERE Sales.ItemListID = @ListID AND ")
+                strSQL.Append("@StartDate <= Sales.txnDate AND @EndDate >= Sales.txnDate AND ")
                 strSQL.Append("(((Sales.SalesReceiptType = 'Return') AND (Sales.HistoryDocStatus = 'Regular') AND (Sales.Qty > 0)) ")
-                strSQL.Append(" OR ((Sales.SalesReceiptType = 'Deposit') AND (Sales.HistoryDocStatus = 'Regular') AND (Sales.Qty > 0))")
                 strSQL.Append(" OR ((Sales.SalesReceiptType = 'Sales') AND (Sales.HistoryDocStatus = 'Regular') AND (Sales.Qty < 0)));")
             Else
                 'Exit before we break anything
@@ -1509,6 +1535,9 @@ cont:
             For Idx As Integer = 0 To ListIDArray.Length - 1
                 objCmd.Parameters.Clear()
                 objCmd.Parameters.AddWithValue("@ListID", ListIDArray(Idx))
+                objCmd.Parameters.AddWithValue("@StartDate", clsQBFunctions.FormatTextDate(StartDate))
+                objCmd.Parameters.AddWithValue("@EndDate", clsQBFunctions.FormatTextDate(EndDate))
+                If SOTxnID <> "ALL" Then objCmd.Parameters.AddWithValue("@SOTxnID", SOTxnID)
 
                 ' An update for a row is skipped, not retried, when the shared connection is not
                 ' open at that point.

@@ -255,4 +255,107 @@ Public Class FinancialTests
                      bill.SelectNodes("ExpenseLineRet").Cast(Of XmlNode).Select(Function(l) l.SelectSingleNode("Memo").InnerText & "|" & l.SelectSingleNode("Amount").InnerText))
     End Sub
 
+    ' Run twice, the order's deposit goes in as one bill, also for a vendor whose name holds an apostrophe.
+    <Theory>
+    <InlineData("Lena Fischer")>
+    <InlineData("Lena O'Fischer")>
+    Public Sub DepositBillGoesInOnceForItsVendor(vendor As String)
+        Prepare(True)
+        APP_Config.setAppSetting("ProcessSalesOrders", True)
+        Import(True)
+        QueryScalar("UPDATE Inventory SET VendorName = '" & vendor.Replace("'", "''") & "' WHERE VendorName = 'Lena Fischer'")
+        Dim doc As XmlDocument = Company()
+        doc.SelectSingleNode("//VendorRet[Name='Lena Fischer']/Name").InnerText = vendor
+        doc.Save(Path.Combine(Environment.GetEnvironmentVariable("QB_STANDIN_DATA"), "Sample Company.qbw"))
+
+        EnterBills()
+        EnterBills()
+        Dim deposits As XmlNodeList = Company().SelectNodes("//BillRet[RefNumber='SO1']")
+        Assert.Equal(1, deposits.Count)
+        Assert.Equal(vendor, deposits(0).SelectSingleNode("VendorRef/FullName").InnerText)
+    End Sub
+
+    ' A row that no bill or credit carried stays open: a sale after the billed period, and a
+    ' deposit row when only the vendor credit goes in.
+    <Theory>
+    <InlineData("Sales", "2026-12-05", True)>
+    <InlineData("Deposit", "2026-11-20", False)>
+    Public Sub RowsNoBillOrCreditCarriedStayOpen(receiptType As String, txnDate As String, withBills As Boolean)
+        Prepare(False)
+        Import(False)
+        QueryScalar("INSERT INTO Sales (ListID, ItemListID, LineNumber, TxnDate, SalesReceiptType, HistoryDocStatus, Qty, Price) " &
+                    "SELECT 'X1', ListID, '1', '" & txnDate & "', '" & receiptType & "', 'Regular', 1, 25 FROM Inventory WHERE Desc1 = 'Silk Scarf'")
+        If withBills Then
+            EnterBills()
+            Assert.Equal(3, Entered("Bill").Count)
+        Else
+            Dim credited As Boolean
+            EnterCredits(credited)
+            Assert.True(credited)
+        End If
+        Assert.Equal({"Silk Scarf|10.00|"}, Entered("VendorCredit")("Anna Becker"))
+        Assert.Equal(0L, QueryScalar("SELECT Done FROM Sales WHERE ListID = 'X1'"))
+    End Sub
+
+    <Fact>
+    Public Sub SaleOnlyOnAnOrderIsDoneOnceBilledWithoutOrderProcessing()
+        Prepare(True)
+        Import(True)
+        QueryScalar("DELETE FROM Sales WHERE Desc1 = 'Silver Necklace' AND SOTxnID = 0")
+
+        Assert.Empty(EnterBills())
+        Assert.Equal({"Pine Bookshelf|45.00|", "Silver Necklace|27.00|"}, Entered("Bill")("Lena Fischer").OrderBy(Function(l) l))
+        Assert.Equal(0L, QueryScalar("SELECT COUNT(*) FROM Sales WHERE Desc1 = 'Silver Necklace' AND Done = 0"))
+    End Sub
+
+    ' A line that cannot be built keeps its bill out, and the vendor's rows open for the next run.
+    <Fact>
+    Public Sub BillWithALineThatCannotBeBuiltStaysOut()
+        Prepare(False)
+        Import(False)
+        QueryScalar("UPDATE Sales SET ItemTotalDiscount = NULL WHERE Desc1 = 'Wool Coat'")
+
+        EnterBills("Mapped With Sales")
+        Assert.Equal({"Carlos Diaz", "Lena Fischer"}, Entered("Bill").Keys.OrderBy(Function(k) k))
+        Assert.Equal(3L, QueryScalar("SELECT COUNT(*) FROM Sales WHERE TxnNumber IN ('1000', '1001') AND Done = 0"))
+    End Sub
+
+    <Fact>
+    Public Sub DepositBillWithALineThatCannotBeBuiltStaysOut()
+        Prepare(True)
+        APP_Config.setAppSetting("ProcessSalesOrders", True)
+        Import(True)
+        QueryScalar("UPDATE SalesOrders SET ItemTotalDiscount = NULL")
+
+        Assert.Contains(EnterBills(), Function(m) m.Contains("Error With a Bill insert from deposit"))
+        Assert.Empty(Company().SelectNodes("//BillRet[RefNumber='SO1']"))
+    End Sub
+
+    ' The vendor credit run goes in for an item without vendor ListID, and reports an error of its own.
+    <Fact>
+    Public Sub CreditRunTakesItemsWithoutVendorListIdAndReportsItsErrors()
+        Prepare(True)
+        Import(True)
+        QueryScalar("UPDATE Inventory SET VendorListID = NULL WHERE VendorName = 'Anna Becker'")
+        Dim credited As Boolean
+        Assert.Empty(EnterCredits(credited))
+        Assert.True(credited)
+        Assert.Equal({"Silk Scarf|10.00|"}, Entered("VendorCredit")("Anna Becker"))
+
+        QueryScalar("UPDATE Sales SET Done = 0, Price = NULL WHERE SalesReceiptType = 'Return'")
+        Assert.Contains("Unable To Continue With Vendor Credit Insert", Assert.Single(EnterCredits(credited)))
+        Assert.False(credited)
+    End Sub
+
+    Private Shared Function EnterCredits(ByRef credited As Boolean) As List(Of String)
+        Dim result As Boolean
+        Dim messages = ClosingMessages(Sub()
+                                           Dim bl As New clsBillEntry
+                                           result = bl.EnterReturns(PeriodStart, PeriodEnd, BillDate, BillDate, "Payout", "", "", "Consignor Payables", False)
+                                           bl.Dispose()
+                                       End Sub)
+        credited = result
+        Return messages
+    End Function
+
 End Class
