@@ -134,6 +134,7 @@ Public Class frmQtyAdjustment
 
     End Sub
     Private Sub cmdSaveTrans_Click(sender As Object, e As EventArgs) Handles cmdSaveTrans.Click
+        Dim Qb As QBPOSConsignment.QBPOS.QBPOSCommunication = Nothing
         Try
             Dim ThisDBInv As clsDBInventory = New clsDBInventory
             ' The COGS account becomes the expense account on the bill line. It is checked even
@@ -174,7 +175,6 @@ Public Class frmQtyAdjustment
             MyXMLOUT += "</QBPOSXMLMsgsRq>"
             MyXMLOUT += "</QBPOSXML>"
             'Connect to Quickbooks
-            Dim Qb As QBPOSConsignment.QBPOS.QBPOSCommunication
             Qb = New QBPOSConsignment.QBPOS.QBPOSCommunication
             Qb.Connect(APP_Config.getAppSetting("QBComputerName"), APP_Config.getAppSetting("QBCompanyName"), APP_Config.getAppSetting("QBVersionNumber"))
             MyResponse = Qb.ReturnQueryResponse(MyXMLOUT)
@@ -225,6 +225,7 @@ Public Class frmQtyAdjustment
                 ' Exactly one item row is expected for the ListID. Zero rows also stops here.
                 If XMLReader.Count <> 1 Then
                     MsgBox("Quick books found more than one item with the same listid, this may be a result of an error.")
+                    cmdSaveTrans.Enabled = True
                     Exit Sub
                 End If
                 Dim XMLChildReader As XmlNodeList
@@ -253,7 +254,7 @@ Public Class frmQtyAdjustment
                     XMLChildReader = MyResponse.SelectNodes("//QBPOSXML/QBPOSXMLMsgsRs/VendorQueryRs/VendorRet")
                     For Each XMLReaderInner In XMLChildReader
                         ' Only the first 31 characters of the company name are used.
-                        MyXMLOUT += Mid(XMLReaderInner.SelectSingleNode("CompanyName").InnerText, 1, 31)
+                        MyXMLOUT += clsQBFunctions.XMLEncodeNonAscii(Mid(XMLReaderInner.SelectSingleNode("CompanyName").InnerText, 1, 31))
                     Next
                     MyXMLOUT += "</FullName>"
                     MyXMLOUT += "</VendorRef>"
@@ -271,7 +272,7 @@ Public Class frmQtyAdjustment
                     MyXMLOUT += "<ExpenseLineAdd>"
                     MyXMLOUT += "<AccountRef>"
                     MyXMLOUT += "<FullName>"
-                    MyXMLOUT += ListCogsArr(CInt(CType(cmbItem.SelectedItem, ValueDescriptionPair).Value))
+                    MyXMLOUT += clsQBFunctions.XMLEncodeNonAscii(ListCogsArr(CInt(CType(cmbItem.SelectedItem, ValueDescriptionPair).Value)))
                     MyXMLOUT += "</FullName>"
                     MyXMLOUT += "</AccountRef>"
                     MyXMLOUT += "<Amount>"
@@ -309,9 +310,9 @@ Public Class frmQtyAdjustment
                     ' new quantity. The " X" count is added to the memo unless that quantity is
                     ' exactly 1.
                     If Not CDbl(XMLReaderLine.SelectSingleNode("OnHandStore01").InnerText) = 1 Then
-                        MyXMLOUT += "Reduced Inv:" & XMLReaderLine.SelectSingleNode("Desc1").InnerText & " X" & CStr(Diffrence)
+                        MyXMLOUT += "Reduced Inv:" & clsQBFunctions.XMLEncodeNonAscii(XMLReaderLine.SelectSingleNode("Desc1").InnerText) & " X" & CStr(Diffrence)
                     Else
-                        MyXMLOUT += "Reduced Inv:" & XMLReaderLine.SelectSingleNode("Desc1").InnerText
+                        MyXMLOUT += "Reduced Inv:" & clsQBFunctions.XMLEncodeNonAscii(XMLReaderLine.SelectSingleNode("Desc1").InnerText)
                     End If
                     MyXMLOUT += "</Memo>"
                     MyXMLOUT += "</ExpenseLineAdd>"
@@ -362,6 +363,11 @@ Public Class frmQtyAdjustment
             cmdSaveTrans.Enabled = True
         Catch ex As Exception
             APP_Common.WriteLocalLog("frmQtyAdjustment.cmdSaveTrans.Click() --- " & ex.Message, "Error")
+            MsgBox("An error has occured while saving the quantity adjustment: " & ex.Message)
+            cmdSaveTrans.Enabled = True
+        Finally
+            ' The POS session opened for this save is ended on every way out.
+            If Qb IsNot Nothing Then Qb.Close()
         End Try
 
     End Sub

@@ -242,4 +242,32 @@ Public Class PosTests
         Return True
     End Function
 
+    ' The lost-inventory bill: a description with an ampersand goes in; a failed save is reported
+    ' and the form takes the next one.
+    <Fact>
+    Public Sub QtyAdjustmentBillTakesAmpersandsAndReportsAFailedSave()
+        SetField("ItemInventoryRet", Scarf, "Desc1", "Silk & Scarf")
+        Using form As New frmQtyAdjustment, ui As New DialogDriver(form)
+            form.Show()
+            SelectItem(form, "Silk & Scarf")
+            form.optInsetBill.Checked = True
+            form.txtNewQty.Text = "1"
+            form.cmdSaveTrans.PerformClick()
+            Assert.Equal({"The process was a success, your POS inventory is up to date."}, ui.Messages)
+
+            Dim doc As New XmlDocument
+            doc.Load(_company)
+            doc.SelectSingleNode("//ItemInventoryRet[ListID='" & Scarf & "']/DataExtRet/DataExtName").InnerText = "concost"
+            doc.SelectSingleNode("//ItemInventoryRet[ListID='" & Scarf & "']/DataExtRet/DataExtValue").InnerText = ""
+            doc.Save(_company)
+            form.txtNewQty.Text = "0"
+            form.cmdSaveTrans.PerformClick()
+            Assert.Equal(2, ui.Messages.Count)
+            Assert.True(form.cmdSaveTrans.Enabled)
+        End Using
+        Dim fs As New XmlDocument
+        fs.Load(Path.Combine(Path.GetDirectoryName(_company), "Sample Company.qbw"))
+        Assert.Equal("Reduced Inv:Silk & Scarf", fs.SelectSingleNode("//BillRet[Memo='Bill for Consignment Items']/ExpenseLineRet/Memo").InnerText)
+    End Sub
+
 End Class
