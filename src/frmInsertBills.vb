@@ -57,6 +57,7 @@ Public Class frmInsertBills
     End Sub
 
     Private Sub btnInsertBills_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnInsertBills.Click
+        Dim bl As clsBillEntry = Nothing
         Try
             If Not IsDate(DateValue(dtpBillDate.Value)) Then
                 MsgBox("Please enter a valid bill entry date")
@@ -74,7 +75,7 @@ Public Class frmInsertBills
             ' throws here and is reported by the outer handler.
             Dim dtmStart As Date = getAppSetting("ImportStartDate")
             Dim dtmEnd As Date = getAppSetting("ImportEndDate")
-            Dim bl As New clsBillEntry
+            bl = New clsBillEntry
             frmMain.pb.Visible = True
             frmMain.lblStatus.Visible = True
             If CBool(getAppSetting("ProcessSalesOrders")) Then
@@ -97,6 +98,7 @@ Public Class frmInsertBills
         Catch ex As Exception
             WriteLocalLog("frmInsertBills.btnInsertBills.Click() --- " & ex.Message, "Error")
             MsgBox("An error has occured while entering bills: " & ex.Message)
+            If bl IsNot Nothing Then bl.Dispose()
         End Try
     End Sub
 
