@@ -102,9 +102,9 @@ Public Class clsDBSales
 			sqlComm.Parameters.AddWithValue("@ItemTotalDiscount", ItemTotalDiscount)
 			' This stores the line's share of the receipt tender, weighted by Price over
 			' ReceiptSubtotal and rounded to cents. For example, Price 25, subtotal 100 and tender
-			' 108 give 27.00. Abs stores a positive share for negative prices too. ReceiptSubtotal
-			' must be nonzero for the share to be a real amount.
-			sqlComm.Parameters.AddWithValue("@TenderTotal", System.Math.Abs(Math.Round(Price / ReceiptSubtotal * TenderTotal, 2, MidpointRounding.ToEven)))
+			' 108 give 27.00. Abs stores a positive share for negative prices too. A receipt with a
+			' zero subtotal gives each line a share of 0.
+			sqlComm.Parameters.AddWithValue("@TenderTotal", System.Math.Abs(Math.Round(If(ReceiptSubtotal = 0, 0, Price / ReceiptSubtotal * TenderTotal), 2, MidpointRounding.ToEven)))
 			' PastCutOff is reset to False on every save, including saves of existing rows.
 			sqlComm.Parameters.AddWithValue("@PastCutOff", False)
 			sqlComm.Parameters.AddWithValue("@CustomerListID", CustomerListID)

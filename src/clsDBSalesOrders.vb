@@ -28,6 +28,7 @@ Public Class clsDBSalesOrders
 	Public ReceiptDiscount As Double
 	Public ItemsCount As Integer
 	Public ReceiptSubtotal As Double
+	Public LineNumber As String
 
 	Public Sub New()
 		conn = New SQLiteConnection
@@ -40,9 +41,9 @@ Public Class clsDBSalesOrders
 			Dim sSQL As String
 			Dim sqlComm As SQLiteCommand
 
-			' This upsert is keyed on ListID and ItemListID only. Two lines of one order with the
-			' same item share one row, and the later save overwrites the earlier one.
-			sSQL = "INSERT OR IGNORE INTO SalesOrders (ListID, ItemListID) VALUES(@ListID, @ItemListID)"
+			' This upsert is keyed on ListID, ItemListID and LineNumber, so two lines of one order
+			' with the same item keep a row each.
+			sSQL = "INSERT OR IGNORE INTO SalesOrders (ListID, ItemListID, LineNumber) VALUES(@ListID, @ItemListID, @LineNumber)"
 
 			sqlComm = conn.CreateCommand
 			sqlComm.CommandType = CommandType.Text
@@ -50,12 +51,13 @@ Public Class clsDBSalesOrders
 
 			sqlComm.Parameters.AddWithValue("@ListID", ListID)
 			sqlComm.Parameters.AddWithValue("@ItemListID", ItemListID)
+			sqlComm.Parameters.AddWithValue("@LineNumber", LineNumber)
 			sqlComm.ExecuteNonQuery()
 
 			sSQL = "Update SalesOrders SET ALU=@ALU, TxnDate=@TxnDate, Attribute=@Attribute, "
 			sSQL &= "Desc1=@Desc1, Desc2=@Desc2, ItemNumber=@ItemNumber, Price=@Price, Qty=@Qty, TxnNumber=@TxnNumber, TotalWeight=@TotalWeight, "
 			sSQL &= "Size=@Size, SalesReceiptType=@SalesReceiptType, HistoryDocStatus=@HistoryDocStatus, ItemTotalDiscount=@ItemTotalDiscount "
-			sSQL &= "WHERE ListID=@ListID AND ItemListID = @ItemListID"
+			sSQL &= "WHERE ListID=@ListID AND ItemListID = @ItemListID AND LineNumber = @LineNumber"
 
 			'description 2 can have max of 50 characters - trim anything extra
 			Dim temp As String

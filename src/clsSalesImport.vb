@@ -554,10 +554,11 @@ Public Class clsSalesImport
                         instSalesOrder.Price = CDbl(IsNullXML(xmlSalesOrderItemDetail.SelectSingleNode("Price"), 0))
                         instSalesOrder.Qty = CDbl(IsNullXML(xmlSalesOrderItemDetail.SelectSingleNode("Qty"), 0))
                         instSalesOrder.Size = CStr(IsNullXML(xmlSalesOrderItemDetail.SelectSingleNode("Size"), String.Empty))
+                        instSalesOrder.LineNumber = CStr(lngLineNumber)
                         ' TotalWeight is the line's share of the receipt subtotal, rounded to 4
-                        ' places: 10.00 of 30.00 gives 0.3333. Double division does not throw, so
-                        ' a zero subtotal produces Infinity or NaN here.
-                        instSalesOrder.TotalWeight = Math.Round(instSalesOrder.ExtendedPrice / instSalesOrder.ReceiptSubtotal, 4, MidpointRounding.ToEven)
+                        ' places: 10.00 of 30.00 gives 0.3333. A zero subtotal gives each line a
+                        ' weight of 0.
+                        instSalesOrder.TotalWeight = Math.Round(If(instSalesOrder.ReceiptSubtotal = 0, 0, instSalesOrder.ExtendedPrice / instSalesOrder.ReceiptSubtotal), 4, MidpointRounding.ToEven)
 
 
                         If CBool(APP_Config.getAppSetting("ApplyReceiptWideDiscountsToLines")) Then
@@ -757,8 +758,9 @@ Public Class clsSalesImport
                             instSalesOrder.Price = CDbl(IsNullXML(xmlSalesOrderItemDetail.SelectSingleNode("Price"), 0))
                             instSalesOrder.Qty = CDbl(IsNullXML(xmlSalesOrderItemDetail.SelectSingleNode("Qty"), 0))
                             instSalesOrder.Size = CStr(IsNullXML(xmlSalesOrderItemDetail.SelectSingleNode("Size"), String.Empty))
+                            instSalesOrder.LineNumber = CStr(lngLineNumber)
                             ' Same 4-place share of the subtotal as the date-range pass.
-                            instSalesOrder.TotalWeight = Math.Round(instSalesOrder.ExtendedPrice / instSalesOrder.ReceiptSubtotal, 4, MidpointRounding.ToEven)
+                            instSalesOrder.TotalWeight = Math.Round(If(instSalesOrder.ReceiptSubtotal = 0, 0, instSalesOrder.ExtendedPrice / instSalesOrder.ReceiptSubtotal), 4, MidpointRounding.ToEven)
 
 
                             If CBool(APP_Config.getAppSetting("ApplyReceiptWideDiscountsToLines")) Then

@@ -21,10 +21,10 @@ Public Class clsUpgradeDB
         "CustomerListID TEXT, CustomerName TEXT DEFAULT '', ClassListID TEXT, ClassName TEXT, " &
         "PastCutOff INTEGER NOT NULL DEFAULT 0, Done INTEGER NOT NULL DEFAULT 0, " &
         "DoneInQB INTEGER NOT NULL DEFAULT 0, UNIQUE (ListID, ItemListID, LineNumber));" &
-        "CREATE TABLE IF NOT EXISTS SalesOrders (ListID TEXT NOT NULL, ItemListID TEXT NOT NULL, TxnDate TEXT, " &
+        "CREATE TABLE IF NOT EXISTS SalesOrders (ListID TEXT NOT NULL, ItemListID TEXT NOT NULL, LineNumber TEXT NOT NULL, TxnDate TEXT, " &
         "TxnNumber TEXT, ALU TEXT, Attribute TEXT, Desc1 TEXT, Desc2 TEXT, Size TEXT, " &
         "ItemNumber INTEGER, Price REAL, Qty REAL, TotalWeight REAL, ItemTotalDiscount REAL DEFAULT 0, " &
-        "SalesReceiptType TEXT, HistoryDocStatus TEXT, PRIMARY KEY (ListID, ItemListID));" &
+        "SalesReceiptType TEXT, HistoryDocStatus TEXT, PRIMARY KEY (ListID, ItemListID, LineNumber));" &
         "CREATE TABLE IF NOT EXISTS Deposits (ListID TEXT PRIMARY KEY, SalesOrderListID TEXT, TxnDate TEXT, " &
         "StoreNumber INTEGER DEFAULT 0, TenderTotal REAL, TenderType TEXT);" &
         "CREATE TABLE IF NOT EXISTS Transactions (TDate TEXT, TType TEXT, TDesc TEXT, TVendName TEXT);"

@@ -242,4 +242,38 @@ Public Class PosTests
         Return True
     End Function
 
+    <Theory>
+    <InlineData("45.00", "90.00", "18in|45|0.5 16in|45|0.5")>
+    <InlineData("0.00", "0.00", "18in|0|0 16in|0|0")>
+    Public Sub RefreshDataKeepsEachLineOfASalesOrder(price As String, subtotal As String, expected As String)
+        setAppSetting("ProcessSalesOrders", "True")
+        Dim doc As New XmlDocument
+        doc.Load(_company)
+        Dim order As XmlNode = doc.SelectSingleNode("//SalesOrderRet")
+        order.AppendChild(order.SelectSingleNode("SalesOrderItemRet").CloneNode(True)).SelectSingleNode("Size").InnerText = "16in"   ' the same item, another size
+        For Each n As XmlNode In order.SelectNodes("SalesOrderItemRet/Price|SalesOrderItemRet/ExtendedPrice")
+            n.InnerText = price
+        Next
+        order.SelectSingleNode("Subtotal").InnerText = subtotal
+        doc.Save(_company)
+        Using ui As New DialogDriver()
+            Assert.True(New clsSalesImport().DoFullPOSImport(#11/1/2026#, #11/30/2026#, False))
+        End Using
+        Assert.Equal(expected, String.Join(" ", QueryTable("SELECT Size, Price, TotalWeight FROM SalesOrders ORDER BY rowid").Rows.Cast(Of DataRow).Select(AddressOf RowText)))
+    End Sub
+
+    <Fact>
+    Public Sub RefreshDataGivesTheLineOfANoChargeReceiptNoTender()
+        Dim doc As New XmlDocument
+        doc.Load(_company)
+        For Each n As XmlNode In doc.SelectNodes("//SalesReceiptRet[TxnID='4000000000000000403']//*[self::Subtotal or self::TaxAmount or self::Total or self::Price or self::ExtendedPrice or self::TenderAmount]")
+            n.InnerText = "0.00"   ' receipt 3: the table given away
+        Next
+        doc.Save(_company)
+        Using ui As New DialogDriver()
+            Assert.True(New clsSalesImport().DoFullPOSImport(#11/1/2026#, #11/30/2026#, False))
+        End Using
+        Assert.Equal(0.0, QueryScalar("SELECT TenderTotal FROM Sales WHERE TxnNumber = '3'"))
+    End Sub
+
 End Class
