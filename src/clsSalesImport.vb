@@ -49,8 +49,9 @@ Public Class clsSalesImport
     Public Function DoFullPOSImport(rptStartDate As DateTime, rptEndDate As DateTime, UploadToWebsite As Boolean, Optional UseIterator As Boolean = True) As Boolean
 
         'Do Full Import from Quickbooks POS
+        Dim instqbpos As QBPOS.QBPOSCommunication = Nothing
         Try
-            Dim instqbpos As New QBPOS.QBPOSCommunication
+            instqbpos = New QBPOS.QBPOSCommunication
             instqbpos.Connect(APP_Config.getAppSetting("QBComputerName"), APP_Config.getAppSetting("QBCompanyName"), APP_Config.getAppSetting("QBVersionNumber"))
 
             'Refresh inventory table with values from quickbooks
@@ -79,10 +80,11 @@ Public Class clsSalesImport
 
             Return True
         Catch ex As Exception
-            ' On any exception the function logs it and falls off the end, returning False.
-            ' Remaining steps are skipped, and the status label and progress bar keep whatever
-            ' they last showed.
+            ' On any exception the function logs it, closes a POS session still open and falls
+            ' off the end, returning False. Remaining steps are skipped, and the status label and
+            ' progress bar keep whatever they last showed.
             WriteLocalLog("clsSalesImport.DoFullImport() --- " & ex.Message, "Error")
+            If instqbpos IsNot Nothing AndAlso instqbpos.Connected Then instqbpos.Close()
         End Try
     End Function
 

@@ -95,11 +95,13 @@ Public Class frmImport
             Else
                 APP_Common.WriteLocalLog("btnImportDate.Click() --- Data was not refreshed sucessfully", "Info")
             End If
-            My.Forms.frmMain.lblStatus.Text = "Refresh Successful"
+            My.Forms.frmMain.lblStatus.Text = If(blnViewResults, "Refresh Successful", "Refresh Failed")
             Application.DoEvents()
             Me.Dispose()
         Catch ex As Exception
             APP_Common.WriteLocalLog("frmImport.btnImportDate.Click() --- " & ex.Message, "Error")
+            MsgBox("Data was not refreshed: " & ex.Message)
+            Me.Dispose()
         End Try
 
     End Sub
@@ -153,6 +155,8 @@ Public Class frmImport
             Me.Dispose()
         Catch ex As Exception
             APP_Common.WriteLocalLog("frmImport.btnImportQBData.Click() --- " & ex.Message, "Error")
+            MsgBox("Data was not refreshed: " & ex.Message)
+            Me.Dispose()
         End Try
 
     End Sub

@@ -276,4 +276,23 @@ Public Class PosTests
         Assert.Equal(0.0, QueryScalar("SELECT TenderTotal FROM Sales WHERE TxnNumber = '3'"))
     End Sub
 
+    <Fact>
+    Public Sub RefreshDataThatFailsSaysSoInTheStatus()
+        setAppSetting("QBCompanyName", "No Such Store")
+        setAppSetting("ImportStartDate", CStr(#11/1/2026#))
+        setAppSetting("ImportEndDate", CStr(#11/30/2026#))
+        Dim main As frmMain = Global.QBPOSConsignment.My.MyProject.Forms.frmMain
+        Dim pressed As Boolean = False
+        Using ui As New DialogDriver(Function(f) TypeOf f Is frmImport AndAlso f.Visible AndAlso Not pressed AndAlso Press(DirectCast(f, frmImport).btnImportDate, pressed))
+            main.Show()
+            main.btnRefreshData.PerformClick()
+            Assert.StartsWith("QuickBooks Point of Sale could not find the company data", Assert.Single(ui.Messages))
+        End Using
+        Try
+            Assert.Equal("Refresh Failed", main.lblStatus.Text)
+        Finally
+            main.Dispose()
+        End Try
+    End Sub
+
 End Class
