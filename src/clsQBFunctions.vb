@@ -285,7 +285,7 @@ Public Class clsQBFunctions
                     QBMarket_XMLString.AppendFormat("<LineNumber>{0}</LineNumber>", Clean4XML(dr("LineNumber")))
                     ' A non-numeric fee setting means no card fee is applied to any line.
                     If IsNumeric(creditCardPer) Then
-                        If IsNull(dr("TenderType"), 0) = "Credit Card" Then
+                        If IsNull(dr("TenderType"), "") = "Credit Card" Then
                             ' Per-unit card fee: a percent of the sale price less this line's
                             ' discount spread over its units. Fee 3, price 20, discount 4, qty
                             ' 2 gives 3% of (20 - 2) = 0.54. Math.Abs keeps returns (negative
@@ -381,10 +381,10 @@ Public Class clsQBFunctions
 
             Return responsePostData
         Catch ex As Exception
-            ' On failure the user sees a message box and an empty string is returned, and the
-            ' caller still logs it as a success.
+            ' On failure the user sees a message box and the error goes on to the caller, which
+            ' logs it as an error.
             MsgBox(ex.Message)
-            Return String.Empty
+            Throw
         End Try
 
     End Function

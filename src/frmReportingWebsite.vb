@@ -47,18 +47,23 @@ Public Class frmReportingWebsite
         Dim requestXml As String = String.Format("<XML><Username>{0}</Username><Password>{1}</Password></XML>",
                                         System.Security.SecurityElement.Escape(txtWebsiteUsername.Text),
                                         System.Security.SecurityElement.Escape(txtWebsitePassword.Text))
-        Dim request As HttpWebRequest = WebRequest.Create("http://ConsignmentSales.vendor.example/Update.aspx")
+        Dim request As HttpWebRequest = WebRequest.Create("https://ConsignmentSales.vendor.example/Update.aspx")
         request.Method = "POST"
         request.ContentType = "application/x-www-form-urlencoded"
-        request.Timeout = 1000000
-        Dim requestBytes As Byte() = Encoding.Default.GetBytes(requestXml)
-        request.GetRequestStream().Write(requestBytes, 0, requestBytes.Length)
-        request.GetRequestStream().Close()
-        Dim response As HttpWebResponse = request.GetResponse()
-        Dim sr As New StreamReader(response.GetResponseStream())
-        Dim result As String = sr.ReadToEnd()
-        sr.Dispose()
-        response.Close()
+        request.Timeout = 10000
+        Try
+            Dim requestBytes As Byte() = Encoding.Default.GetBytes(requestXml)
+            request.GetRequestStream().Write(requestBytes, 0, requestBytes.Length)
+            request.GetRequestStream().Close()
+            Dim response As HttpWebResponse = request.GetResponse()
+            Dim sr As New StreamReader(response.GetResponseStream())
+            Dim result As String = sr.ReadToEnd()
+            sr.Dispose()
+            response.Close()
+            MsgBox(result, MsgBoxStyle.OkOnly, "Test Connection")
+        Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.OkOnly, "Test Connection Failed")
+        End Try
 
     End Sub
 

@@ -66,7 +66,7 @@ Public Class WebsiteTests
             clsQBFunctions.Updatewebsitedata(Nov1, Nov30)
 
             Assert.Contains("401", Assert.Single(ui.Messages))
-            Assert.EndsWith("UpdateWebsitedata() --- Sucess ", LastUploadLogLine())
+            Assert.EndsWith("UpdateWebsitedata() --- The remote server returned an error: (401) Unauthorized.", LastUploadLogLine())
             Assert.Empty(Directory.GetFiles(received))
         Finally
             ui.Dispose()
@@ -87,6 +87,7 @@ Public Class WebsiteTests
     <InlineData("fixed cost less fee from payout", 7.5, 2, 4, "Credit Card", "Sales", 0, "Payout", "sales", 13.92)>
     <InlineData("past cut-off pays nothing", 0, 2, 4, "Cash", "Sales", 1, "Payout", "sales", 0)>
     <InlineData("return gives back payout less fee", 0, -1, 0, "Credit Card", "Return", 0, "Payout", "sales", -11.4)>
+    <InlineData("no tender type, no fee", 0, 2, 4, Nothing, "Sales", 0, "Price", "sales", 21.6)>
     Public Sub SaleLinePayout(rule As String, conCost As Double, qty As Double, discount As Double, tender As String, receiptType As String,
                               pastCutOff As Integer, feeFrom As String, calcPer As String, expected As Double)
         UseFreshDataFolder()
@@ -161,6 +162,20 @@ Public Class WebsiteTests
                 Next
                 cmd.ExecuteNonQuery()
             End Using
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TestConnectionShowsTheOutcomeInAMessage()
+        UseFreshDataFolder()
+        Using page As New frmReportingWebsite, ui As New DialogDriver(page)
+            page.Show()
+            page.txtWebsiteUsername.Text = "shop"
+            page.txtWebsitePassword.Text = "pw"
+            page.txtConfirmWebsitePassword.Text = "pw"
+            ' The site's name does not resolve here, so the test ends in an error message.
+            GetType(frmReportingWebsite).GetMethod("btnTestConnection_Click", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(page, {page.btnTestConnection, EventArgs.Empty})
+            Assert.Equal({"Test Connection Failed"}, ui.Titles)
         End Using
     End Sub
 
