@@ -52,7 +52,7 @@ Public Class clsDBDeposits
             sqlComm.ExecuteNonQuery()
 
             sqlComm.Dispose()
-
+            Return True
         Catch ex As Exception
             MsgBox(ex.Message)
 

@@ -938,9 +938,8 @@ Public Class clsDBInventory
                             DepartmentName = clsQBFunctions.IsNullXML(xmlDepartmentRet.SelectSingleNode("DepartmentName"), "")
                             DepartmentCode = clsQBFunctions.IsNullXML(xmlDepartmentRet.SelectSingleNode("DepartmentCode"), "")
 
-                            ' This setting check ignores case. The check before the
-                            ' missing-department report is case-sensitive, so that report only
-                            ' runs when the setting is stored exactly as "departmentnames".
+                            ' This setting check ignores case, as does the check before the
+                            ' missing-department report.
                             If getAppSetting("HowToCalcCost").ToLower = "departmentnames" Then
                                 Try
                                     ' The first two characters of the department code become
@@ -1001,7 +1000,7 @@ Public Class clsDBInventory
             ' There is one Yes/No box per affected item. The answer is only checked after all
             ' items of a department have been shown, so only the reply for the last item decides
             ' whether to stop.
-            If getAppSetting("HowToCalcCost") = "departmentnames" Then
+            If getAppSetting("HowToCalcCost").ToLower = "departmentnames" Then
                 If errColection.Count > 0 Then
                     Dim output As MsgBoxResult = MsgBoxResult.No
                     For Each DepartMentList As Int64 In errColection

@@ -113,7 +113,7 @@ Public Class clsDBSales
 			sqlComm.ExecuteNonQuery()
 
 			sqlComm.Dispose()
-
+			Return True
 		Catch ex As Exception
 			MsgBox(ex.Message)
 

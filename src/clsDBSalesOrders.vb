@@ -88,7 +88,7 @@ Public Class clsDBSalesOrders
 			sqlComm.ExecuteNonQuery()
 
 			sqlComm.Dispose()
-
+			Return True
 		Catch ex As Exception
 			MsgBox(ex.Message)
 

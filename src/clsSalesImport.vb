@@ -2050,8 +2050,8 @@ Public Class clsSalesImport
                         instSales.Desc1 = CStr(IsNullXML(xmlsubInvoiceInfo.SelectSingleNode("ItemRef/FullName"), String.Empty))
                         instSales.Desc2 = CStr(IsNullXML(xmlsubInvoiceInfo.SelectSingleNode("Desc"), String.Empty))
                         instSales.Qty = CDbl(IsNullXML(xmlsubInvoiceInfo.SelectSingleNode("Quantity"), 0))
-                        instSales.Price = CDbl(IsNullXML(xmlsubInvoiceInfo.SelectSingleNode("Amount"), 0))
-                        instSales.ExtendedPrice = CDbl(IsNullXML(xmlsubInvoiceInfo.SelectSingleNode("Rate"), 0))
+                        instSales.Price = CDbl(IsNullXML(xmlsubInvoiceInfo.SelectSingleNode("Rate"), 0))
+                        instSales.ExtendedPrice = CDbl(IsNullXML(xmlsubInvoiceInfo.SelectSingleNode("Amount"), 0))
                         instSales.LineNumber = CStr(intLineItemInc)
 
                         instSales.ClassListID = CStr(IsNullXML(xmlsubInvoiceInfo.SelectSingleNode("ClassRef/ListID"), String.Empty))
