@@ -49,8 +49,9 @@ Public Class clsSalesImport
     Public Function DoFullPOSImport(rptStartDate As DateTime, rptEndDate As DateTime, UploadToWebsite As Boolean, Optional UseIterator As Boolean = True) As Boolean
 
         'Do Full Import from Quickbooks POS
+        Dim instqbpos As QBPOS.QBPOSCommunication = Nothing
         Try
-            Dim instqbpos As New QBPOS.QBPOSCommunication
+            instqbpos = New QBPOS.QBPOSCommunication
             instqbpos.Connect(APP_Config.getAppSetting("QBComputerName"), APP_Config.getAppSetting("QBCompanyName"), APP_Config.getAppSetting("QBVersionNumber"))
 
             'Refresh inventory table with values from quickbooks
@@ -79,10 +80,11 @@ Public Class clsSalesImport
 
             Return True
         Catch ex As Exception
-            ' On any exception the function logs it and falls off the end, returning False.
-            ' Remaining steps are skipped, and the status label and progress bar keep whatever
-            ' they last showed.
+            ' On any exception the function logs it, closes a POS session still open and falls
+            ' off the end, returning False. Remaining steps are skipped, and the status label and
+            ' progress bar keep whatever they last showed.
             WriteLocalLog("clsSalesImport.DoFullImport() --- " & ex.Message, "Error")
+            If instqbpos IsNot Nothing AndAlso instqbpos.Connected Then instqbpos.Close()
         End Try
     End Function
 
@@ -554,10 +556,11 @@ Public Class clsSalesImport
                         instSalesOrder.Price = CDbl(IsNullXML(xmlSalesOrderItemDetail.SelectSingleNode("Price"), 0))
                         instSalesOrder.Qty = CDbl(IsNullXML(xmlSalesOrderItemDetail.SelectSingleNode("Qty"), 0))
                         instSalesOrder.Size = CStr(IsNullXML(xmlSalesOrderItemDetail.SelectSingleNode("Size"), String.Empty))
+                        instSalesOrder.LineNumber = CStr(lngLineNumber)
                         ' TotalWeight is the line's share of the receipt subtotal, rounded to 4
-                        ' places: 10.00 of 30.00 gives 0.3333. Double division does not throw, so
-                        ' a zero subtotal produces Infinity or NaN here.
-                        instSalesOrder.TotalWeight = Math.Round(instSalesOrder.ExtendedPrice / instSalesOrder.ReceiptSubtotal, 4, MidpointRounding.ToEven)
+                        ' places: 10.00 of 30.00 gives 0.3333. A zero subtotal gives each line a
+                        ' weight of 0.
+                        instSalesOrder.TotalWeight = Math.Round(If(instSalesOrder.ReceiptSubtotal = 0, 0, instSalesOrder.ExtendedPrice / instSalesOrder.ReceiptSubtotal), 4, MidpointRounding.ToEven)
 
 
                         If CBool(APP_Config.getAppSetting("ApplyReceiptWideDiscountsToLines")) Then
@@ -757,8 +760,9 @@ Public Class clsSalesImport
                             instSalesOrder.Price = CDbl(IsNullXML(xmlSalesOrderItemDetail.SelectSingleNode("Price"), 0))
                             instSalesOrder.Qty = CDbl(IsNullXML(xmlSalesOrderItemDetail.SelectSingleNode("Qty"), 0))
                             instSalesOrder.Size = CStr(IsNullXML(xmlSalesOrderItemDetail.SelectSingleNode("Size"), String.Empty))
+                            instSalesOrder.LineNumber = CStr(lngLineNumber)
                             ' Same 4-place share of the subtotal as the date-range pass.
-                            instSalesOrder.TotalWeight = Math.Round(instSalesOrder.ExtendedPrice / instSalesOrder.ReceiptSubtotal, 4, MidpointRounding.ToEven)
+                            instSalesOrder.TotalWeight = Math.Round(If(instSalesOrder.ReceiptSubtotal = 0, 0, instSalesOrder.ExtendedPrice / instSalesOrder.ReceiptSubtotal), 4, MidpointRounding.ToEven)
 
 
                             If CBool(APP_Config.getAppSetting("ApplyReceiptWideDiscountsToLines")) Then
@@ -2046,8 +2050,8 @@ Public Class clsSalesImport
                         instSales.Desc1 = CStr(IsNullXML(xmlsubInvoiceInfo.SelectSingleNode("ItemRef/FullName"), String.Empty))
                         instSales.Desc2 = CStr(IsNullXML(xmlsubInvoiceInfo.SelectSingleNode("Desc"), String.Empty))
                         instSales.Qty = CDbl(IsNullXML(xmlsubInvoiceInfo.SelectSingleNode("Quantity"), 0))
-                        instSales.Price = CDbl(IsNullXML(xmlsubInvoiceInfo.SelectSingleNode("Amount"), 0))
-                        instSales.ExtendedPrice = CDbl(IsNullXML(xmlsubInvoiceInfo.SelectSingleNode("Rate"), 0))
+                        instSales.Price = CDbl(IsNullXML(xmlsubInvoiceInfo.SelectSingleNode("Rate"), 0))
+                        instSales.ExtendedPrice = CDbl(IsNullXML(xmlsubInvoiceInfo.SelectSingleNode("Amount"), 0))
                         instSales.LineNumber = CStr(intLineItemInc)
 
                         instSales.ClassListID = CStr(IsNullXML(xmlsubInvoiceInfo.SelectSingleNode("ClassRef/ListID"), String.Empty))
