@@ -215,12 +215,12 @@ Public Class rptSalesExtConCostPer
             If CBool(getAppSetting("EnableMaxDiscount")) Then
                 DiscMaxPer = CDbl(getAppSetting("MaxDiscount")) / 100
                 ' Caps the discount at MaxDiscount percent of the inventory price. The discount
-                ' share is the line discount plus the markdown from the inventory price. When the
-                ' cap applies, Disc per unit is added back because the net-price steps below
-                ' subtract Disc again. Example: InvPrice 100, MaxDiscount 30, sold at 60 with Disc
-                ' 5, qty 1: (5 + 40) / 100 = 0.45 > 0.30, so SalesPrice = 70 + 5 = 75, and 75 * 1
-                ' - 5 leaves the capped 70.
-                If ItemMaxCost <> 0 AndAlso (((Disc + (ItemMaxCost - Math.Abs(SalesPrice))) / ItemMaxCost) > DiscMaxPer) Then
+                ' share is the line discount per unit plus the markdown from the inventory price.
+                ' When the cap applies, Disc per unit is added back because the net-price steps
+                ' below subtract Disc again. Example: InvPrice 100, MaxDiscount 30, sold at 60 with
+                ' Disc 5, qty 1: (5 + 40) / 100 = 0.45 > 0.30, so SalesPrice = 70 + 5 = 75, and 75 *
+                ' 1 - 5 leaves the capped 70.
+                If ItemMaxCost <> 0 AndAlso (((Disc / Math.Abs(CDbl(fldQty.Text)) + (ItemMaxCost - Math.Abs(SalesPrice))) / ItemMaxCost) > DiscMaxPer) Then
                     SalesPrice = ((1 - DiscMaxPer) * ItemMaxCost) + (Disc / Math.Abs(CDbl(fldQty.Text)))
                 End If
             End If
@@ -238,7 +238,7 @@ Public Class rptSalesExtConCostPer
             End If
 
             If IsNumeric(getAppSetting("CreditCardFeePercent")) Then
-                If IsNull(DataLayer.Fields("TenderType").Value, 0) = "Credit Card" Then
+                If IsNull(DataLayer.Fields("TenderType").Value, "") = "Credit Card" Then
                     ' The card fee is per unit: a percent of the unit price net of the per-unit
                     ' discount. Example: 3 percent, price 50, Disc 10, qty 2: 0.03 * (50 - 5) =
                     ' 1.35 per unit.
@@ -282,7 +282,7 @@ Public Class rptSalesExtConCostPer
                         If getAppSetting("HowToCalcPer").ToLower = "inv" Then
                             fldSaleCost.Text = ItemMaxCost * fldQty.Text * (HowToCalcCost / 100)
                         Else
-                            fldSaleCost.Text = (SalesPrice * fldQty.Text) * (HowToCalcCost / 100)
+                            fldSaleCost.Text = ((SalesPrice * fldQty.Text) - Disc) * (HowToCalcCost / 100)
                         End If
                     Else
                         fldSaleCost.Text = (fldSaleCost.Text * fldQty.Text)

@@ -113,7 +113,7 @@ Public Class rptSalesReport
                 Dim maxDiscount As Double = (CDbl(APP_Config.getAppSetting("MaxDiscount")) / 100)
                 ' A zero InvPrice skips the limit, which also avoids dividing by it.
                 If invPriceVal Then
-                    If (ItemDiscount + (invPriceVal - Math.Abs(PriceVal))) / invPriceVal > maxDiscount Then
+                    If (ItemDiscount / Math.Abs(CDbl(Me.fldQty.Text)) + (invPriceVal - Math.Abs(PriceVal))) / invPriceVal > maxDiscount Then
                         ' Adding ItemDiscount / qty back makes the later PriceVal * qty -
                         ' ItemDiscount come out at exactly (1 - max) * InvPrice * qty. Example:
                         ' InvPrice 100, Price 70, no item discount, MaxDiscount 20 gives 30% >
@@ -135,7 +135,7 @@ Public Class rptSalesReport
 
             Dim CCtransFeeVal As Double
             If IsNumeric(APP_Config.getAppSetting("CreditCardFeePercent")) Then
-                If clsQBFunctions.IsNull(Me.DataLayer()!TenderType.Value, 0) = "Credit Card" Then
+                If clsQBFunctions.IsNull(Me.DataLayer()!TenderType.Value, "") = "Credit Card" Then
                     ' The fee is a percent of the net unit price, which has the discount spread
                     ' per unit. Example: 3%, Price 50, discount 10, qty 2 gives 0.03 * (50 - 5) =
                     ' 1.35 per unit. It applies only when TenderType is exactly "Credit Card".
@@ -180,7 +180,7 @@ Public Class rptSalesReport
                         If APP_Config.getAppSetting("HowToCalcPer").ToLower = "inv" Then
                             Me.fldSaleCost.Text = (invPriceVal * Me.fldQty.Text) * (curCostPerVal / 100)
                         Else
-                            Me.fldSaleCost.Text = (PriceVal * Me.fldQty.Text) * (curCostPerVal / 100)
+                            Me.fldSaleCost.Text = ((PriceVal * Me.fldQty.Text - ItemDiscount) * (curCostPerVal / 100))
                         End If
                     Else
                         Me.fldSaleCost.Text = CDbl(Me.fldSaleCost.Text) * (CDbl(Me.fldQty.Text))

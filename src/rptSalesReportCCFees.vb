@@ -39,7 +39,7 @@ Public Class rptSalesReportCCFees
             Dim ItemTotalDiscount As Double
             Dim SaleCostPer As Double
 
-            If APP_Config.getAppSetting("UseALUOverItemNum") = True Then fldItemNum.Text = DataLayer.Fields("ALU").Value
+            If APP_Config.getAppSetting("UseALUOverItemNum") = True Then fldItemNum.Text = clsQBFunctions.IsNull(DataLayer.Fields("ALU").Value, "")
 
             If APP_Config.getAppSetting("ShowItemDescription") = True Then
                 Dim tmpItemName As String = clsQBFunctions.IsNull(DataLayer.Fields("Desc2").Value, "")
@@ -68,11 +68,12 @@ Public Class rptSalesReportCCFees
             'Override the price
             If APP_Config.getAppSetting("EnableMaxDiscount") = True Then
                 ' The cap is a fraction, e.g. a setting of 25 gives 0.25. The item's discount is
-                ' the line discount plus the markdown from the inventory price. For example,
-                ' InvPrice 20, Price 15 and a line discount of 2 give (2 + 5) / 20 = 0.35.
+                ' the line discount per unit plus the markdown from the inventory price. For
+                ' example, InvPrice 20, Price 15 and a line discount of 2 on one unit give (2 + 5)
+                ' / 20 = 0.35.
                 MaxDiscount = CDbl(APP_Config.getAppSetting("MaxDiscount")) / 100
                 If InvPrice <> 0 Then
-                    ItemDiscVal = (ItemTotalDiscount + (InvPrice - Math.Abs(Price))) / InvPrice
+                    ItemDiscVal = (ItemTotalDiscount / Math.Abs(CDbl(fldQty.Text)) + (InvPrice - Math.Abs(Price))) / InvPrice
                     ' Above the cap the unit price becomes InvPrice * (1 - cap), plus the line
                     ' discount spread per unit, because the discount is taken off again later. For
                     ' example, with a quantity of 1 the price is 20 * 0.75 + 2 = 17, and 17 - 2 =
@@ -92,7 +93,7 @@ Public Class rptSalesReportCCFees
             End If
             Dim CCFee As Double
             If IsNumeric(APP_Config.getAppSetting("CreditCardFeePercent")) Then
-                If clsQBFunctions.IsNull(DataLayer.Fields("TenderType").Value, 0) = "Credit Card" Then
+                If clsQBFunctions.IsNull(DataLayer.Fields("TenderType").Value, "") = "Credit Card" Then
                     ' The card fee is per unit, taken on the discounted unit price. For example,
                     ' 3% of (17 - 2 / 1) = 0.45. Any other tender, or a setting that is not a
                     ' number, gives no fee.
@@ -187,7 +188,7 @@ Public Class rptSalesReportCCFees
             If LCase(APP_Config.getAppSetting("CCPaymentReductionFrom")) = "payout" Then fldSaleCost.Text = fldSaleCost.Text - (CCFee * fldQty.Text)
 
             fldCCFee.Text = FormatCurrency(CCFee, 2, True, True, True)
-            TotCCFees += CCFee
+            TotCCFees += CCFee * fldQty.Text
             ' Each line is rounded to cents before summing so the vendor total matches the printed
             ' lines.
             TotCost += Math.Round(CDbl(fldSaleCost.Text), 2)

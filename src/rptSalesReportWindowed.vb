@@ -46,7 +46,7 @@ Public Class rptSalesReportWindowed
         Try
 
             If CBool(APP_Config.getAppSetting("UseALUOverItemNum")) = True Then
-                fldItemNum.Text = Me.DataLayer.Fields("ALU").Value
+                fldItemNum.Text = clsQBFunctions.IsNull(Me.DataLayer.Fields("ALU").Value, "")
             End If
 
 
@@ -87,12 +87,12 @@ Public Class rptSalesReportWindowed
                 MaxDiscoutPercent = CDbl(APP_Config.getAppSetting("MaxDiscount")) / 100
 
                 If Not tSalesItemPrice = 0 Then
-                    ' The discount share is the line discount plus the gap between the inventory
-                    ' price and the sale price, over the inventory price. If it is over the cap,
-                    ' the price is rebuilt as the capped price plus the discount per unit. For
-                    ' example, with InvPrice 100, Price 70, no discount and MaxDiscount 20, the
+                    ' The discount share is the line discount per unit plus the gap between the
+                    ' inventory price and the sale price, over the inventory price. If it is over
+                    ' the cap, the price is rebuilt as the capped price plus the discount per unit.
+                    ' For example, with InvPrice 100, Price 70, no discount and MaxDiscount 20, the
                     ' share is 30/100 = 0.3, which is over 0.2, so the price becomes 80.
-                    If ((tTotalDiscount + (tSalesItemPrice - Math.Abs((tItemPriceBeforeDiscount)))) / tSalesItemPrice) > MaxDiscoutPercent Then
+                    If ((tTotalDiscount / Math.Abs(CDbl(fldQty.Text)) + (tSalesItemPrice - Math.Abs((tItemPriceBeforeDiscount)))) / tSalesItemPrice) > MaxDiscoutPercent Then
                         tItemPriceBeforeDiscount = ((1 - MaxDiscoutPercent) * tSalesItemPrice) + (tTotalDiscount / Math.Abs(CDbl(fldQty.Text)))
                     End If
                 End If
@@ -112,7 +112,7 @@ Public Class rptSalesReportWindowed
 
 
             If IsNumeric(APP_Config.getAppSetting("CreditCardFeePercent")) Then
-                If clsQBFunctions.IsNull(Me.DataLayer.Fields("TenderType").Value, 0) = "Credit Card" Then
+                If clsQBFunctions.IsNull(Me.DataLayer.Fields("TenderType").Value, "") = "Credit Card" Then
 
                     ' The card fee is taken per unit on the discounted unit price. For example,
                     ' with a 3% fee, Price 50, discount 10 and Qty 2, the fee is 0.03 * (50 -

@@ -228,6 +228,37 @@ Public Class ReportTests
         Assert.EndsWith(expected, doc.Pages(0).Lines.Last(Function(l) l.Contains("TOTAL DUE")))
     End Sub
 
+    ''' <summary>The same sale (item at 50%, tag price 100) with a line discount or no tender recorded
+    ''' (Nothing: NULL), in each sales style: the discount cap weighs the discount per unit, a return
+    ''' pays on its discounted price, a line without tender or ALU still counts, and the card fee
+    ''' total is fee times quantity. Expected: the end of the vendor's TOTAL DUE line.</summary>
+    <Theory>
+    <InlineData("rptSalesReport", "EnableMaxDiscount=True;MaxDiscount=20", "Sales", 2, 90, 12, "Cash", "\s2\s+\$84\.00$")>
+    <InlineData("rptSalesReportCCFees", "EnableMaxDiscount=True;MaxDiscount=20", "Sales", 2, 90, 12, "Cash", "\s2\s+\$0\.00\s+\$84\.00$")>
+    <InlineData("rptSalesReportWindowed", "EnableMaxDiscount=True;MaxDiscount=20", "Sales", 2, 90, 12, "Cash", "\s2\s+\$84\.00$")>
+    <InlineData("rptSalesExtConCostPer", "EnableMaxDiscount=True;MaxDiscount=20", "Sales", 2, 90, 12, "Cash", "\s2\s+\$84\.00$")>
+    <InlineData("rptSalesReport", "", "Return", 1, 100, 10, "Cash", "\(\$45\.00\)$")>
+    <InlineData("rptSalesExtConCostPer", "", "Return", 1, 100, 10, "Cash", "\(\$45\.00\)$")>
+    <InlineData("rptSalesReport", "CreditCardFeePercent=3", "Sales", 1, 100, 0, Nothing, "\s1\s+\$50\.00$")>
+    <InlineData("rptSalesReportCCFees", "CreditCardFeePercent=3", "Sales", 1, 100, 0, Nothing, "\s1\s+\$0\.00\s+\$50\.00$")>
+    <InlineData("rptSalesReportWindowed", "CreditCardFeePercent=3", "Sales", 1, 100, 0, Nothing, "\s1\s+\$50\.00$")>
+    <InlineData("rptSalesExtConCostPer", "CreditCardFeePercent=3", "Sales", 1, 100, 0, Nothing, "\s1\s+\$50\.00$")>
+    <InlineData("rptSalesReportCCFees", "UseALUOverItemNum=True", "Sales", 1, 100, 0, "Cash", "\s1\s+\$0\.00\s+\$50\.00$")>
+    <InlineData("rptSalesReportWindowed", "UseALUOverItemNum=True", "Sales", 1, 100, 0, "Cash", "\s1\s+\$50\.00$")>
+    <InlineData("rptSalesReportCCFees", "CreditCardFeePercent=3;CCPaymentReductionFrom=Payout", "Sales", 2, 100, 0, "Credit Card", "\s2\s+\$6\.00\s+\$94\.00$")>
+    Public Sub PayoutRulesWithDiscountOrNoTender(report As String, settings As String, receiptType As String, qty As Integer, price As Double, discount As Double, tender As String, expected As String)
+        ImportSample(settings.Split({";"c}, StringSplitOptions.RemoveEmptyEntries))
+        Exec("DELETE FROM Sales")
+        Exec("INSERT INTO Inventory (ListID, VendorName, ConCostPer, ConCost, Price, Desc1, ItemNumber, DepartmentName) VALUES ('T1', 'Test Vendor', 50, 0, 100, 'Test Item', 9001, 'Furniture')")
+        Exec(String.Format(Globalization.CultureInfo.InvariantCulture, "INSERT INTO Sales (ListID, ItemListID, LineNumber, TxnDate, ItemNumber, Desc1, Price, Qty, ItemTotalDiscount, TenderType, TenderTotal, SalesReceiptType, HistoryDocStatus) VALUES ('S1', 'T1', '1', '2026-11-10', 9001, 'Test Item', {0}, {1}, {2}, {3}, {0}, '{4}', 'Regular')", price, qty, discount, If(tender Is Nothing, "NULL", "'" & tender & "'"), receiptType))
+        Dim rpt As Object = Activator.CreateInstance(GetType(frmMain).Assembly.GetType("QBPOSConsignment." & report))
+        rpt.rptStartDate = #11/1/2026#
+        rpt.rptEndDate = #11/30/2026#
+        rpt.Run()
+        Dim doc As Document.Document = rpt.Document
+        Assert.Matches(expected, doc.Pages.Single().Lines.Last(Function(l) l.Contains("TOTAL DUE")))
+    End Sub
+
     ''' <summary>Items with no payout percent (flat-rate costing) are listed with their sale price:
     ''' past cut-off at price * qty, Sales Without Sales Price counting them in the quantity.</summary>
     <Fact>
