@@ -116,6 +116,7 @@ Public Class rptSalesExtConCostPer
             End If
 
         Catch ex As Exception
+            WriteLocalLog("rptSalesExtConCostPer.rptSalesExtConCostPer_ReportStart() --- " & ex.Message, "Error")
         End Try
     End Sub
 
@@ -432,6 +433,7 @@ Public Class rptSalesExtConCostPer
                 End If
             End If
         Catch ex As Exception
+            WriteLocalLog("rptSalesExtConCostPer.Detail1_Format() --- " & ex.Message, "Error")
         End Try
     End Sub
 

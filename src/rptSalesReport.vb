@@ -351,6 +351,7 @@ Public Class rptSalesReport
                 Me.fldSaleCost.Text <> "?" Then Me.fldSaleCost.Text = Me.fldSaleCost.Text & "*"
 
         Catch ex As Exception
+            WriteLocalLog("rptSalesReport.Detail1_Format() --- " & ex.Message, "Error")
         End Try
     End Sub
 
@@ -486,6 +487,7 @@ Public Class rptSalesReport
                 Me.imgReportImage.Image = Image.FromFile(APP_Config.getAppSetting("SalesReportImageLoc").ToString)
             End If
         Catch ex As Exception
+            WriteLocalLog("rptSalesReport.SalesReport_ReportStart() --- " & ex.Message, "Error")
         End Try
     End Sub
 

@@ -199,6 +199,7 @@ Public Class rptSalesReportCCFees
                 If fldSaleCost.Text <> "?" Then fldSaleCost.Text = fldSaleCost.Text & "*"
             End If
         Catch ex As Exception
+            WriteLocalLog("rptSalesReportCCFees.Detail1_Format() --- " & ex.Message, "Error")
         End Try
 
 
@@ -315,7 +316,7 @@ Public Class rptSalesReportCCFees
             ' The header image is loaded only when a path is set.
             If APP_Config.getAppSetting("SalesReportImageLoc").ToString <> "" Then imgReportImage.Image = Image.FromFile(APP_Config.getAppSetting("SalesReportImageLoc").ToString)
         Catch ex As Exception
-
+            WriteLocalLog("rptSalesReportCCFees.SalesReport_ReportStart() --- " & ex.Message, "Error")
         End Try
 
     End Sub

@@ -244,6 +244,7 @@ Public Class rptSalesReportWindowed
                 End If
             End If
         Catch ex As Exception
+            WriteLocalLog("rptSalesReportWindowed.Detail1_Format() --- " & ex.Message, "Error")
         End Try
     End Sub
 
@@ -361,7 +362,7 @@ Public Class rptSalesReportWindowed
             End If
 
         Catch ex As Exception
-
+            WriteLocalLog("rptSalesReportWindowed.SalesReport_ReportStart() --- " & ex.Message, "Error")
         End Try
 
     End Sub

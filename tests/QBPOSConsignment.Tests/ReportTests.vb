@@ -259,6 +259,24 @@ Public Class ReportTests
         Assert.Matches(expected, doc.Pages.Single().Lines.Last(Function(l) l.Contains("TOTAL DUE")))
     End Sub
 
+    ''' <summary>A header image that is not there: each sales style still prints the vendors' totals
+    ''' and the log says why the image is missing.</summary>
+    <Theory>
+    <InlineData("rptSalesReport")>
+    <InlineData("rptSalesReportCCFees")>
+    <InlineData("rptSalesReportWindowed")>
+    <InlineData("rptSalesExtConCostPer")>
+    Public Sub MissingHeaderImageIsLogged(report As String)
+        ImportSample("SalesReportImageLoc=/nonexistent/header.png")
+        Dim rpt As Object = Activator.CreateInstance(GetType(frmMain).Assembly.GetType("QBPOSConsignment." & report))
+        rpt.rptStartDate = #11/1/2026#
+        rpt.rptEndDate = #11/30/2026#
+        rpt.Run()
+        Dim doc As Document.Document = rpt.Document
+        Assert.EndsWith("$50.00", doc.Pages(0).Lines.Last(Function(l) l.Contains("TOTAL DUE")))
+        Assert.Matches("\[Error\] " & report & "\.\S*ReportStart.*header\.png", File.ReadAllText(APP_Common.LogFile))
+    End Sub
+
     ''' <summary>Items with no payout percent (flat-rate costing) are listed with their sale price:
     ''' past cut-off at price * qty, Sales Without Sales Price counting them in the quantity.</summary>
     <Fact>
