@@ -96,8 +96,9 @@ Public Class rptSalesExtConCostPer
             strSQL &= "ORDER BY Inventory.VendorName, txnDate, Desc1"
 
             objCommand = New SQLiteCommand(strSQL, SQLiteConn)
-            reader = objCommand.ExecuteReader()
-            ' The connection stays open because the reader feeds the report for the whole run.
+            reader = objCommand.ExecuteReader(CommandBehavior.CloseConnection)
+            ' The connection stays open because the reader feeds the report for the whole run;
+            ' closing the reader closes it.
             Me.DataSource = reader
             '----Set the text portion of the Header labels from the app.config
             lblMainHeader.Text = getAppSetting("SalesReportTitle")

@@ -465,9 +465,9 @@ Public Class rptSalesReport
             ' rows would split one vendor across several groups and pages.
             curQueryStr = curQueryStr & "ORDER BY VendorName, txnDate, Desc1"
 
-            salesDataReader = New SQLiteCommand(curQueryStr, dbConn).ExecuteReader()
+            salesDataReader = New SQLiteCommand(curQueryStr, dbConn).ExecuteReader(CommandBehavior.CloseConnection)
             ' The reader stays open and dbConn is not closed here, because the report pulls rows
-            ' from it after ReportStart returns.
+            ' from it after ReportStart returns; closing the reader closes dbConn.
             Me.DataSource = salesDataReader
 
             lblMainHeader.Text = APP_Config.getAppSetting("SalesReportTitle")

@@ -297,7 +297,7 @@ Public Class rptSalesReportCCFees
             comm.Parameters.AddWithValue("@EndDate", clsQBFunctions.FormatTextDate(rptEndDate))
             If StoreFilter <> 0 Then comm.Parameters.AddWithValue("@StoreNumber", StoreFilter)
 
-            dr = comm.ExecuteReader()
+            dr = comm.ExecuteReader(CommandBehavior.CloseConnection)
 
             'Register the datasource to the report
             Me.DataSource = dr

@@ -340,9 +340,9 @@ Public Class rptSalesReportWindowed
             If StoreFilter <> 0 Then
                 cmd.Parameters.AddWithValue("@StoreNumber", StoreFilter)
             End If
-            reader = cmd.ExecuteReader()
+            reader = cmd.ExecuteReader(CommandBehavior.CloseConnection)
             ' The reader is the report's data source for the whole run. Closing conn here would
-            ' end the rows the report reads.
+            ' end the rows the report reads; closing the reader closes conn.
             Me.DataSource = reader
 
 
