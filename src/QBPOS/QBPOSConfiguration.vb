@@ -341,6 +341,8 @@ Public Class QBPOSConfiguration
             myCombo.Size = New System.Drawing.Size(510, 25)
             myCombo.Location = New Point(25, 30)
             myCombo.Name = "combo1"
+            ' Only listed entries can be chosen; Button0_Click splits the chosen entry's text.
+            myCombo.DropDownStyle = ComboBoxStyle.DropDownList
             myGroupBox.Controls.Add(myCombo)
 
             myform.Controls.Add(myGroupBox)
@@ -402,6 +404,8 @@ Public Class QBPOSConfiguration
 
         Try
 
+            ' Cleared first, in case this object showed the form before.
+            Finished = False
             myform.Show()
             myform.Refresh()
 
@@ -413,7 +417,8 @@ Public Class QBPOSConfiguration
             QBPOSComputerName = txtQBComputerName.Text
             QBPOSCompanyName = txtQBCompanyName.Text
             QBPOSVersion = txtQBVersionNumber.Text
-            Return True
+            ' Only OK fills the boxes, so an empty computer name means Cancel or closing.
+            Return QBPOSComputerName <> ""
         Catch ex As Exception
             MsgBox("Problem loading data: " & ex.Message)
         End Try

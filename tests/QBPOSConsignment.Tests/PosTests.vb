@@ -242,4 +242,30 @@ Public Class PosTests
         Return True
     End Function
 
+    <Fact>
+    Public Sub ServerSelectionGivesEachPickAndFalseForTypedTextThenCancel()
+        File.Copy(_company, Path.Combine(Path.GetDirectoryName(_company), "Second Store.pos.xml"))
+        Dim pos As New QBPOS.QBPOSConfiguration
+        Dim computer As String = "", company As String = "", version As String = ""
+        For Each pick As String In {"Second Store", "Sample Store"}   ' the same object shows the form twice
+            Using ui As New DialogDriver(Function(f) PickServer(f, pick))
+                Assert.True(pos.ServerSelectDialog(computer, company, version, True))
+            End Using
+            Assert.Equal(pick, company)
+        Next
+        ' Text typed into the list is no listed server; Cancel then selects nothing.
+        Dim typed As Boolean = False, cancelled As Boolean = False
+        Using ui As New DialogDriver(Function(f) f.Text = "Select Server" AndAlso f.Visible AndAlso Not cancelled AndAlso
+                                         If(typed, Press(DirectCast(f.Controls("button2"), Button), cancelled),
+                                            TypeInto(f.Controls("Groupbox1").Controls("combo1"), Environment.MachineName) AndAlso Press(DirectCast(f.Controls("button1"), Button), typed))) With {.AnyModal = True}
+            Assert.False(pos.ServerSelectDialog(computer, company, version, True))
+            Assert.Equal({"Please select a POS server from the drop down."}, ui.Messages)
+        End Using
+    End Sub
+
+    Private Shared Function TypeInto(box As Control, text As String) As Boolean
+        box.Text = text
+        Return True
+    End Function
+
 End Class
