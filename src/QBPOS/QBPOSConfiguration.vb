@@ -138,7 +138,7 @@ Public Class QBPOSConfiguration
 
     ''' <summary>
     ''' Picks a server on this machine, prompting when the choice is unclear. It fills the ByRef
-    ''' values and the QB* settings when a local server is accepted.
+    ''' values and the QB* settings when a local server, or the only one on the network, is accepted.
     ''' </summary>
     Private Function ServerConnectLocal(ByVal AllowSelectDialogOnFail As Boolean, Optional ByRef QBPOSComputerName As String = "", Optional ByRef QBPOSCompanyName As String = "", Optional ByRef QBPOSVersion As String = "") As Boolean
         Try
@@ -191,6 +191,13 @@ Public Class QBPOSConfiguration
                             serverToUse = servernode.Item("ServerName").InnerText
                             companyToUse = servernode.Item("CompanyName").InnerText
                             serverVersion = servernode.Item("Version").InnerText
+                            QBPOSComputerName = serverToUse
+                            QBPOSCompanyName = companyToUse
+                            QBPOSVersion = serverVersion
+
+                            setAppSetting("QBComputerName", serverToUse)
+                            setAppSetting("QBCompanyName", companyToUse)
+                            setAppSetting("QBVersionNumber", serverVersion)
                             ServerConnectLocal = True
                         End If
                     Next
