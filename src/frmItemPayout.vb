@@ -20,9 +20,9 @@ Public Class frmItemPayout
                     'Anything else fall back to sales
                     rbSales.Checked = True
             End Select
-            ' The stored string is converted to Boolean. An empty or non-Boolean value throws, and
-            ' the empty Catch then skips every setting loaded after it.
-            chkApplyReceiptWideDiscountsToLines.Checked = APP_Config.getAppSetting("ApplyReceiptWideDiscountsToLines")
+            ' The stored string is converted to Boolean. An empty value leaves the box unchecked; a
+            ' non-Boolean value throws, and the empty Catch then skips every setting loaded after it.
+            If APP_Config.getAppSetting("ApplyReceiptWideDiscountsToLines") <> "" Then chkApplyReceiptWideDiscountsToLines.Checked = APP_Config.getAppSetting("ApplyReceiptWideDiscountsToLines")
             txtFixedPercentValue.Text = APP_Config.getAppSetting("GlobalItemPercentage")
 
             cmbPOSLevel.Text = APP_Config.getAppSetting("POSLevel")
@@ -41,7 +41,7 @@ Public Class frmItemPayout
                 Case Else
                     radCCPaymentReductionFromPayout.Checked = True
             End Select
-            chkSetJobOnVendorBills.Checked = APP_Config.getAppSetting("LinkBillLinesToCustomers")
+            If APP_Config.getAppSetting("LinkBillLinesToCustomers") <> "" Then chkSetJobOnVendorBills.Checked = APP_Config.getAppSetting("LinkBillLinesToCustomers")
         Catch ex As Exception
         End Try
     End Sub

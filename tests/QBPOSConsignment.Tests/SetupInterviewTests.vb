@@ -126,4 +126,25 @@ Public Class SetupInterviewTests
         Return CType(page.pStores.Controls("cmbStoreClass" & store), ComboBox)
     End Function
 
+    <Fact>
+    Public Sub ItemPayoutLoadsAndKeepsEverySettingWhenTheDiscountSettingIsEmpty()
+        FreshStart()
+        Dim stored As New Dictionary(Of String, String) From {{"ApplyReceiptWideDiscountsToLines", ""}, {"GlobalItemPercentage", "40"}, {"POSLevel", "Pro"},
+                                                              {"CreditCardFeePercent", "3"}, {"CCPaymentReductionFrom", "Price"}, {"LinkBillLinesToCustomers", "True"}}
+        For Each kv In stored
+            setAppSetting(kv.Key, kv.Value)
+        Next
+        Using page As New frmItemPayout
+            page.Show()
+            Assert.Equal({"40", "Pro", "3"}, {page.txtFixedPercentValue.Text, page.cmbPOSLevel.Text, page.txtCCPaymentReduction.Text})
+            Assert.True(page.radCCPaymentReductionFromPrice.Checked)
+            Assert.True(page.chkSetJobOnVendorBills.Checked)
+            page.SaveSettings()
+        End Using
+        stored("ApplyReceiptWideDiscountsToLines") = "False"
+        For Each kv In stored
+            Assert.Equal(kv.Value, getAppSetting(kv.Key))
+        Next
+    End Sub
+
 End Class
