@@ -31,14 +31,14 @@ Public Class QBFSConfiguration
             'Check for Premier Versions of Quickbooks
             Dim QBKey As RegistryKey
             ' Editions are recognised by the subkey names under each version key. Machine-wide
-            ' installs are checked first.
+            ' installs are checked first; a missing machine-wide key counts as no versions.
             QBKey = Registry.LocalMachine.OpenSubKey("SOFTWARE\Intuit\QuickBooks", False)
 
-            Dim VersionSubKeys() As String = QBKey.GetSubKeyNames
+            Dim VersionSubKeys() As String = If(QBKey Is Nothing, New String() {}, QBKey.GetSubKeyNames)
             Dim StateSubKeys() As String
             ' Any one matching subkey is enough. The loop keeps scanning, but nothing sets the
             ' flag back to False.
-            For x As Integer = 0 To QBKey.SubKeyCount - 1
+            For x As Integer = 0 To VersionSubKeys.Length - 1
                 Dim QBVersionKey As RegistryKey
                 QBVersionKey = Registry.LocalMachine.OpenSubKey(String.Format("SOFTWARE\Intuit\QuickBooks\{0}", VersionSubKeys(x)), False)
                 StateSubKeys = QBVersionKey.GetSubKeyNames

@@ -255,4 +255,19 @@ Public Class FinancialTests
                      bill.SelectNodes("ExpenseLineRet").Cast(Of XmlNode).Select(Function(l) l.SelectSingleNode("Memo").InnerText & "|" & l.SelectSingleNode("Amount").InnerText))
     End Sub
 
+    <Fact>
+    Public Sub ConnectionTestFindsQuickBooksRegisteredForTheUserAlone()
+        Prepare(False)
+        Const key As String = "SOFTWARE\Intuit\QuickBooks"
+        Assert.Null(Microsoft.Win32.Registry.LocalMachine.OpenSubKey(key))   ' no machine-wide install here
+        Microsoft.Win32.Registry.CurrentUser.CreateSubKey(key & "\99.0\pro").Close()
+        Try
+            Dim found As Boolean
+            Assert.True(New QBFS.QBFSConfiguration().TestFSConnection(APP_Config.getAppSetting("QBWFileLoc"), found))
+            Assert.True(found)
+        Finally
+            Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree(key & "\99.0")
+        End Try
+    End Sub
+
 End Class
