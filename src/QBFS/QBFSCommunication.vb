@@ -125,13 +125,15 @@ Public Class QBFSCommunication
         Dim appName As String = cAppName
 
         Dim response As String = String.Empty
+        Dim processor As Interop.QBXMLRP2.RequestProcessor2 = Nothing
+        Dim ticket As String = ""
 
         Try
             ' Uses its own processor, separate from this instance's connection and ticket.
-            Dim processor As New Interop.QBXMLRP2.RequestProcessor2
+            processor = New Interop.QBXMLRP2.RequestProcessor2
             processor.OpenConnection(appID, appName)
             ' An empty file name attaches to whichever company file is open in QuickBooks.
-            Dim ticket As String = processor.BeginSession("", Interop.QBXMLRP2.QBFileMode.qbFileOpenDoNotCare)
+            ticket = processor.BeginSession("", Interop.QBXMLRP2.QBFileMode.qbFileOpenDoNotCare)
             response = processor.GetCurrentCompanyFileName(ticket)
             processor.EndSession(ticket)
             processor.CloseConnection()
@@ -141,6 +143,12 @@ Public Class QBFSCommunication
             If LCase(ex.Message) = "could not start quickbooks." Then
                 MsgBox("Could not find an open QuickBooks Financial company file.  Please make sure that you have opened QuickBooks Financial and have logged in to your Company File and try again.", , "Error connecting to QuickBooks")
             End If
+            ' Releases the session and connection opened before the failure.
+            Try
+                If ticket <> "" Then processor.EndSession(ticket)
+                processor.CloseConnection()
+            Catch
+            End Try
         End Try
         Return response
     End Function

@@ -99,9 +99,8 @@ Public Class QBFSConfiguration
                 Return False
             End If
 
+            Dim qbxmlrp As Interop.QBXMLRP2.RequestProcessor2 = Nothing
             Try
-                Dim qbxmlrp As Interop.QBXMLRP2.RequestProcessor2
-
                 qbxmlrp = New Interop.QBXMLRP2.RequestProcessor2
 
                 qbxmlrp.OpenConnection(cAppID, cAppName)
@@ -127,7 +126,13 @@ Public Class QBFSConfiguration
 
             Catch ex As Exception
                 response = ex.Message & ": " & response
-                ' Any SDK failure leaves the function value at False.
+                ' Any SDK failure leaves the function value at False, after the session and
+                ' connection it opened are released.
+                Try
+                    If ticket <> "" Then qbxmlrp.EndSession(ticket)
+                    qbxmlrp.CloseConnection()
+                Catch
+                End Try
                 Exit Function
             End Try
 

@@ -30,20 +30,22 @@ Public Class QBPOSConfiguration
             End If
 
             Dim authstep As Integer = 0
+            Dim RP As Interop.QBPOSXMLRPLIB.RequestProcessor = Nothing
+            Dim ticket As String = ""
 
             Try
                 'Request Processor  http://developer.intuit.com/IDN/QuickBooksPOS2012/htmlhelp/filelist.htm 
 
                 authstep = 1
                 ' authstep records progress so the failure message shows which call threw.
-                Dim RP As New Interop.QBPOSXMLRPLIB.RequestProcessor
+                RP = New Interop.QBPOSXMLRPLIB.RequestProcessor
 
                 authstep = 2
                 'Open Connection to Point of Sale by specifying an App ID and App Name.
                 RP.OpenConnection(cAppID, cAppName)
                 authstep = 3
                 'Start a Session on the underlying QuickBooks file.
-                Dim ticket As String = RP.BeginSession(attachparms)
+                ticket = RP.BeginSession(attachparms)
                 authstep = 4
                 Try
                     'Set the correct XML message set version so QuickBooks understands your request
@@ -120,7 +122,13 @@ Public Class QBPOSConfiguration
                 MsgBox("test to open pos inventory file failed. " & ex.Message & ": " & results & attachparms & " Auth Step = " & authstep)
                 WriteLocalLog("TestPOSConnection test to open pos inventory file failed. " & ex.Message & ": " & results & attachparms & " Auth Step = " & authstep, "Info")
 
-                ' Exit Function returns False here.
+                ' Exit Function returns False here, after the session and connection opened are
+                ' released.
+                Try
+                    If ticket <> "" Then RP.EndSession(ticket)
+                    RP.CloseConnection()
+                Catch
+                End Try
                 Exit Function
             End Try
 
