@@ -90,6 +90,7 @@ Public Class frmCompany
                     If getAppSetting("QBWFileLoc") <> txtQBWFileLoc.Text Then
                         txtQBWFileLoc.Text = getAppSetting("QBWFileLoc")
                     End If
+                    SetQBbtnStatus()
                 End If
             Catch ex As Exception
                 Try
@@ -106,6 +107,7 @@ Public Class frmCompany
 
         If OpenFileDialog1.ShowDialog = Windows.Forms.DialogResult.OK Then
             txtQBWFileLoc.Text = OpenFileDialog1.FileName
+            SetQBbtnStatus()
         End If
 
         OpenFileDialog1.Dispose()
@@ -115,6 +117,8 @@ Public Class frmCompany
     Private Sub btnSetQBWFile_Click(sender As Object, e As EventArgs) Handles btnSetQBWFile.Click
         Dim QBFSComm As New QBFS.QBFSCommunication()
         txtQBWFileLoc.Text = QBFSComm.GetOpenCompanyName
+        QBFSComm.Close()
+        SetQBbtnStatus()
     End Sub
 
     'Opens the QBPOS server selection form in order to locate desired QBPOS company
@@ -156,6 +160,7 @@ Public Class frmCompany
             If getAppSetting("QBWFileLoc") <> txtQBWFileLoc.Text Then
                 txtQBWFileLoc.Text = getAppSetting("QBWFileLoc")
             End If
+            SetQBbtnStatus()
         Else
             MsgBox("Nothing selected")
         End If
