@@ -30,20 +30,22 @@ Public Class QBPOSConfiguration
             End If
 
             Dim authstep As Integer = 0
+            Dim RP As Interop.QBPOSXMLRPLIB.RequestProcessor = Nothing
+            Dim ticket As String = ""
 
             Try
                 'Request Processor  http://developer.intuit.com/IDN/QuickBooksPOS2012/htmlhelp/filelist.htm 
 
                 authstep = 1
                 ' authstep records progress so the failure message shows which call threw.
-                Dim RP As New Interop.QBPOSXMLRPLIB.RequestProcessor
+                RP = New Interop.QBPOSXMLRPLIB.RequestProcessor
 
                 authstep = 2
                 'Open Connection to Point of Sale by specifying an App ID and App Name.
                 RP.OpenConnection(cAppID, cAppName)
                 authstep = 3
                 'Start a Session on the underlying QuickBooks file.
-                Dim ticket As String = RP.BeginSession(attachparms)
+                ticket = RP.BeginSession(attachparms)
                 authstep = 4
                 Try
                     'Set the correct XML message set version so QuickBooks understands your request
@@ -120,7 +122,13 @@ Public Class QBPOSConfiguration
                 MsgBox("test to open pos inventory file failed. " & ex.Message & ": " & results & attachparms & " Auth Step = " & authstep)
                 WriteLocalLog("TestPOSConnection test to open pos inventory file failed. " & ex.Message & ": " & results & attachparms & " Auth Step = " & authstep, "Info")
 
-                ' Exit Function returns False here.
+                ' Exit Function returns False here, after the session and connection opened are
+                ' released.
+                Try
+                    If ticket <> "" Then RP.EndSession(ticket)
+                    RP.CloseConnection()
+                Catch
+                End Try
                 Exit Function
             End Try
 
@@ -138,7 +146,7 @@ Public Class QBPOSConfiguration
 
     ''' <summary>
     ''' Picks a server on this machine, prompting when the choice is unclear. It fills the ByRef
-    ''' values and the QB* settings when a local server is accepted.
+    ''' values and the QB* settings when a local server, or the only one on the network, is accepted.
     ''' </summary>
     Private Function ServerConnectLocal(ByVal AllowSelectDialogOnFail As Boolean, Optional ByRef QBPOSComputerName As String = "", Optional ByRef QBPOSCompanyName As String = "", Optional ByRef QBPOSVersion As String = "") As Boolean
         Try
@@ -191,6 +199,13 @@ Public Class QBPOSConfiguration
                             serverToUse = servernode.Item("ServerName").InnerText
                             companyToUse = servernode.Item("CompanyName").InnerText
                             serverVersion = servernode.Item("Version").InnerText
+                            QBPOSComputerName = serverToUse
+                            QBPOSCompanyName = companyToUse
+                            QBPOSVersion = serverVersion
+
+                            setAppSetting("QBComputerName", serverToUse)
+                            setAppSetting("QBCompanyName", companyToUse)
+                            setAppSetting("QBVersionNumber", serverVersion)
                             ServerConnectLocal = True
                         End If
                     Next
@@ -341,6 +356,8 @@ Public Class QBPOSConfiguration
             myCombo.Size = New System.Drawing.Size(510, 25)
             myCombo.Location = New Point(25, 30)
             myCombo.Name = "combo1"
+            ' Only listed entries can be chosen; Button0_Click splits the chosen entry's text.
+            myCombo.DropDownStyle = ComboBoxStyle.DropDownList
             myGroupBox.Controls.Add(myCombo)
 
             myform.Controls.Add(myGroupBox)
@@ -402,6 +419,8 @@ Public Class QBPOSConfiguration
 
         Try
 
+            ' Cleared first, in case this object showed the form before.
+            Finished = False
             myform.Show()
             myform.Refresh()
 
@@ -413,7 +432,8 @@ Public Class QBPOSConfiguration
             QBPOSComputerName = txtQBComputerName.Text
             QBPOSCompanyName = txtQBCompanyName.Text
             QBPOSVersion = txtQBVersionNumber.Text
-            Return True
+            ' Only OK fills the boxes, so an empty computer name means Cancel or closing.
+            Return QBPOSComputerName <> ""
         Catch ex As Exception
             MsgBox("Problem loading data: " & ex.Message)
         End Try
