@@ -65,14 +65,14 @@ Public Partial Class rptDepartmentSalesReport
 
             If CBool(APP_Config.getAppSetting("EnableMaxDiscount")) = True Then
                 MaxDiscount = CDec(APP_Config.getAppSetting("MaxDiscount") / 100)
-                ' The cap compares the whole discount, line discount plus markdown from the
-                ' inventory price, with MaxDiscount as a fraction. With MaxDiscount 30, InvPrice
-                ' 100, Price 70, ItemTotalDiscount 20 and qty 1, the ratio is (20 + 30) / 100 =
-                ' 0.5, so Price becomes 70 + 20 / 1 = 90. The branches below subtract the 20
-                ' again, leaving 70, the capped amount. The InvPrice check keeps the ratio from
-                ' dividing by zero.
-                If InvPrice <> 0 AndAlso CDec(((CDec(ItemTotalDiscount) + (InvPrice - Math.Abs(Price))) / InvPrice)) > MaxDiscount Then
-                    Price = ((1 - MaxDiscount) * InvPrice) + ItemTotalDiscount / (Math.Abs(CDbl(fldQty.Text)))
+                ' The cap compares the whole discount per unit, line discount per unit plus
+                ' markdown from the inventory price, with MaxDiscount as a fraction. With
+                ' MaxDiscount 30, InvPrice 100, Price 70, ItemTotalDiscount 20 and qty 1, the ratio
+                ' is (20 + 30) / 100 = 0.5, so Price becomes 70 + 20 / 1 = 90. The branches below
+                ' subtract the 20 again, leaving 70, the capped amount. The InvPrice check keeps
+                ' the ratio from dividing by zero; a zero qty has no discount per unit.
+                If InvPrice <> 0 AndAlso CDec(((If(CDbl(fldQty.Text) = 0, 0, CDbl(ItemTotalDiscount) / Math.Abs(CDbl(fldQty.Text))) + (InvPrice - Math.Abs(Price))) / InvPrice)) > MaxDiscount Then
+                    Price = ((1 - MaxDiscount) * InvPrice) + If(CDbl(fldQty.Text) = 0, 0, ItemTotalDiscount / (Math.Abs(CDbl(fldQty.Text))))
                 End If
             End If
 
@@ -89,11 +89,11 @@ Public Partial Class rptDepartmentSalesReport
             End If
             Dim CreditCardPercentDeduction As Decimal
             If IsNumeric(APP_Config.getAppSetting("CreditCardFeePercent")) = True Then
-                If clsQBFunctions.IsNull(Me.DataLayer.Fields("TenderType").Value, 0) = "Credit Card" Then
+                If clsQBFunctions.IsNull(Me.DataLayer.Fields("TenderType").Value, "") = "Credit Card" Then
                     ' The fee is a percent of the net unit price. With a 3 percent fee, Price 50,
                     ' ItemTotalDiscount 10 and qty 2, the deduction is 0.03 * (50 - 10 / 2) = 1.35
                     ' per unit. It uses Price after any discount cap.
-                    CreditCardPercentDeduction = CDec((CDbl(APP_Config.getAppSetting("CreditCardFeePercent")) / 100 * (CDbl(Price) - (CDbl(ItemTotalDiscount) / Math.Abs(CDbl(fldQty.Text))))))
+                    CreditCardPercentDeduction = CDec((CDbl(APP_Config.getAppSetting("CreditCardFeePercent")) / 100 * (CDbl(Price) - If(CDbl(fldQty.Text) = 0, 0, CDbl(ItemTotalDiscount) / Math.Abs(CDbl(fldQty.Text))))))
                 Else
                     CreditCardPercentDeduction = 0
                 End If
@@ -261,9 +261,9 @@ Public Partial Class rptDepartmentSalesReport
                 End If
             ElseIf ReceiptType = "SalesOrder" Then
                 ' These rows come from the UNION ALL half of the query: a deposit against a sales
-                ' order, dated by the deposit. The payout is TenderTotal times TotalWeight, and is
-                ' also multiplied by the ConCostPer percent only when ConCost is zero. A null
-                ' TotalWeight counts as 1.
+                ' order, dated by the deposit. When ConCost is zero the payout is TenderTotal times
+                ' TotalWeight times the ConCostPer percent, a null TotalWeight counting as 1;
+                ' otherwise ConCost per unit times qty, as on the other rows.
                 fldItemName.Text = String.Format("{0} dep on SO#{1}", fldItemName.Text, Me.DataLayer.Fields("TxnNumber").Value)
 
                 If APP_Config.getAppSetting("HowToCalcPer").ToLower = "inv" Then
@@ -275,7 +275,7 @@ Public Partial Class rptDepartmentSalesReport
                 If (CDbl(fldSaleCost.Text) = 0) Then
                     fldSaleCost.Text = CDbl(clsQBFunctions.IsNull(Me.DataLayer.Fields("TenderTotal").Value, 0)) * clsQBFunctions.IsNull(Me.DataLayer.Fields("TotalWeight").Value, 1) * (CDec(ConCostPer) / 100)
                 Else
-                    fldSaleCost.Text = CDbl(clsQBFunctions.IsNull(Me.DataLayer.Fields("TenderTotal").Value, 0)) * clsQBFunctions.IsNull(Me.DataLayer.Fields("TotalWeight").Value, 1)
+                    fldSaleCost.Text = CDbl(fldSaleCost.Text) * CDbl(fldQty.Text)
                 End If
             End If
 
@@ -460,10 +460,10 @@ Public Partial Class rptDepartmentSalesReport
             End If
 
             'Execute the reader and store the results in a data reader.
-            RST = dbCommand.ExecuteReader
+            RST = dbCommand.ExecuteReader(CommandBehavior.CloseConnection)
 
             ' The reader stays open as the data source because the report reads rows while it
-            ' prints, so the connection is not closed here.
+            ' prints, so the connection is not closed here; closing the reader closes it.
             Me.DataSource = RST
 
             lblMainHeader.Text = APP_Config.getAppSetting("SalesReportTitle")

@@ -25,7 +25,7 @@ Public Class rptDetailedSalesReport
 
         ' When this setting is on, ALU is shown in place of the item number.
         If APP_Config.getAppSetting("UseALUOverItemNum") = True Then
-            fldItemNum.Text = DataLayer.Fields("ALU").Value
+            fldItemNum.Text = clsQBFunctions.IsNull(DataLayer.Fields("ALU").Value, "")
         End If
 
         strTenderType = clsQBFunctions.IsNull(DataLayer.Fields("TenderType").Value, "")
@@ -59,12 +59,13 @@ Public Class rptDetailedSalesReport
             ' to hold the card fee amount.
             dblCCFeePercent = APP_Config.getAppSetting("MaxDiscount") / 100
             If dblPer <> 0 Then
-                ' Total markdown as a fraction of inventory price. For example, InvPrice 20, Price
-                ' 15 and discount 1 give (1 + 5) / 20 = 0.30; with MaxDiscount 25 that exceeds
-                ' 0.25, so the price becomes 0.75 * 20 + 1 / qty.
-                If ((dblDiscount + (dblPer - Math.Abs(dblPrice))) / dblPer) > dblCCFeePercent Then
+                ' Markdown per unit as a fraction of inventory price. For example, InvPrice 20,
+                ' Price 15, discount 1 and qty 1 give (1 + 5) / 20 = 0.30; with MaxDiscount 25 that
+                ' exceeds 0.25, so the price becomes 0.75 * 20 + 1 / qty. A zero qty has no
+                ' discount per unit.
+                If ((If(CDbl(fldQty.Text) = 0, 0, dblDiscount / Math.Abs(CDbl(fldQty.Text))) + (dblPer - Math.Abs(dblPrice))) / dblPer) > dblCCFeePercent Then
 
-                    dblPrice = (1 - dblCCFeePercent) * dblPer + (dblDiscount / Math.Abs(CDbl(fldQty.Text)))
+                    dblPrice = (1 - dblCCFeePercent) * dblPer + If(CDbl(fldQty.Text) = 0, 0, dblDiscount / Math.Abs(CDbl(fldQty.Text)))
                 End If
             End If
         End If
@@ -82,12 +83,13 @@ Public Class rptDetailedSalesReport
         End If
         '****10/6
         If IsNumeric(APP_Config.getAppSetting("CreditCardFeePercent")) Then
-            If clsQBFunctions.IsNull(DataLayer.Fields("TenderType").Value, 0) = "Credit Card" Then
+            If clsQBFunctions.IsNull(DataLayer.Fields("TenderType").Value, "") = "Credit Card" Then
                 dblCCFeePercent = APP_Config.getAppSetting("CreditCardFeePercent")
                 dblCCFeePercent = dblCCFeePercent / 100
                 ' The fee is per unit, on price less the per-unit discount. For example, fee 3,
-                ' price 10, discount 2 and qty 2 give 0.03 * (10 - 1) = 0.27.
-                dblCCFeePercent = dblCCFeePercent * (dblPrice - (dblDiscount / Math.Abs(CDbl(fldQty.Text))))
+                ' price 10, discount 2 and qty 2 give 0.03 * (10 - 1) = 0.27. A zero qty has no
+                ' discount per unit.
+                dblCCFeePercent = dblCCFeePercent * (dblPrice - If(CDbl(fldQty.Text) = 0, 0, dblDiscount / Math.Abs(CDbl(fldQty.Text))))
             Else
                 dblCCFeePercent = 0
             End If
@@ -300,8 +302,8 @@ Public Class rptDetailedSalesReport
         strSQL = strSQL & "Order By Inventory.VendorName, Sales.txnDate, Sales.Desc1;"
 
         ' The open reader is the report's data source, so the connection must stay open while the
-        ' report runs.
-        sdrResults = New SQLiteCommand(strSQL, conn).ExecuteReader
+        ' report runs; closing the reader closes it.
+        sdrResults = New SQLiteCommand(strSQL, conn).ExecuteReader(CommandBehavior.CloseConnection)
         Me.DataSource = sdrResults
 
         lblMainHeader.Text = APP_Config.getAppSetting("SalesReportTitle")

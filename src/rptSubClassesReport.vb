@@ -79,13 +79,14 @@ Public Class rptSubClassesReport
                 maxDiscount = APP_Config.getAppSetting("MaxDiscount") / 100
                 'skip the check when inPrice is zero.
                 If inPrice <> 0 Then
-                    ' The discount fraction is (line discount + markdown from the inventory price)
-                    ' / inventory price. Above the limit, the unit price is reset so that the
-                    ' later price × qty − line discount nets (1 − max) × inventory price per unit.
+                    ' The discount fraction is (line discount / |qty| + markdown from the inventory
+                    ' price) / inventory price, a zero qty having no discount per unit. Above the
+                    ' limit, the unit price is reset so that the later price × qty − line discount
+                    ' nets (1 − max) × inventory price per unit.
                     ' For example, inventory price 100, limit 0.2, qty 2, line discount 10 gives
                     ' 80 + 10/2 = 85, and 85 × 2 − 10 = 160 = 80 × 2.
-                    If ((lineCost + (inPrice - (Math.Abs(priceToUse)))) / inPrice) > maxDiscount Then
-                        priceToUse = ((1 - maxDiscount) * inPrice) + (lineCost / Math.Abs(CDbl(fldQty.Text)))
+                    If ((If(CDbl(fldQty.Text) = 0, 0, lineCost / Math.Abs(CDbl(fldQty.Text))) + (inPrice - (Math.Abs(priceToUse)))) / inPrice) > maxDiscount Then
+                        priceToUse = ((1 - maxDiscount) * inPrice) + If(CDbl(fldQty.Text) = 0, 0, lineCost / Math.Abs(CDbl(fldQty.Text)))
                     End If
                 End If
             End If
@@ -104,11 +105,11 @@ Public Class rptSubClassesReport
             End If
 
             If IsNumeric(APP_Config.getAppSetting("CreditCardFeePercent")) Then
-                If IsNull(DataLayer.Fields("TenderType").Value, 0) = "Credit Card" Then
+                If IsNull(DataLayer.Fields("TenderType").Value, "") = "Credit Card" Then
                     ' The fee is taken on the net unit price (price − line discount / |qty|). For
                     ' example, 3% with price 50, discount 10 and qty 2 gives 0.03 × 45 = 1.35 per
                     ' unit.
-                    CCDiscount = CDec(APP_Config.getAppSetting("CreditCardFeePercent") / 100 * (priceToUse - (lineCost / Math.Abs(CDbl(fldQty.Text)))))
+                    CCDiscount = CDec(APP_Config.getAppSetting("CreditCardFeePercent") / 100 * (priceToUse - If(CDbl(fldQty.Text) = 0, 0, lineCost / Math.Abs(CDbl(fldQty.Text)))))
                 Else
                     CCDiscount = 0
                 End If
@@ -295,7 +296,7 @@ Public Class rptSubClassesReport
                     ' a Null Total Weight counts as 1
                     fldSaleCost.Text = CDbl(IsNull(DataLayer.Fields("TenderTotal").Value, 0)) * IsNull(DataLayer.Fields("TotalWeight").Value, 1) * (CostPercent / 100)
                 Else
-                    fldSaleCost.Text = CDbl(IsNull(DataLayer.Fields("TenderTotal").Value, 0)) * IsNull(DataLayer.Fields("TotalWeight").Value, 1)
+                    fldSaleCost.Text = CDbl(fldSaleCost.Text) * CDbl(fldQty.Text)
                 End If
 
             End If
@@ -499,8 +500,8 @@ Public Class rptSubClassesReport
                 SQL = SQL + "ORDER BY Inventory.VendorName, ClassName, txnDate, Inventory.Desc1"
             End If
             ' The reader stays open as the data source, so the connection has to stay open while
-            ' the report runs.
-            rData = New SQLiteCommand(SQL, conn).ExecuteReader
+            ' the report runs; closing the reader closes it.
+            rData = New SQLiteCommand(SQL, conn).ExecuteReader(CommandBehavior.CloseConnection)
             Me.DataSource = rData
 
             'Some static data control

@@ -245,4 +245,50 @@ Public Class ReportTests
         Assert.Matches("TOTAL DUE:\s+3\s", lena.Lines.Last(Function(l) l.Contains("TOTAL DUE")))
     End Sub
 
+    ''' <summary>MaxDiscount 20 on two units at 100 with 30 off the line (15% a unit) leaves the line
+    ''' at 170, paying 85; a zero-quantity card sale adds nothing, a sale without tender its 50.</summary>
+    <Theory>
+    <InlineData("rptDepartmentSalesReport", "TOTAL DUE")>
+    <InlineData("rptDetailedSalesReport", "TOTAL DUE")>
+    <InlineData("rptSubClassesReport", "TOTAL:")>
+    Public Sub DiscountCapComparesTheDiscountPerUnit(report As String, totalLabel As String)
+        ImportSample("EnableMaxDiscount=True", "MaxDiscount=20", "CreditCardFeePercent=3")
+        Exec("DELETE FROM Sales")
+        Exec("INSERT INTO Inventory (ListID, VendorName, ConCostPer, ConCost, Price, Desc1, ItemNumber, DepartmentName) VALUES ('T1', 'Test Vendor', 50, 0, 100, 'Test Item', 9001, 'Furniture')")
+        Exec("INSERT INTO Sales (ListID, ItemListID, LineNumber, TxnDate, ItemNumber, Desc1, Price, Qty, ItemTotalDiscount, TenderType, TenderTotal, SalesReceiptType, HistoryDocStatus) VALUES ('S1', 'T1', '1', '2026-11-10', 9001, 'Test Item', 100, 2, 30, 'Cash', 170, 'Sales', 'Regular'), ('S2', 'T1', '1', '2026-11-11', 9001, 'Test Item', 100, 0, 0, 'Credit Card', 0, 'Sales', 'Regular'), ('S3', 'T1', '1', '2026-11-12', 9001, 'Test Item', 100, 1, 0, NULL, 100, 'Sales', 'Regular')")
+        Dim rpt As Object = Activator.CreateInstance(GetType(frmMain).Assembly.GetType("QBPOSConsignment." & report))
+        rpt.rptStartDate = #11/1/2026#
+        rpt.rptEndDate = #11/30/2026#
+        rpt.Run()
+        Dim doc As Document.Document = rpt.Document
+        Assert.Contains("$170.00", PageText(doc, 1))
+        Assert.EndsWith("$135.00", doc.Pages(0).Lines.Last(Function(l) l.Contains(totalLabel)))
+    End Sub
+
+    ''' <summary>Landscape Report with ALU in place of the item number, on a sale without an ALU.</summary>
+    <Fact>
+    Public Sub LandscapeReportTakesASaleWithoutALU()
+        ImportSample("UseALUOverItemNum=True")
+        Exec("UPDATE Sales SET ALU = NULL WHERE ItemListID = '5000000000000000301'")
+        Dim rpt As New rptDetailedSalesReport With {.rptStartDate = #11/1/2026#, .rptEndDate = #11/30/2026#}
+        rpt.Run()
+        Assert.Contains("Wool Coat", PageText(rpt.Document, 1))
+        Assert.Contains("SS-1002", PageText(rpt.Document, 1))
+    End Sub
+
+    ''' <summary>A sales-order deposit on an item with a fixed cost (15) pays that cost, not the deposit.</summary>
+    <Theory>
+    <InlineData("rptDepartmentSalesReport")>
+    <InlineData("rptSubClassesReport")>
+    Public Sub SalesOrderDepositPaysTheFixedCost(report As String)
+        ImportSample("ProcessSalesOrders=True")
+        Exec("UPDATE Inventory SET ConCost = 15 WHERE ListID = '5000000000000000306'")
+        Dim rpt As Object = Activator.CreateInstance(GetType(frmMain).Assembly.GetType("QBPOSConsignment." & report))
+        rpt.rptStartDate = #11/1/2026#
+        rpt.rptEndDate = #11/30/2026#
+        rpt.Run()
+        Dim doc As Document.Document = rpt.Document
+        Assert.EndsWith("$15.00", doc.Pages(2).Lines.Single(Function(l) l.Contains("dep on SO#")))
+    End Sub
+
 End Class
