@@ -61,9 +61,9 @@ Public Class rptPastCutOff
             cmdReport.Parameters.AddWithValue("@StartDate", clsQBFunctions.FormatTextDate(rptStartDate))
             cmdReport.Parameters.AddWithValue("@EndDate", clsQBFunctions.FormatTextDate(rptEndDate))
 
-            rptDL = cmdReport.ExecuteReader
+            rptDL = cmdReport.ExecuteReader(CommandBehavior.CloseConnection)
             ' The open reader becomes the report's data source, so the rows are read while the
-            ' report runs.
+            ' report runs; closing the reader closes the connection.
             Me.DataSource = rptDL
 
             ' A one-day range shows a single date and not a "To" range.
@@ -74,7 +74,9 @@ Public Class rptPastCutOff
             End If
 
         Catch ex As Exception
-
+            ' The caller shows the error in place of an empty report.
+            conn.Close()
+            Throw
         End Try
 
     End Sub
@@ -124,20 +126,26 @@ Public Class rptPastCutOff
 
             If BackRatio = 0 Then
                 Me.fldPrice.Text = Me.fldPrice.Text * Me.fldQty.Text
+                ' Returns count against the totals, as in the branches below.
+                If FolderType = "Return" Then
+                    Me.fldQty.Text = CInt(Me.fldQty.Text) * -1
+                    Me.fldPrice.Text = CDbl(Me.fldPrice.Text) * -1
+                End If
                 TotQty = TotQty + Me.fldQty.Text
                 TotPrice = TotPrice + Me.fldPrice.Text
+                Me.fldPrice.Text = FormatCurrency(Me.fldPrice.Text, 2, TriState.True, TriState.True, TriState.True)
                 Exit Sub
             End If
 
             If APP_Config.getAppSetting("EnableMaxDiscount") Then
                 Per = APP_Config.getAppSetting("MaxDiscount") / 100
                 If invPrice <> 0 Then
-                    ' Caps the discount at MaxDiscount percent of the inventory price. With
-                    ' invPrice 20, Price 12, Disc 2, qty 2 and a 30% cap: (2 + 8) / 20 = 0.5 >
+                    ' Caps the discount per unit at MaxDiscount percent of the inventory price. With
+                    ' invPrice 20, Price 12, Disc 2, qty 2 and a 30% cap: (2 / 2 + 8) / 20 = 0.45 >
                     ' 0.3, so Price becomes 0.7 * 20 + 2 / 2 = 15. The line later totals 15 * 2 -
-                    ' 2 = 28, which is 14 per item.
-                    If (Disc + (invPrice - Math.Abs(Price))) / invPrice > Per Then
-                        Price = (1 - Per) * invPrice + Disc / Math.Abs(CDbl(Me.fldQty.Text))
+                    ' 2 = 28, which is 14 per item. A zero qty has no discount per unit.
+                    If (If(CDbl(Me.fldQty.Text) = 0, 0, Disc / Math.Abs(CDbl(Me.fldQty.Text))) + (invPrice - Math.Abs(Price))) / invPrice > Per Then
+                        Price = (1 - Per) * invPrice + If(CDbl(Me.fldQty.Text) = 0, 0, Disc / Math.Abs(CDbl(Me.fldQty.Text)))
                     End If
                 End If
             End If

@@ -265,6 +265,22 @@ Public Class ReportTests
         Assert.EndsWith("$135.00", doc.Pages(0).Lines.Last(Function(l) l.Contains(totalLabel)))
     End Sub
 
+    ''' <summary>Past cut-off rows of an item without a percent are priced as currency, a return
+    ''' counting against the total; a failing query shows no empty report.</summary>
+    <Fact>
+    Public Sub PastCutOffPricesItemsWithoutPercentAndReportsFailures()
+        ImportSample("CutOffNumber=60", "HowToCalcCost=flatrate")
+        Exec("DELETE FROM Sales")
+        Exec("INSERT INTO Inventory (ListID, VendorName, ConCostPer, ConCost, Price, Desc1, ItemNumber, DepartmentName) VALUES ('T1', 'Test Vendor', 0, 0, 30, 'Test Item', 9001, 'Toys')")
+        Exec("INSERT INTO Sales (ListID, ItemListID, LineNumber, TxnDate, ItemNumber, Desc1, Price, Qty, SalesReceiptType, HistoryDocStatus, PastCutOff) VALUES ('S1', 'T1', '1', '2026-11-10', 9001, 'Test Item', 30, 2, 'Sales', 'Regular', 1), ('S2', 'T1', '1', '2026-11-12', 9001, 'Test Item', 30, 1, 'Return', 'Regular', 1)")
+        Dim text = PageText(ClickMain("btnPastCutOff_Click").Single(), 1)
+        Assert.Matches("Test Item\s+2\s+\$60\.00", text)
+        Assert.Matches("Test Item\s+-1\s+\(\$30\.00\)", text)
+        Assert.Matches("TOTAL Sales:\s+1\s+\$30\.00", text)
+        File.WriteAllText(New SQLiteConnectionStringBuilder(APP_Common.curDatabase).DataSource, "damaged")
+        Assert.Empty(ClickMain("btnPastCutOff_Click"))
+    End Sub
+
     ''' <summary>Landscape Report with ALU in place of the item number, on a sale without an ALU.</summary>
     <Fact>
     Public Sub LandscapeReportTakesASaleWithoutALU()
