@@ -24,7 +24,10 @@ Public Class rptProfitability
         conn.Open()
 
         strSQL = "SELECT SUM(Sales.Qty) AS Qty, SUM(Sales.Price * Sales.Qty) AS Price, SUM(Sales.ItemTotalDiscount) as ItemTotalDiscount, "
-        strSQL &= "Inventory.DepartmentName AS DepartmentName, Inventory.DepartmentCode AS DepartmentCode, Inventory.ConCostPer AS ConCostPer, Inventory.ConCost AS ConCost "
+        strSQL &= "Inventory.DepartmentName AS DepartmentName, Inventory.DepartmentCode AS DepartmentCode, Inventory.ConCostPer AS ConCostPer, Inventory.ConCost AS ConCost, "
+        ' Each item's own cost, summed: its percent of the net line, or with no percent its fixed
+        ' cost per unit.
+        strSQL &= "SUM(CASE WHEN Inventory.ConCostPer = 0 THEN Inventory.ConCost * Sales.Qty ELSE Inventory.ConCostPer / 100.0 * (Sales.Price * Sales.Qty - IFNULL(Sales.ItemTotalDiscount, 0)) END) AS ItemCost "
         strSQL &= "FROM Sales INNER JOIN Inventory ON Sales.ItemListID = Inventory.ListID "
         strSQL &= "WHERE @StartDate <= Sales.txnDate AND @EndDate >= Sales.txnDate "
         strSQL &= "GROUP By Inventory.DepartmentName "
@@ -32,7 +35,7 @@ Public Class rptProfitability
         Dim cmd As New SQLiteCommand(strSQL, conn)
         cmd.Parameters.AddWithValue("@StartDate", clsQBFunctions.FormatTextDate(rptStartDate))
         cmd.Parameters.AddWithValue("@EndDate", clsQBFunctions.FormatTextDate(rptEndDate))
-        rs2 = cmd.ExecuteReader()
+        rs2 = cmd.ExecuteReader(CommandBehavior.CloseConnection)
 
         Me.DataSource = rs2
     End Sub
@@ -53,23 +56,20 @@ Public Class rptProfitability
             ' subtracting the summed item discounts makes it net. The cost lines below read this
             ' net value, so this step must run first. Example: Price 120 and discount 20 give
             ' 100.00.
-            txtExtPrice.Text = FormatNumber(txtExtPrice.Text - CDbl(Me.DataLayer.Fields("ItemTotalDiscount").Value), 2, TriState.True, TriState.True, TriState.True)
+            txtExtPrice.Text = FormatNumber(txtExtPrice.Text - CDbl(IsNull(Me.DataLayer.Fields("ItemTotalDiscount").Value, 0)), 2, TriState.True, TriState.True, TriState.True)
             If getAppSetting("HowToCalcCost") = "departmentnames" Or getAppSetting("HowToCalcCost") = "flatrate" Then
                 ' The cost is a percentage of the net price. Example: ConCostPer 40 on 100.00
                 ' gives 40.00.
-                txtExtCost.Text = FormatNumber(CDbl(Me.DataLayer.Fields("ConCostPer").Value) / 100 * txtExtPrice.Text, 2, TriState.True, TriState.True, TriState.True)
+                txtExtCost.Text = FormatNumber(CDbl(IsNull(Me.DataLayer.Fields("ConCostPer").Value, 0)) / 100 * txtExtPrice.Text, 2, TriState.True, TriState.True, TriState.True)
             Else
-                ' A zero percentage means ConCost is used as a fixed amount instead.
-                If CDbl(Me.DataLayer.Fields("ConCostPer").Value) = 0 Then
-                    txtExtCost.Text = FormatNumber(CDbl(Me.DataLayer.Fields("ConCost").Value), 2, TriState.True, TriState.True, TriState.True)
-                Else
-                    txtExtCost.Text = FormatNumber(CDbl(Me.DataLayer.Fields("ConCostPer").Value) / 100 * txtExtPrice.Text, 2, TriState.True, TriState.True, TriState.True)
-                End If
+                ' Items of one department may differ, so each item's cost is summed in the query.
+                txtExtCost.Text = FormatNumber(CDbl(IsNull(Me.DataLayer.Fields("ItemCost").Value, 0)), 2, TriState.True, TriState.True, TriState.True)
             End If
 
-            ' A zero net price shows 0.00, which avoids dividing by zero.
+            ' The margin is the share of the net price the store keeps. A zero net price shows
+            ' 0.00, which avoids dividing by zero.
             If CDbl(txtExtPrice.Text) <> 0 Then
-                txtMarginPer.Text = FormatNumber(((CDbl(txtExtCost.Text) / CDbl(txtExtPrice.Text)) * 100), 2, TriState.True, TriState.True, TriState.True)
+                txtMarginPer.Text = FormatNumber((((CDbl(txtExtPrice.Text) - CDbl(txtExtCost.Text)) / CDbl(txtExtPrice.Text)) * 100), 2, TriState.True, TriState.True, TriState.True)
             Else
                 txtMarginPer.Text = "0.00"
             End If

@@ -187,7 +187,7 @@ Public Class ReportTests
     Public Sub DepartmentSummaryButtonSumsExtendedPrices()
         ImportSample()
         Dim text = PageText(ClickMain("btnDepartmentSummary_Click").Single(), 1)
-        Assert.Matches("Clothing\s+4\s+190\.00\s+76\.00\s+40\.00", text)
+        Assert.Matches("Clothing\s+4\s+190\.00\s+76\.00\s+60\.00", text)
         Assert.Matches("Store Goods\s+2\s+5\.00\s+0\.00\s+100\.00", text)
         Assert.Matches("\s11\s+525\.00\s+253\.00", text)
     End Sub
@@ -263,6 +263,20 @@ Public Class ReportTests
         Dim doc As Document.Document = rpt.Document
         Assert.Contains("$170.00", PageText(doc, 1))
         Assert.EndsWith("$135.00", doc.Pages(0).Lines.Last(Function(l) l.Contains(totalLabel)))
+    End Sub
+
+    ''' <summary>Department summary under per-item costs: a department holding a 50% item and a
+    ''' fixed-cost item (10 a unit), with no discounts recorded, costs each item its own way and
+    ''' shows the margin left to the store.</summary>
+    <Fact>
+    Public Sub DepartmentSummaryCostsEachItemAndShowsTheMargin()
+        ImportSample("HowToCalcCost=customfields")
+        Exec("DELETE FROM Sales")
+        Exec("INSERT INTO Inventory (ListID, VendorName, ConCostPer, ConCost, Price, Desc1, ItemNumber, DepartmentName) VALUES ('T1', 'Test Vendor', 50, 0, 40, 'Test Item', 9001, 'Toys'), ('T2', 'Test Vendor', 0, 10, 30, 'Other Item', 9002, 'Toys')")
+        Exec("INSERT INTO Sales (ListID, ItemListID, LineNumber, TxnDate, Price, Qty, ItemTotalDiscount, SalesReceiptType, HistoryDocStatus) VALUES ('S1', 'T1', '1', '2026-11-10', 40, 1, NULL, 'Sales', 'Regular'), ('S2', 'T2', '1', '2026-11-10', 30, 2, NULL, 'Sales', 'Regular')")
+        Dim text = PageText(ClickMain("btnDepartmentSummary_Click").Single(), 1)
+        Assert.Matches("Toys\s+3\s+100\.00\s+40\.00\s+60\.00", text)
+        Assert.Equal(2, System.Text.RegularExpressions.Regex.Matches(text, "\s3\s+100\.00\s+40\.00\s+60\.00").Count)   ' and the totals
     End Sub
 
     ''' <summary>Past cut-off rows of an item without a percent are priced as currency, a return
