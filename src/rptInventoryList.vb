@@ -49,7 +49,7 @@ Private Sub rptInventoryList_ReportStart(sender As Object, e As EventArgs) Handl
   SQLSelect &= "ORDER BY VendorName;"
   
   cmd = New SQLite.SQLiteCommand(SQLSelect, conn)
-  dr = cmd.ExecuteReader
+  dr = cmd.ExecuteReader(CommandBehavior.CloseConnection)   ' closing the reader closes the connection
   
   Me.DataSource = dr
 

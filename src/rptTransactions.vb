@@ -42,10 +42,10 @@ Partial Public Class rptTransactions
 
         Dim dataReader As SQLiteDataReader
 
-        dataReader = cmd.ExecuteReader()
+        dataReader = cmd.ExecuteReader(CommandBehavior.CloseConnection)
 
         ' The open reader is bound directly, so the connection must stay open until the report has
-        ' read every row.
+        ' read every row; closing the reader closes it.
         DataSource = dataReader
 
     End Sub

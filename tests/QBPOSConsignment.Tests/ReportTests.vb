@@ -295,6 +295,18 @@ Public Class ReportTests
         Assert.Empty(ClickMain("btnPastCutOff_Click"))
     End Sub
 
+    ''' <summary>The Transactions report lets its database connection go once it has read the rows.</summary>
+    <Fact>
+    Public Sub TransactionsReportClosesItsConnection()
+        UseFreshDataFolder()
+        clsUpgradeDB.UpgradeDB()
+        Dim rpt As New rptTransactions With {.BillImportStartDate = #11/1/2026#, .BillImportEndDate = #11/30/2026#}
+        rpt.Run()
+        Dim ls As New ProcessStartInfo("ls", "-l /proc/" & Process.GetCurrentProcess().Id & "/fd") With {.UseShellExecute = False, .RedirectStandardOutput = True}
+        Dim fds As String = Process.Start(ls).StandardOutput.ReadToEnd()
+        Assert.DoesNotContain(New SQLiteConnectionStringBuilder(APP_Common.curDatabase).DataSource & vbLf, fds)
+    End Sub
+
     ''' <summary>Landscape Report with ALU in place of the item number, on a sale without an ALU.</summary>
     <Fact>
     Public Sub LandscapeReportTakesASaleWithoutALU()
