@@ -15,21 +15,20 @@ Public Class frmReportOptions
             txtStoreDetailLines3.Text = APP_Config.getAppSetting("StoreDetailLines3")
             txtStoreDetailLines4.Text = APP_Config.getAppSetting("StoreDetailLines4")
             txtSalesReportImageLoc.Text = APP_Config.getAppSetting("SalesReportImageLoc")
-            ' Each check box is set straight from the stored value, so it must convert to Boolean.
-            ' If one doesn't, the Catch ends the load and every later setting keeps its designer
-            ' default.
-            chkShowVendorAddress.Checked = APP_Config.getAppSetting("IncludeVendorAddress")
-            chkShowItemDescription.Checked = APP_Config.getAppSetting("ShowItemDescription")
-            ckUseALUOverItemNum.Checked = APP_Config.getAppSetting("UseALUOverItemNum")
-            ckShowAllSales.Checked = APP_Config.getAppSetting("ShowAllSales")
+            ' Each check box is set from the stored value; one that is no Boolean leaves its box
+            ' unticked, and the later settings still load.
+            Boolean.TryParse(APP_Config.getAppSetting("IncludeVendorAddress"), chkShowVendorAddress.Checked)
+            Boolean.TryParse(APP_Config.getAppSetting("ShowItemDescription"), chkShowItemDescription.Checked)
+            Boolean.TryParse(APP_Config.getAppSetting("UseALUOverItemNum"), ckUseALUOverItemNum.Checked)
+            Boolean.TryParse(APP_Config.getAppSetting("ShowAllSales"), ckShowAllSales.Checked)
             ' An empty stored style loads as "Classic Report", the first entry in the list.
             If APP_Config.getAppSetting("ReportType").Length = 0 Then
                 cmbReportType.Text = "Classic Report"
         Else
             cmbReportType.Text = APP_Config.getAppSetting("ReportType")
         End If
-            ckShowSelectionBeforeReport.Checked = APP_Config.getAppSetting("ShowSelectionBeforeReport")
-            ckIncludeSalesSummary.Checked = APP_Config.getAppSetting("IncludeSalesSummary")
+            Boolean.TryParse(APP_Config.getAppSetting("ShowSelectionBeforeReport"), ckShowSelectionBeforeReport.Checked)
+            Boolean.TryParse(APP_Config.getAppSetting("IncludeSalesSummary"), ckIncludeSalesSummary.Checked)
         Catch ex As Exception
 
         End Try
@@ -38,7 +37,7 @@ Public Class frmReportOptions
 
     ''' <summary>
     ''' Friend so the host can save without showing this form. A failing write ends the save
-    ''' silently, and later settings keep their old stored values.
+    ''' with a message, and later settings keep their old stored values.
     ''' </summary>
     Friend Sub SaveSettings()
         Try
@@ -63,6 +62,7 @@ Public Class frmReportOptions
             APP_Config.setAppSetting("ShowSelectionBeforeReport", ckShowSelectionBeforeReport.Checked)
             APP_Config.setAppSetting("IncludeSalesSummary", ckIncludeSalesSummary.Checked)
         Catch ex As Exception
+            MsgBox("The report options could not be saved: " & ex.Message)
 
         End Try
 

@@ -89,9 +89,11 @@ Public Class frmReportViewer
                     Dim myStream As System.IO.Stream
                     myStream = SFD.OpenFile()
 
-                    XLSXport.Export(arvViewer.Document, myStream)
-
-                    myStream.Close()
+                    Try
+                        XLSXport.Export(arvViewer.Document, myStream)
+                    Finally
+                        myStream.Close()
+                    End Try
                     XLSXport.Dispose()
 
                     Me.Cursor = Cursors.Default
@@ -123,9 +125,11 @@ Public Class frmReportViewer
                     Dim myStream As System.IO.Stream
                     myStream = SFD.OpenFile()
 
-                    PDFXport.Export(arvViewer.Document, myStream)
-
-                    myStream.Close()
+                    Try
+                        PDFXport.Export(arvViewer.Document, myStream)
+                    Finally
+                        myStream.Close()
+                    End Try
                     PDFXport.Dispose()
 
                     Me.Cursor = Cursors.Default
@@ -212,9 +216,9 @@ Public Class frmReportViewer
                 End If
             End If
         Catch ex As Exception
-            ' Any exception ends up here; only the cursor is restored, and the user sees no
-            ' message.
+            ' Any exception ends up here; the cursor is restored and the user is told.
             Me.Cursor = Cursors.Default
+            MsgBox("The report could not be saved: " & ex.Message)
         End Try
 
     End Sub

@@ -307,6 +307,38 @@ Public Class ReportTests
         Assert.DoesNotContain(New SQLiteConnectionStringBuilder(APP_Common.curDatabase).DataSource & vbLf, fds)
     End Sub
 
+    ''' <summary>A stored check-box value that is no Boolean leaves the box unticked and the options
+    ''' after it load, so saving keeps them.</summary>
+    <Fact>
+    Public Sub ReportOptionsLoadPastABadValue()
+        UseFreshDataFolder()
+        setAppSetting("IncludeVendorAddress", "")
+        setAppSetting("ReportType", "Landscape Report")
+        setAppSetting("IncludeSalesSummary", "True")
+        Using f As New frmReportOptions
+            f.Show()
+            f.SaveSettings()
+        End Using
+        Assert.Equal("False", getAppSetting("IncludeVendorAddress"))
+        Assert.Equal("Landscape Report", getAppSetting("ReportType"))
+        Assert.Equal("True", getAppSetting("IncludeSalesSummary"))
+    End Sub
+
+    ''' <summary>Saving separate PDFs into a folder that is gone tells the user.</summary>
+    <Fact>
+    Public Sub FailedExportIsShown()
+        ImportSample()
+        Dim missing As String = Path.Combine(Path.GetTempPath(), "qbposc-tests", Guid.NewGuid.ToString("N"))
+        Dim messages As New List(Of String)
+        ClickMain("btnSalesReport_Click", onViewer:=Sub(viewer)
+                                                        Using d As New DialogDriver(Function(f) ChooseFolder(f, missing))
+                                                            ToolButton(viewer, "Save Separate PDFs").PerformClick()
+                                                            messages.AddRange(d.Messages)
+                                                        End Using
+                                                    End Sub)
+        Assert.Contains(messages, Function(m) m.Contains(missing))
+    End Sub
+
     ''' <summary>Landscape Report with ALU in place of the item number, on a sale without an ALU.</summary>
     <Fact>
     Public Sub LandscapeReportTakesASaleWithoutALU()
