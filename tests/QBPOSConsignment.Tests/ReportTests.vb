@@ -187,7 +187,7 @@ Public Class ReportTests
     Public Sub DepartmentSummaryButtonSumsExtendedPrices()
         ImportSample()
         Dim text = PageText(ClickMain("btnDepartmentSummary_Click").Single(), 1)
-        Assert.Matches("Clothing\s+4\s+190\.00\s+76\.00\s+40\.00", text)
+        Assert.Matches("Clothing\s+4\s+190\.00\s+76\.00\s+60\.00", text)
         Assert.Matches("Store Goods\s+2\s+5\.00\s+0\.00\s+100\.00", text)
         Assert.Matches("\s11\s+525\.00\s+253\.00", text)
     End Sub
@@ -292,6 +292,126 @@ Public Class ReportTests
         Dim lena = noPrice.Document.Pages.First(Function(p) p.Lines.Any(Function(l) l.Contains("Lena Fischer")))
         Assert.Matches("Pine Bookshelf\s+SS-1005\s+1\s+\?", String.Join(vbLf, lena.Lines))
         Assert.Matches("TOTAL DUE:\s+3\s", lena.Lines.Last(Function(l) l.Contains("TOTAL DUE")))
+    End Sub
+
+    ''' <summary>MaxDiscount 20 on two units at 100 with 30 off the line (15% a unit) leaves the line
+    ''' at 170, paying 85; a zero-quantity card sale adds nothing, a sale without tender its 50.</summary>
+    <Theory>
+    <InlineData("rptDepartmentSalesReport", "TOTAL DUE")>
+    <InlineData("rptDetailedSalesReport", "TOTAL DUE")>
+    <InlineData("rptSubClassesReport", "TOTAL:")>
+    Public Sub DiscountCapComparesTheDiscountPerUnit(report As String, totalLabel As String)
+        ImportSample("EnableMaxDiscount=True", "MaxDiscount=20", "CreditCardFeePercent=3")
+        Exec("DELETE FROM Sales")
+        Exec("INSERT INTO Inventory (ListID, VendorName, ConCostPer, ConCost, Price, Desc1, ItemNumber, DepartmentName) VALUES ('T1', 'Test Vendor', 50, 0, 100, 'Test Item', 9001, 'Furniture')")
+        Exec("INSERT INTO Sales (ListID, ItemListID, LineNumber, TxnDate, ItemNumber, Desc1, Price, Qty, ItemTotalDiscount, TenderType, TenderTotal, SalesReceiptType, HistoryDocStatus) VALUES ('S1', 'T1', '1', '2026-11-10', 9001, 'Test Item', 100, 2, 30, 'Cash', 170, 'Sales', 'Regular'), ('S2', 'T1', '1', '2026-11-11', 9001, 'Test Item', 100, 0, 0, 'Credit Card', 0, 'Sales', 'Regular'), ('S3', 'T1', '1', '2026-11-12', 9001, 'Test Item', 100, 1, 0, NULL, 100, 'Sales', 'Regular')")
+        Dim rpt As Object = Activator.CreateInstance(GetType(frmMain).Assembly.GetType("QBPOSConsignment." & report))
+        rpt.rptStartDate = #11/1/2026#
+        rpt.rptEndDate = #11/30/2026#
+        rpt.Run()
+        Dim doc As Document.Document = rpt.Document
+        Assert.Contains("$170.00", PageText(doc, 1))
+        Assert.EndsWith("$135.00", doc.Pages(0).Lines.Last(Function(l) l.Contains(totalLabel)))
+    End Sub
+
+    ''' <summary>Department summary under per-item costs: a department holding a 50% item and a
+    ''' fixed-cost item (10 a unit), with no discounts recorded, costs each item its own way and
+    ''' shows the margin left to the store.</summary>
+    <Fact>
+    Public Sub DepartmentSummaryCostsEachItemAndShowsTheMargin()
+        ImportSample("HowToCalcCost=customfields")
+        Exec("DELETE FROM Sales")
+        Exec("INSERT INTO Inventory (ListID, VendorName, ConCostPer, ConCost, Price, Desc1, ItemNumber, DepartmentName) VALUES ('T1', 'Test Vendor', 50, 0, 40, 'Test Item', 9001, 'Toys'), ('T2', 'Test Vendor', 0, 10, 30, 'Other Item', 9002, 'Toys')")
+        Exec("INSERT INTO Sales (ListID, ItemListID, LineNumber, TxnDate, Price, Qty, ItemTotalDiscount, SalesReceiptType, HistoryDocStatus) VALUES ('S1', 'T1', '1', '2026-11-10', 40, 1, NULL, 'Sales', 'Regular'), ('S2', 'T2', '1', '2026-11-10', 30, 2, NULL, 'Sales', 'Regular')")
+        Dim text = PageText(ClickMain("btnDepartmentSummary_Click").Single(), 1)
+        Assert.Matches("Toys\s+3\s+100\.00\s+40\.00\s+60\.00", text)
+        Assert.Equal(2, System.Text.RegularExpressions.Regex.Matches(text, "\s3\s+100\.00\s+40\.00\s+60\.00").Count)   ' and the totals
+    End Sub
+
+    ''' <summary>Past cut-off rows of an item without a percent are priced as currency, a return
+    ''' counting against the total; a failing query shows no empty report.</summary>
+    <Fact>
+    Public Sub PastCutOffPricesItemsWithoutPercentAndReportsFailures()
+        ImportSample("CutOffNumber=60", "HowToCalcCost=flatrate")
+        Exec("DELETE FROM Sales")
+        Exec("INSERT INTO Inventory (ListID, VendorName, ConCostPer, ConCost, Price, Desc1, ItemNumber, DepartmentName) VALUES ('T1', 'Test Vendor', 0, 0, 30, 'Test Item', 9001, 'Toys')")
+        Exec("INSERT INTO Sales (ListID, ItemListID, LineNumber, TxnDate, ItemNumber, Desc1, Price, Qty, SalesReceiptType, HistoryDocStatus, PastCutOff) VALUES ('S1', 'T1', '1', '2026-11-10', 9001, 'Test Item', 30, 2, 'Sales', 'Regular', 1), ('S2', 'T1', '1', '2026-11-12', 9001, 'Test Item', 30, 1, 'Return', 'Regular', 1)")
+        Dim text = PageText(ClickMain("btnPastCutOff_Click").Single(), 1)
+        Assert.Matches("Test Item\s+2\s+\$60\.00", text)
+        Assert.Matches("Test Item\s+-1\s+\(\$30\.00\)", text)
+        Assert.Matches("TOTAL Sales:\s+1\s+\$30\.00", text)
+        File.WriteAllText(New SQLiteConnectionStringBuilder(APP_Common.curDatabase).DataSource, "damaged")
+        Assert.Empty(ClickMain("btnPastCutOff_Click"))
+    End Sub
+
+    ''' <summary>The Transactions report lets its database connection go once it has read the rows.</summary>
+    <Fact>
+    Public Sub TransactionsReportClosesItsConnection()
+        UseFreshDataFolder()
+        clsUpgradeDB.UpgradeDB()
+        Dim rpt As New rptTransactions With {.BillImportStartDate = #11/1/2026#, .BillImportEndDate = #11/30/2026#}
+        rpt.Run()
+        Dim ls As New ProcessStartInfo("ls", "-l /proc/" & Process.GetCurrentProcess().Id & "/fd") With {.UseShellExecute = False, .RedirectStandardOutput = True}
+        Dim fds As String = Process.Start(ls).StandardOutput.ReadToEnd()
+        Assert.DoesNotContain(New SQLiteConnectionStringBuilder(APP_Common.curDatabase).DataSource & vbLf, fds)
+    End Sub
+
+    ''' <summary>A stored check-box value that is no Boolean leaves the box unticked and the options
+    ''' after it load, so saving keeps them.</summary>
+    <Fact>
+    Public Sub ReportOptionsLoadPastABadValue()
+        UseFreshDataFolder()
+        setAppSetting("IncludeVendorAddress", "")
+        setAppSetting("ReportType", "Landscape Report")
+        setAppSetting("IncludeSalesSummary", "True")
+        Using f As New frmReportOptions
+            f.Show()
+            f.SaveSettings()
+        End Using
+        Assert.Equal("False", getAppSetting("IncludeVendorAddress"))
+        Assert.Equal("Landscape Report", getAppSetting("ReportType"))
+        Assert.Equal("True", getAppSetting("IncludeSalesSummary"))
+    End Sub
+
+    ''' <summary>Saving separate PDFs into a folder that is gone tells the user.</summary>
+    <Fact>
+    Public Sub FailedExportIsShown()
+        ImportSample()
+        Dim missing As String = Path.Combine(Path.GetTempPath(), "qbposc-tests", Guid.NewGuid.ToString("N"))
+        Dim messages As New List(Of String)
+        ClickMain("btnSalesReport_Click", onViewer:=Sub(viewer)
+                                                        Using d As New DialogDriver(Function(f) ChooseFolder(f, missing))
+                                                            ToolButton(viewer, "Save Separate PDFs").PerformClick()
+                                                            messages.AddRange(d.Messages)
+                                                        End Using
+                                                    End Sub)
+        Assert.Contains(messages, Function(m) m.Contains(missing))
+    End Sub
+
+    ''' <summary>Landscape Report with ALU in place of the item number, on a sale without an ALU.</summary>
+    <Fact>
+    Public Sub LandscapeReportTakesASaleWithoutALU()
+        ImportSample("UseALUOverItemNum=True")
+        Exec("UPDATE Sales SET ALU = NULL WHERE ItemListID = '5000000000000000301'")
+        Dim rpt As New rptDetailedSalesReport With {.rptStartDate = #11/1/2026#, .rptEndDate = #11/30/2026#}
+        rpt.Run()
+        Assert.Contains("Wool Coat", PageText(rpt.Document, 1))
+        Assert.Contains("SS-1002", PageText(rpt.Document, 1))
+    End Sub
+
+    ''' <summary>A sales-order deposit on an item with a fixed cost (15) pays that cost, not the deposit.</summary>
+    <Theory>
+    <InlineData("rptDepartmentSalesReport")>
+    <InlineData("rptSubClassesReport")>
+    Public Sub SalesOrderDepositPaysTheFixedCost(report As String)
+        ImportSample("ProcessSalesOrders=True")
+        Exec("UPDATE Inventory SET ConCost = 15 WHERE ListID = '5000000000000000306'")
+        Dim rpt As Object = Activator.CreateInstance(GetType(frmMain).Assembly.GetType("QBPOSConsignment." & report))
+        rpt.rptStartDate = #11/1/2026#
+        rpt.rptEndDate = #11/30/2026#
+        rpt.Run()
+        Dim doc As Document.Document = rpt.Document
+        Assert.EndsWith("$15.00", doc.Pages(2).Lines.Single(Function(l) l.Contains("dep on SO#")))
     End Sub
 
 End Class
