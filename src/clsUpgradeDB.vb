@@ -32,6 +32,11 @@ Public Class clsUpgradeDB
     Public Shared Sub UpgradeDB()
         Using conn As New SQLiteConnection(APP_Common.curDatabase)
             conn.Open()
+            ' A SalesOrders table of an earlier build, keyed without LineNumber, is dropped so that
+            ' it is made anew; the next Refresh Data fills it again from QuickBooks.
+            Using cmd As New SQLiteCommand("SELECT COUNT(*) FROM pragma_table_info('SalesOrders') WHERE name = 'LineNumber'", conn)
+                If CInt(cmd.ExecuteScalar()) = 0 Then cmd.CommandText = "DROP TABLE IF EXISTS SalesOrders" : cmd.ExecuteNonQuery()
+            End Using
             Using cmd As New SQLiteCommand(Schema, conn)
                 cmd.ExecuteNonQuery()
             End Using

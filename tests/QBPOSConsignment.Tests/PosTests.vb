@@ -275,6 +275,8 @@ Public Class PosTests
     <InlineData("0.00", "0.00", "18in|0|0 16in|0|0")>
     Public Sub RefreshDataKeepsEachLineOfASalesOrder(price As String, subtotal As String, expected As String)
         setAppSetting("ProcessSalesOrders", "True")
+        QueryScalar("DROP TABLE SalesOrders; CREATE TABLE SalesOrders (ListID TEXT, ItemListID TEXT, PRIMARY KEY (ListID, ItemListID))")   ' as an earlier build made it
+        clsUpgradeDB.UpgradeDB()
         Dim doc As New XmlDocument
         doc.Load(_company)
         Dim order As XmlNode = doc.SelectSingleNode("//SalesOrderRet")
