@@ -685,13 +685,13 @@ cont:
                                 Dim objMaxDiscountPercent As Double
                                 objMaxDiscountPercent = (APP_Config.getAppSetting("MaxDiscount") / 100)
 
-                                ' A sale counts as over the cap when the item discount plus the
-                                ' markdown from the list price, taken as a fraction of InvPrice,
-                                ' exceeds MaxDiscount. For example, with InvPrice 100, Price 70,
-                                ' discount 5 and MaxDiscount 20, the ratio is (5 + 30) / 100 =
-                                ' 0.35, which is over 0.20, so the price is reset. A zero InvPrice
-                                ' skips the check and avoids a division by zero.
-                                If objCurInvPrice <> 0 AndAlso (CurDiscount + (objCurInvPrice - Math.Abs(objCurPrice))) / objCurInvPrice > objMaxDiscountPercent Then
+                                ' A sale counts as over the cap when the item discount per unit
+                                ' plus the markdown from the list price, taken as a fraction of
+                                ' InvPrice, exceeds MaxDiscount. For example, with InvPrice 100,
+                                ' Price 70, discount 5, qty 1 and MaxDiscount 20, the ratio is
+                                ' (5 + 30) / 100 = 0.35, which is over 0.20, so the price is reset.
+                                ' A zero InvPrice skips the check and avoids a division by zero.
+                                If objCurInvPrice <> 0 AndAlso (CurDiscount / Math.Abs(objCurQty) + (objCurInvPrice - Math.Abs(objCurPrice))) / objCurInvPrice > objMaxDiscountPercent Then
                                     ' The per-unit share of the discount is added back because the
                                     ' commission step subtracts the whole discount again.
                                     ' Continuing the example with qty 1: the price becomes 0.8 *
@@ -713,13 +713,13 @@ cont:
                             End If
 
                             If IsNumeric(APP_Config.getAppSetting("CreditCardFeePercent")) Then
-                                If clsQBFunctions.IsNull(objDR("TenderType"), 0) = "Credit Card" Then
+                                If clsQBFunctions.IsNull(objDR("TenderType"), "") = "Credit Card" Then
                                     ' The fee is a percentage of the net unit price. For example,
                                     ' with CreditCardFeePercent 3, price 85, discount 5 and qty 1,
                                     ' the fee is 0.03 * (85 - 5) = 2.40 per unit. A non-numeric
                                     ' setting, or any tender other than "Credit Card", gives no
                                     ' fee.
-                                    CreditCardFee = ((APP_Config.getAppSetting("CreditCardFeePercent") / 100) * (objCurPrice - CurDiscount / objCurQty))
+                                    CreditCardFee = ((APP_Config.getAppSetting("CreditCardFeePercent") / 100) * (objCurPrice - CurDiscount / Math.Abs(objCurQty)))
 
                                 Else
                                     CreditCardFee = 0
@@ -1128,7 +1128,7 @@ cont:
                         Dim objMaxDiscountPercent As Double
                         objMaxDiscountPercent = (APP_Config.getAppSetting("MaxDiscount") / 100)
 
-                        If CurInvPrice <> 0 AndAlso (CurDiscount + (CurInvPrice - CurPrice)) / CurInvPrice > objMaxDiscountPercent Then
+                        If CurInvPrice <> 0 AndAlso (CurDiscount / Math.Abs(CDbl(objDR("Qty"))) + (CurInvPrice - Math.Abs(CurPrice))) / CurInvPrice > objMaxDiscountPercent Then
                             CurPrice = ((1 - objMaxDiscountPercent) * CurInvPrice) + (CurDiscount / Math.Abs(CDbl(objDR("Qty"))))
                         End If
                     End If

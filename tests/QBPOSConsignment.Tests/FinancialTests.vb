@@ -373,4 +373,28 @@ Public Class FinancialTests
         End Try
     End Sub
 
+    ' The Oak Side Table line (120 by credit card, 3% fee off the payout, 50%, list price 120,
+    ' discounts capped at 20%) pays as the sales reports count it: with no tender type, with a
+    ' line discount of 40 on two units (20 per unit, under the cap) on a bill and on a credit, and
+    ' as a card return of two units with a discount of 20 (fee on 120 - 10 per unit).
+    <Theory>
+    <InlineData("TenderType = NULL", "Bill", "Oak Side Table|60.00|")>
+    <InlineData("Qty = 2, ItemTotalDiscount = 40", "Bill", "Oak Side Table X2|94.00|")>
+    <InlineData("Qty = -2, ItemTotalDiscount = 40", "VendorCredit", "Oak Side Table X2|94.00|")>
+    <InlineData("SalesReceiptType = 'Return', Qty = -2, ItemTotalDiscount = 20", "Bill", "Oak Side Table X2|103.40|")>
+    Public Sub PayoutAgreesWithTheSalesReportsForTheSameLine(change As String, kind As String, expected As String)
+        Prepare(True)
+        Import(True)
+        QueryScalar("UPDATE Inventory SET Price = 120 WHERE Desc1 = 'Oak Side Table'")
+        QueryScalar("UPDATE Sales SET " & change & " WHERE Desc1 = 'Oak Side Table'")
+        APP_Config.setAppSetting("HowToCalcPer", "sales")
+        APP_Config.setAppSetting("CCPaymentReductionFrom", "payout")
+        APP_Config.setAppSetting("CreditCardFeePercent", "3")
+        APP_Config.setAppSetting("EnableMaxDiscount", True)
+        APP_Config.setAppSetting("MaxDiscount", 20)
+
+        Assert.Empty(EnterBills())
+        Assert.Contains(expected, Entered(kind)("Carlos Diaz"))
+    End Sub
+
 End Class
