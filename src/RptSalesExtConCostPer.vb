@@ -221,9 +221,9 @@ Public Class rptSalesExtConCostPer
                 ' When the cap applies, Disc per unit is added back because the net-price steps
                 ' below subtract Disc again. Example: InvPrice 100, MaxDiscount 30, sold at 60 with
                 ' Disc 5, qty 1: (5 + 40) / 100 = 0.45 > 0.30, so SalesPrice = 70 + 5 = 75, and 75 *
-                ' 1 - 5 leaves the capped 70.
-                If ItemMaxCost <> 0 AndAlso (((Disc / Math.Abs(CDbl(fldQty.Text)) + (ItemMaxCost - Math.Abs(SalesPrice))) / ItemMaxCost) > DiscMaxPer) Then
-                    SalesPrice = ((1 - DiscMaxPer) * ItemMaxCost) + (Disc / Math.Abs(CDbl(fldQty.Text)))
+                ' 1 - 5 leaves the capped 70. A zero qty has no discount per unit.
+                If ItemMaxCost <> 0 AndAlso (((If(CDbl(fldQty.Text) = 0, 0, Disc / Math.Abs(CDbl(fldQty.Text))) + (ItemMaxCost - Math.Abs(SalesPrice))) / ItemMaxCost) > DiscMaxPer) Then
+                    SalesPrice = ((1 - DiscMaxPer) * ItemMaxCost) + If(CDbl(fldQty.Text) = 0, 0, Disc / Math.Abs(CDbl(fldQty.Text)))
                 End If
             End If
 
@@ -243,8 +243,8 @@ Public Class rptSalesExtConCostPer
                 If IsNull(DataLayer.Fields("TenderType").Value, "") = "Credit Card" Then
                     ' The card fee is per unit: a percent of the unit price net of the per-unit
                     ' discount. Example: 3 percent, price 50, Disc 10, qty 2: 0.03 * (50 - 5) =
-                    ' 1.35 per unit.
-                    CreditCardFee = CDbl(getAppSetting("CreditCardFeePercent")) / 100 * (SalesPrice - Disc / Math.Abs(CDbl(fldQty.Text)))
+                    ' 1.35 per unit. A zero qty has no discount per unit.
+                    CreditCardFee = CDbl(getAppSetting("CreditCardFeePercent")) / 100 * (SalesPrice - If(CDbl(fldQty.Text) = 0, 0, Disc / Math.Abs(CDbl(fldQty.Text))))
                 Else
                     CreditCardFee = 0
                 End If
@@ -408,11 +408,12 @@ Public Class rptSalesExtConCostPer
                 End If
                 If fldSaleCost.Text = 0 Then
                     ' A sales-order deposit pays on the deposit tender total times TotalWeight,
-                    ' with TotalWeight taken as 1 when null. The percent is applied only when no
-                    ' fixed ConCost is set.
+                    ' with TotalWeight taken as 1 when null, times the percent when no fixed
+                    ' ConCost is set; a fixed ConCost is paid per unit times qty, as on the other
+                    ' rows.
                     fldSaleCost.Text = (CDbl(IsNull(DataLayer.Fields("TenderTotal").Value, 0)) * IsNull(DataLayer.Fields("TotalWeight").Value, 1) * (HowToCalcCost / 100))
                 Else
-                    fldSaleCost.Text = (CDbl(IsNull(DataLayer.Fields("TenderTotal").Value, 0)) * IsNull(DataLayer.Fields("TotalWeight").Value, 1))
+                    fldSaleCost.Text = CDbl(fldSaleCost.Text) * CDbl(fldQty.Text)
                 End If
             End If
             If LCase(getAppSetting("CCPaymentReductionFrom")) = "payout" Then

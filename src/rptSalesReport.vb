@@ -113,12 +113,12 @@ Public Class rptSalesReport
                 Dim maxDiscount As Double = (CDbl(APP_Config.getAppSetting("MaxDiscount")) / 100)
                 ' A zero InvPrice skips the limit, which also avoids dividing by it.
                 If invPriceVal Then
-                    If (ItemDiscount / Math.Abs(CDbl(Me.fldQty.Text)) + (invPriceVal - Math.Abs(PriceVal))) / invPriceVal > maxDiscount Then
+                    If (If(CDbl(Me.fldQty.Text) = 0, 0, ItemDiscount / Math.Abs(CDbl(Me.fldQty.Text))) + (invPriceVal - Math.Abs(PriceVal))) / invPriceVal > maxDiscount Then
                         ' Adding ItemDiscount / qty back makes the later PriceVal * qty -
                         ' ItemDiscount come out at exactly (1 - max) * InvPrice * qty. Example:
                         ' InvPrice 100, Price 70, no item discount, MaxDiscount 20 gives 30% >
-                        ' 20%, so PriceVal becomes 80.
-                        PriceVal = (1 - maxDiscount) * invPriceVal + ItemDiscount / Math.Abs(CDbl(Me.fldQty.Text))
+                        ' 20%, so PriceVal becomes 80. A zero qty has no discount per unit.
+                        PriceVal = (1 - maxDiscount) * invPriceVal + If(CDbl(Me.fldQty.Text) = 0, 0, ItemDiscount / Math.Abs(CDbl(Me.fldQty.Text)))
                     End If
                 End If
             End If
@@ -138,8 +138,9 @@ Public Class rptSalesReport
                 If clsQBFunctions.IsNull(Me.DataLayer()!TenderType.Value, "") = "Credit Card" Then
                     ' The fee is a percent of the net unit price, which has the discount spread
                     ' per unit. Example: 3%, Price 50, discount 10, qty 2 gives 0.03 * (50 - 5) =
-                    ' 1.35 per unit. It applies only when TenderType is exactly "Credit Card".
-                    CCtransFeeVal = (CDbl(APP_Config.getAppSetting("CreditCardFeePercent")) / 100) * (PriceVal - ItemDiscount / Math.Abs(CDbl(Me.fldQty.Text)))
+                    ' 1.35 per unit; a zero qty has no discount per unit. It applies only when
+                    ' TenderType is exactly "Credit Card".
+                    CCtransFeeVal = (CDbl(APP_Config.getAppSetting("CreditCardFeePercent")) / 100) * (PriceVal - If(CDbl(Me.fldQty.Text) = 0, 0, ItemDiscount / Math.Abs(CDbl(Me.fldQty.Text))))
                 Else
                     CCtransFeeVal = 0
                 End If
@@ -322,13 +323,12 @@ Public Class rptSalesReport
 
                 If CDbl(Me.fldSaleCost.Text) = 0 Then
                     ' Sales-order deposits ignore quantity and use TenderTotal * TotalWeight, with
-                    ' TotalWeight taken as 1 when null. A nonzero ConCost only drops the percent;
-                    ' its value is not used.
+                    ' TotalWeight taken as 1 when null. A nonzero ConCost is paid per unit times
+                    ' qty, as on the other rows.
                     Me.fldSaleCost.Text = CDbl(clsQBFunctions.IsNull(Me.DataLayer()!TenderTotal.Value, 0)) * _
                         clsQBFunctions.IsNull(Me.DataLayer()!TotalWeight.Value, 1) * (curCostPerVal / 100)
                 Else
-                    Me.fldSaleCost.Text = CDbl(clsQBFunctions.IsNull(Me.DataLayer()!TenderTotal.Value, 0)) * _
-                        clsQBFunctions.IsNull(Me.DataLayer()!TotalWeight.Value, 1)
+                    Me.fldSaleCost.Text = CDbl(Me.fldSaleCost.Text) * CDbl(Me.fldQty.Text)
                 End If
             End If
 

@@ -70,15 +70,15 @@ Public Class rptSalesReportCCFees
                 ' The cap is a fraction, e.g. a setting of 25 gives 0.25. The item's discount is
                 ' the line discount per unit plus the markdown from the inventory price. For
                 ' example, InvPrice 20, Price 15 and a line discount of 2 on one unit give (2 + 5)
-                ' / 20 = 0.35.
+                ' / 20 = 0.35. A zero quantity has no discount per unit.
                 MaxDiscount = CDbl(APP_Config.getAppSetting("MaxDiscount")) / 100
                 If InvPrice <> 0 Then
-                    ItemDiscVal = (ItemTotalDiscount / Math.Abs(CDbl(fldQty.Text)) + (InvPrice - Math.Abs(Price))) / InvPrice
+                    ItemDiscVal = (If(CDbl(fldQty.Text) = 0, 0, ItemTotalDiscount / Math.Abs(CDbl(fldQty.Text))) + (InvPrice - Math.Abs(Price))) / InvPrice
                     ' Above the cap the unit price becomes InvPrice * (1 - cap), plus the line
                     ' discount spread per unit, because the discount is taken off again later. For
                     ' example, with a quantity of 1 the price is 20 * 0.75 + 2 = 17, and 17 - 2 =
                     ' 15 is the capped amount.
-                    If ItemDiscVal > MaxDiscount Then Price = InvPrice * (1 - MaxDiscount) + ItemTotalDiscount / Math.Abs(CDbl(fldQty.Text))
+                    If ItemDiscVal > MaxDiscount Then Price = InvPrice * (1 - MaxDiscount) + If(CDbl(fldQty.Text) = 0, 0, ItemTotalDiscount / Math.Abs(CDbl(fldQty.Text)))
                 End If
             End If
             'Override the item totals if past the cut off date and it is set to do this.
@@ -95,9 +95,9 @@ Public Class rptSalesReportCCFees
             If IsNumeric(APP_Config.getAppSetting("CreditCardFeePercent")) Then
                 If clsQBFunctions.IsNull(DataLayer.Fields("TenderType").Value, "") = "Credit Card" Then
                     ' The card fee is per unit, taken on the discounted unit price. For example,
-                    ' 3% of (17 - 2 / 1) = 0.45. Any other tender, or a setting that is not a
-                    ' number, gives no fee.
-                    CCFee = (CDbl(APP_Config.getAppSetting("CreditCardFeePercent")) / 100) * (Price - (ItemTotalDiscount / Math.Abs(CDbl(fldQty.Text))))
+                    ' 3% of (17 - 2 / 1) = 0.45; a zero quantity has no discount per unit. Any
+                    ' other tender, or a setting that is not a number, gives no fee.
+                    CCFee = (CDbl(APP_Config.getAppSetting("CreditCardFeePercent")) / 100) * (Price - If(CDbl(fldQty.Text) = 0, 0, ItemTotalDiscount / Math.Abs(CDbl(fldQty.Text))))
                 Else
                     CCFee = 0
                 End If

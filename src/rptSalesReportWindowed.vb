@@ -91,9 +91,10 @@ Public Class rptSalesReportWindowed
                     ' inventory price and the sale price, over the inventory price. If it is over
                     ' the cap, the price is rebuilt as the capped price plus the discount per unit.
                     ' For example, with InvPrice 100, Price 70, no discount and MaxDiscount 20, the
-                    ' share is 30/100 = 0.3, which is over 0.2, so the price becomes 80.
-                    If ((tTotalDiscount / Math.Abs(CDbl(fldQty.Text)) + (tSalesItemPrice - Math.Abs((tItemPriceBeforeDiscount)))) / tSalesItemPrice) > MaxDiscoutPercent Then
-                        tItemPriceBeforeDiscount = ((1 - MaxDiscoutPercent) * tSalesItemPrice) + (tTotalDiscount / Math.Abs(CDbl(fldQty.Text)))
+                    ' share is 30/100 = 0.3, which is over 0.2, so the price becomes 80. A zero
+                    ' quantity has no discount per unit.
+                    If ((If(CDbl(fldQty.Text) = 0, 0, tTotalDiscount / Math.Abs(CDbl(fldQty.Text))) + (tSalesItemPrice - Math.Abs((tItemPriceBeforeDiscount)))) / tSalesItemPrice) > MaxDiscoutPercent Then
+                        tItemPriceBeforeDiscount = ((1 - MaxDiscoutPercent) * tSalesItemPrice) + If(CDbl(fldQty.Text) = 0, 0, tTotalDiscount / Math.Abs(CDbl(fldQty.Text)))
                     End If
                 End If
             End If
@@ -116,8 +117,8 @@ Public Class rptSalesReportWindowed
 
                     ' The card fee is taken per unit on the discounted unit price. For example,
                     ' with a 3% fee, Price 50, discount 10 and Qty 2, the fee is 0.03 * (50 -
-                    ' 10/2) = 1.35.
-                    IgnoreTaxAdjust = (CDbl(APP_Config.getAppSetting("CreditCardFeePercent")) / 100) * (tItemPriceBeforeDiscount - (tTotalDiscount / Math.Abs(CDbl(fldQty.Text))))
+                    ' 10/2) = 1.35. A zero quantity has no discount per unit.
+                    IgnoreTaxAdjust = (CDbl(APP_Config.getAppSetting("CreditCardFeePercent")) / 100) * (tItemPriceBeforeDiscount - If(CDbl(fldQty.Text) = 0, 0, tTotalDiscount / Math.Abs(CDbl(fldQty.Text))))
 
                 Else
                     IgnoreTaxAdjust = 0

@@ -295,12 +295,16 @@ Public Class ReportTests
     End Sub
 
     ''' <summary>MaxDiscount 20 on two units at 100 with 30 off the line (15% a unit) leaves the line
-    ''' at 170, paying 85; a zero-quantity card sale adds nothing, a sale without tender its 50.</summary>
+    ''' at 170, paying 85 (the line shown where no price is printed); a zero-quantity card sale
+    ''' adds nothing, a sale without tender its 50.</summary>
     <Theory>
     <InlineData("rptDepartmentSalesReport", "TOTAL DUE")>
     <InlineData("rptDetailedSalesReport", "TOTAL DUE")>
     <InlineData("rptSubClassesReport", "TOTAL:")>
-    Public Sub DiscountCapComparesTheDiscountPerUnit(report As String, totalLabel As String)
+    <InlineData("rptSalesReportCCFees", "TOTAL DUE")>
+    <InlineData("rptSalesReportWindowed", "TOTAL DUE", "$85.00")>
+    <InlineData("rptSalesExtConCostPer", "TOTAL DUE", "$85.00")>
+    Public Sub DiscountCapComparesTheDiscountPerUnit(report As String, totalLabel As String, Optional lineAmount As String = "$170.00")
         ImportSample("EnableMaxDiscount=True", "MaxDiscount=20", "CreditCardFeePercent=3")
         Exec("DELETE FROM Sales")
         Exec("INSERT INTO Inventory (ListID, VendorName, ConCostPer, ConCost, Price, Desc1, ItemNumber, DepartmentName) VALUES ('T1', 'Test Vendor', 50, 0, 100, 'Test Item', 9001, 'Furniture')")
@@ -310,7 +314,7 @@ Public Class ReportTests
         rpt.rptEndDate = #11/30/2026#
         rpt.Run()
         Dim doc As Document.Document = rpt.Document
-        Assert.Contains("$170.00", PageText(doc, 1))
+        Assert.Contains(lineAmount, PageText(doc, 1))
         Assert.EndsWith("$135.00", doc.Pages(0).Lines.Last(Function(l) l.Contains(totalLabel)))
     End Sub
 
@@ -403,6 +407,8 @@ Public Class ReportTests
     <Theory>
     <InlineData("rptDepartmentSalesReport")>
     <InlineData("rptSubClassesReport")>
+    <InlineData("rptSalesReport")>
+    <InlineData("rptSalesExtConCostPer")>
     Public Sub SalesOrderDepositPaysTheFixedCost(report As String)
         ImportSample("ProcessSalesOrders=True")
         Exec("UPDATE Inventory SET ConCost = 15 WHERE ListID = '5000000000000000306'")
