@@ -856,6 +856,7 @@ cont:
                             WriteLocalLog("clsBillEntry.EnterBill - Unable TO Write Expense line() " & objVendorSO.VendorName & objVendorSO.VendorListID & " --- ", "Error")
                             ' The bill is not sent without this line, so the vendor's rows stay open.
                             bolNoRows = True
+                            MsgBox("Error With a Bill insert for " & objVendorSO.VendorName & objVendorSO.VendorListID & " : " & err.Message)
 
                         End Try
 

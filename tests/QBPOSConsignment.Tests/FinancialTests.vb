@@ -315,7 +315,7 @@ Public Class FinancialTests
         Import(False)
         QueryScalar("UPDATE Sales SET ItemTotalDiscount = NULL WHERE Desc1 = 'Wool Coat'")
 
-        EnterBills("Mapped With Sales")
+        Assert.Contains(EnterBills("Mapped With Sales"), Function(m) m.Contains("Error With a Bill insert for"))
         Assert.Equal({"Carlos Diaz", "Lena Fischer"}, Entered("Bill").Keys.OrderBy(Function(k) k))
         Assert.Equal(3L, QueryScalar("SELECT COUNT(*) FROM Sales WHERE TxnNumber IN ('1000', '1001') AND Done = 0"))
     End Sub
