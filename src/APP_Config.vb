@@ -57,7 +57,7 @@ Public Module APP_Config
         list.Add(New ConfigDefault("Reporting website", "", True))
         list.Add(New ConfigDefault("WebsiteUsername"))
         list.Add(New ConfigDefault("WebsitePassword"))
-        list.Add(New ConfigDefault("ReportingSiteURL", "http://ConsignmentSales.vendor.example/Update.aspx"))
+        list.Add(New ConfigDefault("ReportingSiteURL", "https://ConsignmentSales.vendor.example/Update.aspx"))
         list.Add(New ConfigDefault("Multistore", "", True))
         list.Add(New ConfigDefault("MultiStoreCount", "1"))
         list.Add(New ConfigDefault("Sales orders and bills", "", True))
