@@ -63,6 +63,15 @@ Public Class ReportTests
         Return o.GetType().GetProperty(name, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).GetValue(o)
     End Function
 
+    ''' <summary>Runs the named report class over November 2026 and returns its document.</summary>
+    Private Shared Function RunNovember(report As String) As Document.Document
+        Dim rpt As Object = Activator.CreateInstance(GetType(frmMain).Assembly.GetType("QBPOSConsignment." & report))
+        rpt.rptStartDate = #11/1/2026#
+        rpt.rptEndDate = #11/30/2026#
+        rpt.Run()
+        Return rpt.Document
+    End Function
+
     Private Shared Function PageText(doc As Document.Document, page As Integer) As String
         Return String.Join(vbLf, doc.Pages(page - 1).Lines)
     End Function
@@ -219,11 +228,7 @@ Public Class ReportTests
         Exec("DELETE FROM Sales")
         Exec("INSERT INTO Inventory (ListID, VendorName, ConCostPer, ConCost, Price, Desc1, ItemNumber, DepartmentName) VALUES ('T1', 'Test Vendor', 50, 0, 100, 'Test Item', 9001, 'Furniture')")
         Exec(String.Format(Globalization.CultureInfo.InvariantCulture, "INSERT INTO Sales (ListID, ItemListID, LineNumber, TxnDate, ItemNumber, Desc1, Price, Qty, TenderType, TenderTotal, SalesReceiptType, HistoryDocStatus, PastCutOff) VALUES ('S1', 'T1', '1', '2026-11-10', 9001, 'Test Item', {0}, {1}, '{2}', {0}, '{3}', 'Regular', {4})", price, qty, tender, receiptType, pastCutOff))
-        Dim rpt As Object = Activator.CreateInstance(GetType(frmMain).Assembly.GetType("QBPOSConsignment." & report))
-        rpt.rptStartDate = #11/1/2026#
-        rpt.rptEndDate = #11/30/2026#
-        rpt.Run()
-        Dim doc As Document.Document = rpt.Document
+        Dim doc As Document.Document = RunNovember(report)
         Assert.Equal(1, doc.Pages.Count)
         Assert.EndsWith(expected, doc.Pages(0).Lines.Last(Function(l) l.Contains("TOTAL DUE")))
     End Sub
@@ -251,11 +256,7 @@ Public Class ReportTests
         Exec("DELETE FROM Sales")
         Exec("INSERT INTO Inventory (ListID, VendorName, ConCostPer, ConCost, Price, Desc1, ItemNumber, DepartmentName) VALUES ('T1', 'Test Vendor', 50, 0, 100, 'Test Item', 9001, 'Furniture')")
         Exec(String.Format(Globalization.CultureInfo.InvariantCulture, "INSERT INTO Sales (ListID, ItemListID, LineNumber, TxnDate, ItemNumber, Desc1, Price, Qty, ItemTotalDiscount, TenderType, TenderTotal, SalesReceiptType, HistoryDocStatus) VALUES ('S1', 'T1', '1', '2026-11-10', 9001, 'Test Item', {0}, {1}, {2}, {3}, {0}, '{4}', 'Regular')", price, qty, discount, If(tender Is Nothing, "NULL", "'" & tender & "'"), receiptType))
-        Dim rpt As Object = Activator.CreateInstance(GetType(frmMain).Assembly.GetType("QBPOSConsignment." & report))
-        rpt.rptStartDate = #11/1/2026#
-        rpt.rptEndDate = #11/30/2026#
-        rpt.Run()
-        Dim doc As Document.Document = rpt.Document
+        Dim doc As Document.Document = RunNovember(report)
         Assert.Matches(expected, doc.Pages.Single().Lines.Last(Function(l) l.Contains("TOTAL DUE")))
     End Sub
 
@@ -268,11 +269,7 @@ Public Class ReportTests
     <InlineData("rptSalesExtConCostPer")>
     Public Sub MissingHeaderImageIsLogged(report As String)
         ImportSample("SalesReportImageLoc=/nonexistent/header.png")
-        Dim rpt As Object = Activator.CreateInstance(GetType(frmMain).Assembly.GetType("QBPOSConsignment." & report))
-        rpt.rptStartDate = #11/1/2026#
-        rpt.rptEndDate = #11/30/2026#
-        rpt.Run()
-        Dim doc As Document.Document = rpt.Document
+        Dim doc As Document.Document = RunNovember(report)
         Assert.EndsWith("$50.00", doc.Pages(0).Lines.Last(Function(l) l.Contains("TOTAL DUE")))
         Assert.Matches("\[Error\] " & report & "\.\S*ReportStart.*header\.png", File.ReadAllText(APP_Common.LogFile))
     End Sub
@@ -309,11 +306,7 @@ Public Class ReportTests
         Exec("DELETE FROM Sales")
         Exec("INSERT INTO Inventory (ListID, VendorName, ConCostPer, ConCost, Price, Desc1, ItemNumber, DepartmentName) VALUES ('T1', 'Test Vendor', 50, 0, 100, 'Test Item', 9001, 'Furniture')")
         Exec("INSERT INTO Sales (ListID, ItemListID, LineNumber, TxnDate, ItemNumber, Desc1, Price, Qty, ItemTotalDiscount, TenderType, TenderTotal, SalesReceiptType, HistoryDocStatus) VALUES ('S1', 'T1', '1', '2026-11-10', 9001, 'Test Item', 100, 2, 30, 'Cash', 170, 'Sales', 'Regular'), ('S2', 'T1', '1', '2026-11-11', 9001, 'Test Item', 100, 0, 0, 'Credit Card', 0, 'Sales', 'Regular'), ('S3', 'T1', '1', '2026-11-12', 9001, 'Test Item', 100, 1, 0, NULL, 100, 'Sales', 'Regular')")
-        Dim rpt As Object = Activator.CreateInstance(GetType(frmMain).Assembly.GetType("QBPOSConsignment." & report))
-        rpt.rptStartDate = #11/1/2026#
-        rpt.rptEndDate = #11/30/2026#
-        rpt.Run()
-        Dim doc As Document.Document = rpt.Document
+        Dim doc As Document.Document = RunNovember(report)
         Assert.Contains(lineAmount, PageText(doc, 1))
         Assert.EndsWith("$135.00", doc.Pages(0).Lines.Last(Function(l) l.Contains(totalLabel)))
     End Sub
@@ -412,11 +405,7 @@ Public Class ReportTests
     Public Sub SalesOrderDepositPaysTheFixedCost(report As String)
         ImportSample("ProcessSalesOrders=True")
         Exec("UPDATE Inventory SET ConCost = 15 WHERE ListID = '5000000000000000306'")
-        Dim rpt As Object = Activator.CreateInstance(GetType(frmMain).Assembly.GetType("QBPOSConsignment." & report))
-        rpt.rptStartDate = #11/1/2026#
-        rpt.rptEndDate = #11/30/2026#
-        rpt.Run()
-        Dim doc As Document.Document = rpt.Document
+        Dim doc As Document.Document = RunNovember(report)
         Assert.EndsWith("$15.00", doc.Pages(2).Lines.Single(Function(l) l.Contains("dep on SO#")))
     End Sub
 
