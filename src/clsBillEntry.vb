@@ -333,7 +333,7 @@ Public Class clsBillEntry
                             ' Rows are marked done only after QuickBooks reports a successful add.
                             ' A failed vendor therefore keeps Done = 0 and is selected again on
                             ' the next run, and marking earlier would drop its sales from billing.
-                            MarkBillsDone(objVendorSO, "Sales", SalesReceiptStartDate, SalesReceiptEndDate)
+                            MarkBillsDone(objVendorSO, "Deposit", SalesReceiptStartDate, SalesReceiptEndDate)
 
                             EnterTransactionLog(objVendorSO.VendorName, "Bill", BillPriceDue)
 
@@ -1457,7 +1457,8 @@ cont:
     ''' <summary>
     ''' Sets Done = 1 on the Sales rows in the date range of every inventory item that belongs to the
     ''' vendor. When the SOTxnID is not "ALL", only items and rows of that sales order are included.
-    ''' Any other SaleType returns without changing anything. The result is True when the updates ran
+    ''' "Deposit" marks only the order's deposit receipts. Any other SaleType returns without changing
+    ''' anything. The result is True when the updates ran
     ''' and False when an exception was logged.
     ''' </summary>
     Private Function MarkBillsDone(ByVal Vendor As VendorSOPair, ByVal SaleType As String, ByVal StartDate As DateTime, ByVal EndDate As DateTime) As Boolean
@@ -1480,6 +1481,13 @@ cont:
                 strSQL.Append("(((Sales.SalesReceiptType = 'Sales') AND (Sales.HistoryDocStatus = 'Regular') AND (Sales.Qty > 0)) ")
                 strSQL.Append(" OR ((Sales.SalesReceiptType = 'Deposit') AND (Sales.HistoryDocStatus = 'Regular') AND (Sales.Qty > 0))")
                 strSQL.Append(" OR ((Sales.SalesReceiptType = 'Return') AND (Sales.HistoryDocStatus = 'Regular') AND (Sales.Qty < 0)));")
+
+            ElseIf SaleType = "Deposit" Then
+                ' The order's deposit receipts, which its deposit bill carried. The order's sale is
+                ' left for its own bill, which takes the deposit bills back off.
+                strSQL.Append("UPDATE Sales SET Done = 1 WHERE Sales.ItemListID = @ListID AND ")
+                strSQL.Append("@StartDate <= Sales.txnDate AND @EndDate >= Sales.txnDate AND Sales.SOTxnID = @SOTxnID AND ")
+                strSQL.Append("Sales.SalesReceiptType = 'Deposit' AND Sales.HistoryDocStatus = 'Regular' AND Sales.Qty > 0;")
 
             ElseIf SaleType = "Return" Then
                 ' The rows EnterReturns credits; deposit rows are left for the bills.

@@ -169,6 +169,10 @@ Public Class FinancialTests
         Assert.Equal("Advances Against Deposits", deposit.SelectSingleNode("ExpenseLineRet/AccountRef/FullName").InnerText)
         ' The order's 20.00 deposit, 60% to the consignor.
         Assert.Equal("12.00", deposit.SelectSingleNode("AmountDue").InnerText)
+        ' The order's sale in the same period gets its own bill, which takes the deposit bill back off.
+        Dim sale As XmlNode = Company().SelectSingleNode("//BillRet[RefNumber='SR1']")
+        Assert.Equal({"Advances Against Deposits|-12.00", "Silver Necklace, 11/25/2026|27.00"},
+                     sale.SelectNodes("ExpenseLineRet").Cast(Of XmlNode).Select(Function(l) l.SelectSingleNode("Memo").InnerText & "|" & l.SelectSingleNode("Amount").InnerText))
     End Sub
 
     <Fact>
