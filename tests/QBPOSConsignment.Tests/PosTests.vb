@@ -55,15 +55,8 @@ Public Class PosTests
         setAppSetting("ProcessSalesOrders", "True")
         setAppSetting("LinkBillLinesToCustomers", "True")
         setAppSetting("CutOffNumber", "50")
-        setAppSetting("ImportStartDate", CStr(#11/1/2026#))
-        setAppSetting("ImportEndDate", CStr(#11/30/2026#))
         Dim main As frmMain = Global.QBPOSConsignment.My.MyProject.Forms.frmMain
-        Dim pressed As Boolean = False
-        Using ui As New DialogDriver(Function(f) TypeOf f Is frmImport AndAlso f.Visible AndAlso Not pressed AndAlso Press(DirectCast(f, frmImport).btnImportDate, pressed))
-            main.Show()
-            main.btnRefreshData.PerformClick()
-            Assert.Equal({"Data has been refreshed, you can proceed to step two and review your sales reports."}, ui.Messages)
-        End Using
+        Assert.Equal({"Data has been refreshed, you can proceed to step two and review your sales reports."}, RefreshNovember(main))
         Try
             Assert.True(main.Enabled)   ' the main window takes clicks again
             Assert.Equal("11/1/2026 to 11/30/2026", main.lblDateRange.Text)
@@ -210,6 +203,18 @@ Public Class PosTests
 
     ' ---------------------------------------------------------------- helpers
 
+    ' Refresh Data for November 2026 through the main window's button; returns the messages shown.
+    Private Shared Function RefreshNovember(main As frmMain) As List(Of String)
+        setAppSetting("ImportStartDate", CStr(#11/1/2026#))
+        setAppSetting("ImportEndDate", CStr(#11/30/2026#))
+        Dim pressed As Boolean = False
+        Using ui As New DialogDriver(Function(f) TypeOf f Is frmImport AndAlso f.Visible AndAlso Not pressed AndAlso Press(DirectCast(f, frmImport).btnImportDate, pressed))
+            main.Show()
+            main.btnRefreshData.PerformClick()
+            Return ui.Messages
+        End Using
+    End Function
+
     Private Shared Function Press(button As Button, ByRef pressed As Boolean) As Boolean
         pressed = True
         button.BeginInvoke(New MethodInvoker(AddressOf button.PerformClick))   ' after this tick, so ticks go on in its message boxes
@@ -309,15 +314,8 @@ Public Class PosTests
     <Fact>
     Public Sub RefreshDataThatFailsSaysSoInTheStatus()
         setAppSetting("QBCompanyName", "No Such Store")
-        setAppSetting("ImportStartDate", CStr(#11/1/2026#))
-        setAppSetting("ImportEndDate", CStr(#11/30/2026#))
         Dim main As frmMain = Global.QBPOSConsignment.My.MyProject.Forms.frmMain
-        Dim pressed As Boolean = False
-        Using ui As New DialogDriver(Function(f) TypeOf f Is frmImport AndAlso f.Visible AndAlso Not pressed AndAlso Press(DirectCast(f, frmImport).btnImportDate, pressed))
-            main.Show()
-            main.btnRefreshData.PerformClick()
-            Assert.StartsWith("QuickBooks Point of Sale could not find the company data", Assert.Single(ui.Messages))
-        End Using
+        Assert.StartsWith("QuickBooks Point of Sale could not find the company data", Assert.Single(RefreshNovember(main)))
         Try
             Assert.Equal("Refresh Failed", main.lblStatus.Text)
         Finally
