@@ -117,6 +117,7 @@ Public Class rptSalesExtConCostPer
             End If
 
         Catch ex As Exception
+            If reader Is Nothing Then SQLiteConn.Close()
             WriteLocalLog("rptSalesExtConCostPer.rptSalesExtConCostPer_ReportStart() --- " & ex.Message, "Error")
         End Try
     End Sub

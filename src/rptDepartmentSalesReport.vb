@@ -486,6 +486,7 @@ Public Partial Class rptDepartmentSalesReport
 
             End If
         Catch ex As Exception
+            If RST Is Nothing Then dbConnection.Close()
         End Try
     End Sub
 

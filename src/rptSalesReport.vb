@@ -487,6 +487,7 @@ Public Class rptSalesReport
                 Me.imgReportImage.Image = Image.FromFile(APP_Config.getAppSetting("SalesReportImageLoc").ToString)
             End If
         Catch ex As Exception
+            If salesDataReader Is Nothing Then dbConn.Close()
             WriteLocalLog("rptSalesReport.SalesReport_ReportStart() --- " & ex.Message, "Error")
         End Try
     End Sub

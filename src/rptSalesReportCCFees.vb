@@ -316,6 +316,7 @@ Public Class rptSalesReportCCFees
             ' The header image is loaded only when a path is set.
             If APP_Config.getAppSetting("SalesReportImageLoc").ToString <> "" Then imgReportImage.Image = Image.FromFile(APP_Config.getAppSetting("SalesReportImageLoc").ToString)
         Catch ex As Exception
+            If dr Is Nothing Then conn.Close()
             WriteLocalLog("rptSalesReportCCFees.SalesReport_ReportStart() --- " & ex.Message, "Error")
         End Try
 

@@ -363,6 +363,7 @@ Public Class rptSalesReportWindowed
             End If
 
         Catch ex As Exception
+            If reader Is Nothing Then conn.Close()
             WriteLocalLog("rptSalesReportWindowed.SalesReport_ReportStart() --- " & ex.Message, "Error")
         End Try
 

@@ -525,6 +525,7 @@ Public Class rptSubClassesReport
             End If
 
         Catch ex As Exception
+            If rData Is Nothing Then conn.Close()
         End Try
     End Sub
 
