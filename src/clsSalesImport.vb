@@ -586,7 +586,7 @@ Public Class clsSalesImport
                         Else
                             instSalesOrder.ItemTotalDiscount = 0
                         End If
-                        instSalesOrder.SaveInfo()
+                        If Not instSalesOrder.SaveInfo() Then Throw New Exception("Sales order " & instSalesOrder.SalesOrderNumber & " could not be saved")
                         instSalesOrder.clearSalesReceiptItemVars()
                         lngLineNumber += 1
                     Next
@@ -787,7 +787,7 @@ Public Class clsSalesImport
                             Else
                                 instSalesOrder.ItemTotalDiscount = 0
                             End If
-                            instSalesOrder.SaveInfo()
+                            If Not instSalesOrder.SaveInfo() Then Throw New Exception("Sales order " & instSalesOrder.SalesOrderNumber & " could not be saved")
                             instSalesOrder.clearSalesReceiptItemVars()
                             lngLineNumber += 1
                         Next
@@ -1016,7 +1016,7 @@ Public Class clsSalesImport
                         instSales.ItemTotalDiscount = 0
                     End If
 
-                    instSales.SaveInfo()
+                    If Not instSales.SaveInfo() Then Throw New Exception("Sales receipt " & instSales.ReceiptNumber & " could not be saved")
                     instSales.clearSalesReceiptItemVars()
                     intLineItemInc += 1
                     lngLineNumber += 1
@@ -1035,7 +1035,7 @@ Public Class clsSalesImport
                     instDeposits.StoreNumber = instSales.StoreNumber
                     instDeposits.TenderTotal = instSales.TenderTotal
                     instDeposits.TenderType = instSales.TenderType
-                    instDeposits.SaveInfo()
+                    If Not instDeposits.SaveInfo() Then Throw New Exception("Deposit " & instSales.ReceiptNumber & " could not be saved")
                     instDeposits.clearVars()
 
                 End If
