@@ -37,7 +37,8 @@ Public Class frmReportOptions
 
     ''' <summary>
     ''' Friend so the host can save without showing this form. A failing write ends the save
-    ''' with a message, and later settings keep their old stored values.
+    ''' with a message and passes the error on, so Save and Exit keeps the setup open to save
+    ''' again; until then later settings keep their old stored values.
     ''' </summary>
     Friend Sub SaveSettings()
         Try
@@ -63,6 +64,7 @@ Public Class frmReportOptions
             APP_Config.setAppSetting("IncludeSalesSummary", ckIncludeSalesSummary.Checked)
         Catch ex As Exception
             MsgBox("The report options could not be saved: " & ex.Message)
+            Throw
 
         End Try
 
