@@ -153,7 +153,7 @@ Public Class clsBillEntry
                         objDR = .ExecuteReader
                     End With
 
-                    Dim bolNoRows As Object = False
+                    Dim bolNoRows As Boolean = False
 
                     If objDR.HasRows = False Then
                         bolNoRows = True
