@@ -485,15 +485,11 @@ cont:
                 ' SOTxnID is a Long, so comparing it with Nothing compares it with 0. Pairs built
                 ' while ProcessSalesOrders is off keep 0 and get no sales order number.
                 If objVendorSO.SOTxnID <> Nothing Then
-                    Dim objVC As New VendorSOPair
-                    ' VendorSOPair is a class, so objVC and objVendorSO point to the same object,
-                    ' and SONum is set on the item held in objColl.
-                    objVC = objVendorSO
                     objCmd.CommandText = "SELECT TxnNumber FROM SalesOrders WHERE ListID = @TxnID "
                     objCmd.Parameters.Clear()
                     objCmd.Parameters.AddWithValue("@TxnID", objVendorSO.SOTxnID)
-                    objVC.SONum = objCmd.ExecuteScalar
-                    objVendorSO = objVC
+                    ' VendorSOPair is a class, so SONum is set on the item held in objColl.
+                    objVendorSO.SONum = objCmd.ExecuteScalar
                 End If
             Next
             objCmd.Dispose()
