@@ -1593,11 +1593,9 @@ cont:
     End Function
 
     Private Function FormateSqlLiteDate(ByVal incoming As Date) As String
-        Dim strDate As String
         ' The date is written as year-month-day with the month and day padded to two digits, so
         ' that stored dates sort as text in date order.
-        strDate = incoming.Year & "-" & clsQBFunctions.DoubleDigit(incoming.Month) & "-" & clsQBFunctions.DoubleDigit(incoming.Day)
-        Return strDate
+        Return incoming.Year & "-" & clsQBFunctions.DoubleDigit(incoming.Month) & "-" & clsQBFunctions.DoubleDigit(incoming.Day)
     End Function
 
     ''' <summary>
