@@ -1434,13 +1434,13 @@ cont:
             ' The query filters only on RefNumber, so bills from other vendors that carry the same
             ' ref come back too. The exact vendor name comparison keeps them out of the total.
             If clsQBFunctions.IsNullXML(BillRec.SelectSingleNode("VendorRef/FullName"), "") = VendorName Then
-                Dim objNumOfDescLines As System.Xml.XmlNodeList = BillRec.SelectNodes("ExpenseLineRet")
-                For Each NumOfDescLinesRec As System.Xml.XmlNode In objNumOfDescLines
+                Dim objExpenseLines As System.Xml.XmlNodeList = BillRec.SelectNodes("ExpenseLineRet")
+                For Each ExpenseLineRec As System.Xml.XmlNode In objExpenseLines
                     ' Deposit bills use the advances account but store the item description as
                     ' their memo, so their lines are still counted. Only the reversal lines, whose
                     ' memo is the account name, are excluded.
-                    If CStr(clsQBFunctions.IsNullXML(NumOfDescLinesRec.SelectSingleNode("Memo"), "")).Contains("Advances Against Deposits") = False Then
-                        BillTotal += clsQBFunctions.IsNullXML(NumOfDescLinesRec.SelectSingleNode("Amount"), 0)
+                    If CStr(clsQBFunctions.IsNullXML(ExpenseLineRec.SelectSingleNode("Memo"), "")).Contains("Advances Against Deposits") = False Then
+                        BillTotal += clsQBFunctions.IsNullXML(ExpenseLineRec.SelectSingleNode("Amount"), 0)
                     End If
                 Next
             End If
