@@ -27,10 +27,10 @@ Public Class frmInsertBills
 
                 'load ap
                 Try
-                    Dim cstExpenseAccts As Collection = bl.GetQBApAccountList
+                    Dim cstAPAccounts As Collection = bl.GetQBApAccountList
                     ' The Collection is 1-based, unlike the class array above.
-                    For i As Integer = 1 To cstExpenseAccts.Count
-                        Me.cmbAPAccountRef.Items.Add(cstExpenseAccts.Item(i))
+                    For i As Integer = 1 To cstAPAccounts.Count
+                        Me.cmbAPAccountRef.Items.Add(cstAPAccounts.Item(i))
                     Next
                 Catch ex As Exception
                     MsgBox("Error Loading AP Account List: " & ex.Message)
