@@ -153,7 +153,7 @@ Public Class clsBillEntry
                         objDR = .ExecuteReader
                     End With
 
-                    Dim bolNoRows As Object = False
+                    Dim bolNoRows As Boolean = False
 
                     If objDR.HasRows = False Then
                         bolNoRows = True
@@ -485,15 +485,11 @@ cont:
                 ' SOTxnID is a Long, so comparing it with Nothing compares it with 0. Pairs built
                 ' while ProcessSalesOrders is off keep 0 and get no sales order number.
                 If objVendorSO.SOTxnID <> Nothing Then
-                    Dim objVC As New VendorSOPair
-                    ' VendorSOPair is a class, so objVC and objVendorSO point to the same object,
-                    ' and SONum is set on the item held in objColl.
-                    objVC = objVendorSO
                     objCmd.CommandText = "SELECT TxnNumber FROM SalesOrders WHERE ListID = @TxnID "
                     objCmd.Parameters.Clear()
                     objCmd.Parameters.AddWithValue("@TxnID", objVendorSO.SOTxnID)
-                    objVC.SONum = objCmd.ExecuteScalar
-                    objVendorSO = objVC
+                    ' VendorSOPair is a class, so SONum is set on the item held in objColl.
+                    objVendorSO.SONum = objCmd.ExecuteScalar
                 End If
             Next
             objCmd.Dispose()
@@ -1438,13 +1434,13 @@ cont:
             ' The query filters only on RefNumber, so bills from other vendors that carry the same
             ' ref come back too. The exact vendor name comparison keeps them out of the total.
             If clsQBFunctions.IsNullXML(BillRec.SelectSingleNode("VendorRef/FullName"), "") = VendorName Then
-                Dim objNumOfDescLines As System.Xml.XmlNodeList = BillRec.SelectNodes("ExpenseLineRet")
-                For Each NumOfDescLinesRec As System.Xml.XmlNode In objNumOfDescLines
+                Dim objExpenseLines As System.Xml.XmlNodeList = BillRec.SelectNodes("ExpenseLineRet")
+                For Each ExpenseLineRec As System.Xml.XmlNode In objExpenseLines
                     ' Deposit bills use the advances account but store the item description as
                     ' their memo, so their lines are still counted. Only the reversal lines, whose
                     ' memo is the account name, are excluded.
-                    If CStr(clsQBFunctions.IsNullXML(NumOfDescLinesRec.SelectSingleNode("Memo"), "")).Contains("Advances Against Deposits") = False Then
-                        BillTotal += clsQBFunctions.IsNullXML(NumOfDescLinesRec.SelectSingleNode("Amount"), 0)
+                    If CStr(clsQBFunctions.IsNullXML(ExpenseLineRec.SelectSingleNode("Memo"), "")).Contains("Advances Against Deposits") = False Then
+                        BillTotal += clsQBFunctions.IsNullXML(ExpenseLineRec.SelectSingleNode("Amount"), 0)
                     End If
                 Next
             End If
@@ -1597,11 +1593,9 @@ cont:
     End Function
 
     Private Function FormateSqlLiteDate(ByVal incoming As Date) As String
-        Dim strDate As String
         ' The date is written as year-month-day with the month and day padded to two digits, so
         ' that stored dates sort as text in date order.
-        strDate = incoming.Year & "-" & clsQBFunctions.DoubleDigit(incoming.Month) & "-" & clsQBFunctions.DoubleDigit(incoming.Day)
-        Return strDate
+        Return incoming.Year & "-" & clsQBFunctions.DoubleDigit(incoming.Month) & "-" & clsQBFunctions.DoubleDigit(incoming.Day)
     End Function
 
     ''' <summary>
