@@ -522,8 +522,6 @@ Public Class clsSalesImport
                 End If
                 xmlSalesOrders = xmlresponse.SelectNodes("//QBPOSXML/QBPOSXMLMsgsRs/SalesOrderQueryRs/SalesOrderRet")
 
-                Dim i1 As Integer = xmlSalesOrders.Count
-
                 Dim dblLineTotal As Double = 0
                 Dim lngLineNumber As Integer = 1
 
