@@ -1437,12 +1437,12 @@ Public Class clsSalesImport
                     strIteratorControl = "Continue"
                 End If
 
-                ' Each response page is scanned once for each of the five item node types, so i1
-                ' also records which layout the item uses.
-                Dim i1 = 1
+                ' Each response page is scanned once for each of the five item node types, so
+                ' intItemType also records which layout the item uses.
+                Dim intItemType = 1
                 Do
                     xmlInventoryItems = Nothing
-                    Select Case i1
+                    Select Case intItemType
                         Case 1
                             xmlInventoryItems = xmlresponse.SelectNodes(xmlRootNode & "/ItemServiceRet")
                         Case 2
@@ -1536,10 +1536,10 @@ Public Class clsSalesImport
                                 instInventory.Qty = CDec(IsNullXML(xmlN_Items.SelectSingleNode("QuantityOnHand"), 0))
 
 
-                                ' Service, non-inventory and other-charge items (i1 = 1 to 3) keep
-                                ' price, vendor and expense account under SalesAndPurchase.
+                                ' Service, non-inventory and other-charge items (intItemType 1 to 3)
+                                ' keep price, vendor and expense account under SalesAndPurchase.
                                 ' Inventory and assembly items keep them at the top level.
-                                If i1 < 4 Then
+                                If intItemType < 4 Then
                                     ' For these types COGSAccount receives the expense account's
                                     ' FullName, as it does for inventory types below.
                                     instInventory.COGSAccount = CStr(IsNullXML(xmlN_Items.SelectSingleNode("SalesAndPurchase/ExpenseAccountRef/FullName"), String.Empty))
@@ -1563,8 +1563,8 @@ Public Class clsSalesImport
                             instInventory.clearVars()
                         Next
                     End If
-                    i1 = i1 + 1
-                Loop Until i1 > 5
+                    intItemType = intItemType + 1
+                Loop Until intItemType > 5
 
 
                 'Low memory utilization
