@@ -103,12 +103,12 @@ Public Class clsSalesImport
         Dim strReceiptNumber = ""
 
         strQBPOSXML = strQBPOSXML & "<QBPOSXML><QBPOSXMLMsgsRq onError = ""stopOnError"">"
-        Dim strStatusXML = "87654"
+        Dim strRequestID = "87654"
 
         'Build the response xml to send
         strQBPOSXML = strQBPOSXML & "<SalesOrderQueryRq "
         'Set an id for the request so quickbook knows where to start again if loading cancelled
-        strQBPOSXML = strQBPOSXML & "requestID=""" & strStatusXML & """>"
+        strQBPOSXML = strQBPOSXML & "requestID=""" & strRequestID & """>"
         strQBPOSXML = strQBPOSXML & "<TxnID>" & SalesOrderTxnNumber & "</TxnID>"
         strQBPOSXML = strQBPOSXML & "</SalesOrderQueryRq></QBPOSXMLMsgsRq></QBPOSXML>"
 
