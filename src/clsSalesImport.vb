@@ -282,7 +282,7 @@ Public Class clsSalesImport
                             ' sales are never flagged. There is no fallback to the plain cut-off.
                             intPriceDropLengthForScedule = -1
                         End If
-                    ElseIf APP_Config.getAppSetting("PriceDropRarity2").Length > 0 AndAlso SQLiteRead("Size").ToString.ToString.ToLower = APP_Config.getAppSetting("PriceDropRarity2").ToLower Then
+                    ElseIf APP_Config.getAppSetting("PriceDropRarity2").Length > 0 AndAlso SQLiteRead("Size").ToString.ToLower = APP_Config.getAppSetting("PriceDropRarity2").ToLower Then
                         'yes it is, they are listed in the second rairity - Set the newest price drop length scedual
                         If APP_Config.getAppSetting("PriceRare2Date3") <> String.Empty And IsNumeric(APP_Config.getAppSetting("PriceRare2Date3")) Then
                             'highest priority (Set to last)
@@ -296,7 +296,7 @@ Public Class clsSalesImport
                         Else
                             intPriceDropLengthForScedule = -1
                         End If
-                    ElseIf APP_Config.getAppSetting("PriceDropRarity3").Length > 0 AndAlso SQLiteRead("Size").ToString.ToString.ToLower = APP_Config.getAppSetting("PriceDropRarity3").ToLower Then
+                    ElseIf APP_Config.getAppSetting("PriceDropRarity3").Length > 0 AndAlso SQLiteRead("Size").ToString.ToLower = APP_Config.getAppSetting("PriceDropRarity3").ToLower Then
                         'yes it is, they are listed in the third rairity - Set the newest price drop length scedual
                         If APP_Config.getAppSetting("PriceRare3Date3") <> String.Empty And IsNumeric(APP_Config.getAppSetting("PriceRare3Date3")) Then
                             'highest priority (Set to last)
@@ -569,8 +569,8 @@ Public Class clsSalesImport
                                     ' by FormatCurrency. The last line, where lngLineNumber
                                     ' reaches ItemsCount, takes whatever rounding difference
                                     ' remains.
-                                    instSalesOrder.ItemTotalDiscount = CDbl(FormatCurrency(CDbl(instSalesOrder.ExtendedPrice / instSalesOrder.ReceiptSubtotal * instSalesOrder.ReceiptDiscount), -1, TriState.UseDefault, TriState.UseDefault, TriState.UseDefault))
-                                    dblLineTotal = dblLineTotal + CDbl(FormatCurrency(CDbl(instSalesOrder.ExtendedPrice / instSalesOrder.ReceiptSubtotal * instSalesOrder.ReceiptDiscount), -1, TriState.UseDefault, TriState.UseDefault, TriState.UseDefault))
+                                    instSalesOrder.ItemTotalDiscount = CDbl(FormatCurrency(instSalesOrder.ExtendedPrice / instSalesOrder.ReceiptSubtotal * instSalesOrder.ReceiptDiscount, -1, TriState.UseDefault, TriState.UseDefault, TriState.UseDefault))
+                                    dblLineTotal = dblLineTotal + CDbl(FormatCurrency(instSalesOrder.ExtendedPrice / instSalesOrder.ReceiptSubtotal * instSalesOrder.ReceiptDiscount, -1, TriState.UseDefault, TriState.UseDefault, TriState.UseDefault))
                                 Else
                                     instSalesOrder.ItemTotalDiscount = 0
                                 End If
@@ -770,8 +770,8 @@ Public Class clsSalesImport
                                         ' correction as the date-range pass above. Keep the two in
                                         ' step so linked orders and date-range orders are
                                         ' apportioned alike.
-                                        instSalesOrder.ItemTotalDiscount = CDbl(FormatCurrency(CDbl(instSalesOrder.ExtendedPrice / instSalesOrder.ReceiptSubtotal * instSalesOrder.ReceiptDiscount), -1, TriState.UseDefault, TriState.UseDefault, TriState.UseDefault))
-                                        dblLineTotal = dblLineTotal + CDbl(FormatCurrency(CDbl(instSalesOrder.ExtendedPrice / instSalesOrder.ReceiptSubtotal * instSalesOrder.ReceiptDiscount), -1, TriState.UseDefault, TriState.UseDefault, TriState.UseDefault))
+                                        instSalesOrder.ItemTotalDiscount = CDbl(FormatCurrency(instSalesOrder.ExtendedPrice / instSalesOrder.ReceiptSubtotal * instSalesOrder.ReceiptDiscount, -1, TriState.UseDefault, TriState.UseDefault, TriState.UseDefault))
+                                        dblLineTotal = dblLineTotal + CDbl(FormatCurrency(instSalesOrder.ExtendedPrice / instSalesOrder.ReceiptSubtotal * instSalesOrder.ReceiptDiscount, -1, TriState.UseDefault, TriState.UseDefault, TriState.UseDefault))
                                     Else
                                         instSalesOrder.ItemTotalDiscount = 0
                                     End If
@@ -998,8 +998,8 @@ Public Class clsSalesImport
                                 ' lines gives 10 / 30 * 10 = 3.333, stored as 3.33 on each line.
                                 ' The running total is then 9.99, so the last line gets the 0.01
                                 ' left over and becomes 3.34, and the lines add back up to 10.00.
-                                instSales.ItemTotalDiscount = CDbl(FormatCurrency(CDbl(instSales.ExtendedPrice / instSales.ReceiptSubtotal * instSales.ReceiptDiscount), -1, TriState.UseDefault, TriState.UseDefault, TriState.UseDefault))
-                                dblLineTotal = dblLineTotal + CDbl(FormatCurrency(CDbl(instSales.ExtendedPrice / instSales.ReceiptSubtotal * instSales.ReceiptDiscount), -1, TriState.UseDefault, TriState.UseDefault, TriState.UseDefault))
+                                instSales.ItemTotalDiscount = CDbl(FormatCurrency(instSales.ExtendedPrice / instSales.ReceiptSubtotal * instSales.ReceiptDiscount, -1, TriState.UseDefault, TriState.UseDefault, TriState.UseDefault))
+                                dblLineTotal = dblLineTotal + CDbl(FormatCurrency(instSales.ExtendedPrice / instSales.ReceiptSubtotal * instSales.ReceiptDiscount, -1, TriState.UseDefault, TriState.UseDefault, TriState.UseDefault))
                             Else
                                 instSales.ItemTotalDiscount = 0
                             End If
