@@ -1105,7 +1105,7 @@ Public Class clsSalesImport
         Dim lngIteratorRemainingCount As Long = -1
 
         Dim strResultCode As String, strResultSeverity As String, strResultText As String
-        Dim strTest As String
+        Dim strXMLString As String
         Dim strValue As String
 
         Dim instInventory As New clsDBInventory
@@ -1140,13 +1140,11 @@ Public Class clsSalesImport
             strResultCode = String.Empty
             strResultSeverity = String.Empty
 
-            strTest = instqbpos.ReturnQueryResponseString(QBXMLMsgsRq.ToString)
+            strXMLString = instqbpos.ReturnQueryResponseString(QBXMLMsgsRq.ToString)
 
             ' The full response text of every page is written to the local log.
-            WriteLocalLog(strTest, "Info")
+            WriteLocalLog(strXMLString, "Info")
 
-            Dim strXMLString As String
-            strXMLString = strTest
             strQBItemXMLResponse = New XmlDocument
             strQBItemXMLResponse.LoadXml(strXMLString)
 
@@ -1389,10 +1387,8 @@ Public Class clsSalesImport
                 Dim strResultText As String = String.Empty, strResultCode As String = String.Empty, strResultSeverity As String = String.Empty
 
 
-                Dim strTest As String = instQBFS.ReturnQueryResponseString(QBXMLMsgsRq.ToString)
+                Dim strXMLString As String = instQBFS.ReturnQueryResponseString(QBXMLMsgsRq.ToString)
 
-                Dim strXMLString As String
-                strXMLString = strTest
                 xmlresponse = New XmlDocument
                 xmlresponse.LoadXml(strXMLString)
 
