@@ -602,7 +602,7 @@ Public Class clsDBInventory
     ''' Same flow as the point-of-sale overload, but it sends qbXML requests through the QBFS
     ''' communication object.
     ''' </summary>
-    Public Function FindVendorNames(ByRef InstQBPOS As QBPOSConsignment.QBFS.QBFSCommunication) As Boolean
+    Public Function FindVendorNames(ByRef InstQBFS As QBPOSConsignment.QBFS.QBFSCommunication) As Boolean
 
 
         Dim Vendor_CompanyName As String
@@ -705,7 +705,7 @@ Public Class clsDBInventory
                     Dim xmlResponse As String
                     Dim qbXML As System.Xml.XmlDocument = New System.Xml.XmlDocument
                     Dim result As System.Xml.XmlNodeList
-                    Dim myc As System.Xml.XmlNode
+                    Dim vendorNode As System.Xml.XmlNode
 
 
                     QBXML_Current_Step = 6
@@ -728,7 +728,7 @@ Public Class clsDBInventory
                     xml_request.Append("<OwnerID>0</OwnerID>")
                     xml_request.Append("</VendorQueryRq></QBXMLMsgsRq></QBXML>")
                     QBXML_Current_Step = 8
-                    xmlResponse = InstQBPOS.ReturnQueryResponseString(xml_request.ToString())
+                    xmlResponse = InstQBFS.ReturnQueryResponseString(xml_request.ToString())
 
 
                     QBXML_Current_Step = 10
@@ -739,27 +739,27 @@ Public Class clsDBInventory
                     QBXML_Current_Step = 12
                     If result.Count > 0 Then
                         QBXML_Current_Step = 13
-                        For Each myc In result
+                        For Each vendorNode In result
 
                             QBXML_Current_Step = 14
-                            Vendor_CompanyName = clsQBFunctions.IsNullXML(myc.SelectSingleNode("CompanyName"), "")
+                            Vendor_CompanyName = clsQBFunctions.IsNullXML(vendorNode.SelectSingleNode("CompanyName"), "")
                             ' Name is used when CompanyName is blank, so a vendor with either one
                             ' set is written.
                             If Vendor_CompanyName = "" Then
-                                Vendor_CompanyName = clsQBFunctions.IsNullXML(myc.SelectSingleNode("Name"), "")
+                                Vendor_CompanyName = clsQBFunctions.IsNullXML(vendorNode.SelectSingleNode("Name"), "")
                             End If
-                            Vendor_EMail = clsQBFunctions.IsNullXML(myc.SelectSingleNode("Email"), "")
+                            Vendor_EMail = clsQBFunctions.IsNullXML(vendorNode.SelectSingleNode("Email"), "")
                             ' Only Addr1 of the vendor address is kept as the street.
-                            Vendor_Street = clsQBFunctions.IsNullXML(myc.SelectSingleNode("VendorAddress/Addr1"), "")
-                            Vendor_City = clsQBFunctions.IsNullXML(myc.SelectSingleNode("VendorAddress/City"), "")
-                            Vendor_State = clsQBFunctions.IsNullXML(myc.SelectSingleNode("VendorAddress/State"), "")
-                            Vendor_ZIP = clsQBFunctions.IsNullXML(myc.SelectSingleNode("VendorAddress/PostalCode"), "")
+                            Vendor_Street = clsQBFunctions.IsNullXML(vendorNode.SelectSingleNode("VendorAddress/Addr1"), "")
+                            Vendor_City = clsQBFunctions.IsNullXML(vendorNode.SelectSingleNode("VendorAddress/City"), "")
+                            Vendor_State = clsQBFunctions.IsNullXML(vendorNode.SelectSingleNode("VendorAddress/State"), "")
+                            Vendor_ZIP = clsQBFunctions.IsNullXML(vendorNode.SelectSingleNode("VendorAddress/PostalCode"), "")
 
                             'check the datafields to see if rep is set to drop.
                             Dim DataExts As System.Xml.XmlNodeList
                             Dim DataExt As System.Xml.XmlNode
 
-                            DataExts = myc.SelectNodes("DataExtRet")
+                            DataExts = vendorNode.SelectNodes("DataExtRet")
                             Vendor_DROP = True
                             For Each DataExt In DataExts
                                 If LCase(DataExt.SelectSingleNode("DataExtName").InnerText) = "regconsign" Then
