@@ -201,7 +201,7 @@ Public Class clsDBSales
 				Dim curListID As String = arryCustomers(cnt)
 				If curListID <> "" Then
 					iProgress = 5
-					Dim MySalesDocument = New XmlDocument()
+					Dim MyCustomerDocument = New XmlDocument()
 					iProgress = 6
 					' get the customer name
 					Dim Request As String = ""
@@ -223,23 +223,23 @@ Public Class clsDBSales
 					iProgress = 8
 					Response = InstQBPOS.ReturnQueryResponseString(Request)
 					iProgress = 10
-					MySalesDocument.LoadXml(Response)
+					MyCustomerDocument.LoadXml(Response)
 					iProgress = 11
 					' When no CustomerRet node comes back, the customer is treated as missing and
 					' goes to the report instead of being updated.
-					Dim oSalesListing As XmlNodeList = MySalesDocument.SelectNodes("//QBPOSXML/QBPOSXMLMsgsRs/CustomerQueryRs/CustomerRet")
+					Dim oCustomerListing As XmlNodeList = MyCustomerDocument.SelectNodes("//QBPOSXML/QBPOSXMLMsgsRs/CustomerQueryRs/CustomerRet")
 					iProgress = 12
-					If oSalesListing.Count > 0 Then
+					If oCustomerListing.Count > 0 Then
 						iProgress = 13
-						For Each oSalesNode As XmlNode In oSalesListing
+						For Each oCustomerNode As XmlNode In oCustomerListing
 							iProgress = 14
 
 							' The last name comes first. FirstName "Ann" and LastName "Lee" give
 							' "Lee, Ann". If both are empty the result is ", ", and CompanyName is
 							' used instead.
-							CustomerName = String.Format("{1}, {0}", clsQBFunctions.IsNullXML(oSalesNode.SelectSingleNode("FirstName"), String.Empty), clsQBFunctions.IsNullXML(oSalesNode.SelectSingleNode("LastName"), String.Empty))
+							CustomerName = String.Format("{1}, {0}", clsQBFunctions.IsNullXML(oCustomerNode.SelectSingleNode("FirstName"), String.Empty), clsQBFunctions.IsNullXML(oCustomerNode.SelectSingleNode("LastName"), String.Empty))
 							If CustomerName = ", " Then
-								CustomerName = clsQBFunctions.IsNullXML(oSalesNode.SelectSingleNode("CompanyName"), String.Empty)
+								CustomerName = clsQBFunctions.IsNullXML(oCustomerNode.SelectSingleNode("CompanyName"), String.Empty)
 							End If
 							' An empty name leaves the rows unchanged and shows the raw response.
 							If CustomerName <> "" Then
