@@ -29,7 +29,7 @@ Public Class frmReportingWebsite
             MsgBox("Please enter a Website Username and Password to test.", , "Username and Password Required")
             Exit Sub
         End If
-        If Not Panel5Validates() Then
+        If Not PasswordsMatch() Then
             Dim ResultMsg As String
             ResultMsg = "Passwords do not match.  Please correct passwords before moving on."
             MsgBox(ResultMsg, MsgBoxStyle.OkOnly, "Invalid Passwords")
@@ -67,7 +67,7 @@ Public Class frmReportingWebsite
 
     End Sub
 
-    Private Function Panel5Validates() As Boolean
+    Private Function PasswordsMatch() As Boolean
         If (String.Equals(txtWebsitePassword.Text, txtConfirmWebsitePassword.Text,
                           StringComparison.InvariantCulture)) Then
             Return True
