@@ -30,9 +30,7 @@ Public Class frmReportingWebsite
             Exit Sub
         End If
         If Not PasswordsMatch() Then
-            Dim ResultMsg As String
-            ResultMsg = "Passwords do not match.  Please correct passwords before moving on."
-            MsgBox(ResultMsg, MsgBoxStyle.OkOnly, "Invalid Passwords")
+            MsgBox("Passwords do not match.  Please correct passwords before moving on.", MsgBoxStyle.OkOnly, "Invalid Passwords")
 
             txtWebsitePassword.Text = String.Empty
             txtConfirmWebsitePassword.Text = String.Empty
