@@ -126,19 +126,15 @@ Public Class clsQBFunctions
 
     Public Shared Function FormatTextDate(incoming As Date) As String
         'This is used to insert a date into the txt file in the right format regardless of the locale
-        Dim strTemp As String
         ' Year-month-day with padded digits sorts the same as the date, so the text comparison
         ' against Sales.txnDate in the sales query keeps the range. For example, 5 March 2024
         ' gives 2024-03-05.
-        strTemp = incoming.Year & "-" & DoubleDigit(incoming.Month) & "-" & DoubleDigit(incoming.Day)
-        Return strTemp
+        Return incoming.Year & "-" & DoubleDigit(incoming.Month) & "-" & DoubleDigit(incoming.Day)
     End Function
 
     Public Shared Function FormateSqlLiteDate(incoming As Date) As String
         'This is used to insert a date into the database in the right format regardless of the locale
-        Dim strTemp As String = incoming.Year & "-" & DoubleDigit(incoming.Month) & "-" & DoubleDigit(incoming.Day)
-
-        Return strTemp
+        Return incoming.Year & "-" & DoubleDigit(incoming.Month) & "-" & DoubleDigit(incoming.Day)
     End Function
 
 
