@@ -98,8 +98,7 @@ Public Class clsSalesImport
         Dim xmlresponse As XmlDocument
         Dim itemslist As XmlNodeList, iteminfo As XmlNode
 
-        Dim QBPOSXMLVersion = String.Format("<?xml version=""1.0"" encoding=""UTF-8""?><?qbposxml version=""{0}""?>", APP_Config.POSXMLVersion)
-        Dim strQBPOSXML = QBPOSXMLVersion
+        Dim strQBPOSXML = String.Format("<?xml version=""1.0"" encoding=""UTF-8""?><?qbposxml version=""{0}""?>", APP_Config.POSXMLVersion)
         Dim strReceiptNumber = ""
 
         strQBPOSXML = strQBPOSXML & "<QBPOSXML><QBPOSXMLMsgsRq onError = ""stopOnError"">"
@@ -464,8 +463,7 @@ Public Class clsSalesImport
 
                 'Build the message
                 Dim strQBPOSXMLMsgsRq As New StringBuilder()
-                Dim QBPOSXMLVersion = String.Format("<?xml version=""1.0"" encoding=""UTF-8""?><?qbposxml version=""{0}""?>", APP_Config.POSXMLVersion)
-                strQBPOSXMLMsgsRq.Append(QBPOSXMLVersion)
+                strQBPOSXMLMsgsRq.AppendFormat("<?xml version=""1.0"" encoding=""UTF-8""?><?qbposxml version=""{0}""?>", APP_Config.POSXMLVersion)
 
                 strQBPOSXMLMsgsRq.Append("<QBPOSXML><QBPOSXMLMsgsRq onError = ""stopOnError"">")
 
@@ -668,8 +666,7 @@ Public Class clsSalesImport
 
                     'Build the message
                     Dim strQBPOSXMLMsgsRq As New StringBuilder()
-                    Dim QBPOSXMLVersion = String.Format("<?xml version=""1.0"" encoding=""UTF-8""?><?qbposxml version=""{0}""?>", APP_Config.POSXMLVersion)
-                    strQBPOSXMLMsgsRq.Append(QBPOSXMLVersion)
+                    strQBPOSXMLMsgsRq.AppendFormat("<?xml version=""1.0"" encoding=""UTF-8""?><?qbposxml version=""{0}""?>", APP_Config.POSXMLVersion)
 
                     strQBPOSXMLMsgsRq.Append("<QBPOSXML><QBPOSXMLMsgsRq onError = ""stopOnError"">")
 
@@ -848,8 +845,7 @@ Public Class clsSalesImport
 
             'Build the message
             Dim strQBPOSXMLMsgsRq As New StringBuilder()
-            Dim QBPOSXMLVersion = String.Format("<?xml version=""1.0"" encoding=""UTF-8""?><?qbposxml version=""{0}""?>", APP_Config.POSXMLVersion)
-            strQBPOSXMLMsgsRq.Append(QBPOSXMLVersion)
+            strQBPOSXMLMsgsRq.AppendFormat("<?xml version=""1.0"" encoding=""UTF-8""?><?qbposxml version=""{0}""?>", APP_Config.POSXMLVersion)
 
             strQBPOSXMLMsgsRq.Append("<QBPOSXML><QBPOSXMLMsgsRq onError = ""stopOnError"">")
 
@@ -1118,8 +1114,7 @@ Public Class clsSalesImport
         While Not lngIteratorRemainingCount = 0
 
             QBXMLMsgsRq = New System.Text.StringBuilder
-            Dim QBPOSXMLVersion = String.Format("<?xml version=""1.0"" encoding=""UTF-8""?><?qbposxml version=""{0}""?>", APP_Config.POSXMLVersion)
-            QBXMLMsgsRq.Append(QBPOSXMLVersion)
+            QBXMLMsgsRq.AppendFormat("<?xml version=""1.0"" encoding=""UTF-8""?><?qbposxml version=""{0}""?>", APP_Config.POSXMLVersion)
 
             QBXMLMsgsRq.Append("<QBPOSXML><QBPOSXMLMsgsRq onError = ""stopOnError"">")
             QBXMLMsgsRq.AppendFormat("<ItemInventoryQueryRq")
