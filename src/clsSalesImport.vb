@@ -98,17 +98,16 @@ Public Class clsSalesImport
         Dim xmlresponse As XmlDocument
         Dim itemslist As XmlNodeList, iteminfo As XmlNode
 
-        Dim QBPOSXMLVersion = String.Format("<?xml version=""1.0"" encoding=""UTF-8""?><?qbposxml version=""{0}""?>", APP_Config.POSXMLVersion)
-        Dim strQBPOSXML = QBPOSXMLVersion
+        Dim strQBPOSXML = String.Format("<?xml version=""1.0"" encoding=""UTF-8""?><?qbposxml version=""{0}""?>", APP_Config.POSXMLVersion)
         Dim strReceiptNumber = ""
 
         strQBPOSXML = strQBPOSXML & "<QBPOSXML><QBPOSXMLMsgsRq onError = ""stopOnError"">"
-        Dim strStatusXML = "87654"
+        Dim strRequestID = "87654"
 
         'Build the response xml to send
         strQBPOSXML = strQBPOSXML & "<SalesOrderQueryRq "
         'Set an id for the request so quickbook knows where to start again if loading cancelled
-        strQBPOSXML = strQBPOSXML & "requestID=""" & strStatusXML & """>"
+        strQBPOSXML = strQBPOSXML & "requestID=""" & strRequestID & """>"
         strQBPOSXML = strQBPOSXML & "<TxnID>" & SalesOrderTxnNumber & "</TxnID>"
         strQBPOSXML = strQBPOSXML & "</SalesOrderQueryRq></QBPOSXMLMsgsRq></QBPOSXML>"
 
@@ -282,7 +281,7 @@ Public Class clsSalesImport
                             ' sales are never flagged. There is no fallback to the plain cut-off.
                             intPriceDropLengthForScedule = -1
                         End If
-                    ElseIf APP_Config.getAppSetting("PriceDropRarity2").Length > 0 AndAlso SQLiteRead("Size").ToString.ToString.ToLower = APP_Config.getAppSetting("PriceDropRarity2").ToLower Then
+                    ElseIf APP_Config.getAppSetting("PriceDropRarity2").Length > 0 AndAlso SQLiteRead("Size").ToString.ToLower = APP_Config.getAppSetting("PriceDropRarity2").ToLower Then
                         'yes it is, they are listed in the second rairity - Set the newest price drop length scedual
                         If APP_Config.getAppSetting("PriceRare2Date3") <> String.Empty And IsNumeric(APP_Config.getAppSetting("PriceRare2Date3")) Then
                             'highest priority (Set to last)
@@ -296,7 +295,7 @@ Public Class clsSalesImport
                         Else
                             intPriceDropLengthForScedule = -1
                         End If
-                    ElseIf APP_Config.getAppSetting("PriceDropRarity3").Length > 0 AndAlso SQLiteRead("Size").ToString.ToString.ToLower = APP_Config.getAppSetting("PriceDropRarity3").ToLower Then
+                    ElseIf APP_Config.getAppSetting("PriceDropRarity3").Length > 0 AndAlso SQLiteRead("Size").ToString.ToLower = APP_Config.getAppSetting("PriceDropRarity3").ToLower Then
                         'yes it is, they are listed in the third rairity - Set the newest price drop length scedual
                         If APP_Config.getAppSetting("PriceRare3Date3") <> String.Empty And IsNumeric(APP_Config.getAppSetting("PriceRare3Date3")) Then
                             'highest priority (Set to last)
@@ -464,8 +463,7 @@ Public Class clsSalesImport
 
                 'Build the message
                 Dim strQBPOSXMLMsgsRq As New StringBuilder()
-                Dim QBPOSXMLVersion = String.Format("<?xml version=""1.0"" encoding=""UTF-8""?><?qbposxml version=""{0}""?>", APP_Config.POSXMLVersion)
-                strQBPOSXMLMsgsRq.Append(QBPOSXMLVersion)
+                strQBPOSXMLMsgsRq.AppendFormat("<?xml version=""1.0"" encoding=""UTF-8""?><?qbposxml version=""{0}""?>", APP_Config.POSXMLVersion)
 
                 strQBPOSXMLMsgsRq.Append("<QBPOSXML><QBPOSXMLMsgsRq onError = ""stopOnError"">")
 
@@ -522,8 +520,6 @@ Public Class clsSalesImport
                 End If
                 xmlSalesOrders = xmlresponse.SelectNodes("//QBPOSXML/QBPOSXMLMsgsRs/SalesOrderQueryRs/SalesOrderRet")
 
-                Dim i1 As Integer = xmlSalesOrders.Count
-
                 Dim dblLineTotal As Double = 0
                 Dim lngLineNumber As Integer = 1
 
@@ -571,8 +567,8 @@ Public Class clsSalesImport
                                     ' by FormatCurrency. The last line, where lngLineNumber
                                     ' reaches ItemsCount, takes whatever rounding difference
                                     ' remains.
-                                    instSalesOrder.ItemTotalDiscount = CDbl(FormatCurrency(CDbl(instSalesOrder.ExtendedPrice / instSalesOrder.ReceiptSubtotal * instSalesOrder.ReceiptDiscount), -1, TriState.UseDefault, TriState.UseDefault, TriState.UseDefault))
-                                    dblLineTotal = dblLineTotal + CDbl(FormatCurrency(CDbl(instSalesOrder.ExtendedPrice / instSalesOrder.ReceiptSubtotal * instSalesOrder.ReceiptDiscount), -1, TriState.UseDefault, TriState.UseDefault, TriState.UseDefault))
+                                    instSalesOrder.ItemTotalDiscount = CDbl(FormatCurrency(instSalesOrder.ExtendedPrice / instSalesOrder.ReceiptSubtotal * instSalesOrder.ReceiptDiscount, -1, TriState.UseDefault, TriState.UseDefault, TriState.UseDefault))
+                                    dblLineTotal = dblLineTotal + CDbl(FormatCurrency(instSalesOrder.ExtendedPrice / instSalesOrder.ReceiptSubtotal * instSalesOrder.ReceiptDiscount, -1, TriState.UseDefault, TriState.UseDefault, TriState.UseDefault))
                                 Else
                                     instSalesOrder.ItemTotalDiscount = 0
                                 End If
@@ -670,8 +666,7 @@ Public Class clsSalesImport
 
                     'Build the message
                     Dim strQBPOSXMLMsgsRq As New StringBuilder()
-                    Dim QBPOSXMLVersion = String.Format("<?xml version=""1.0"" encoding=""UTF-8""?><?qbposxml version=""{0}""?>", APP_Config.POSXMLVersion)
-                    strQBPOSXMLMsgsRq.Append(QBPOSXMLVersion)
+                    strQBPOSXMLMsgsRq.AppendFormat("<?xml version=""1.0"" encoding=""UTF-8""?><?qbposxml version=""{0}""?>", APP_Config.POSXMLVersion)
 
                     strQBPOSXMLMsgsRq.Append("<QBPOSXML><QBPOSXMLMsgsRq onError = ""stopOnError"">")
 
@@ -772,8 +767,8 @@ Public Class clsSalesImport
                                         ' correction as the date-range pass above. Keep the two in
                                         ' step so linked orders and date-range orders are
                                         ' apportioned alike.
-                                        instSalesOrder.ItemTotalDiscount = CDbl(FormatCurrency(CDbl(instSalesOrder.ExtendedPrice / instSalesOrder.ReceiptSubtotal * instSalesOrder.ReceiptDiscount), -1, TriState.UseDefault, TriState.UseDefault, TriState.UseDefault))
-                                        dblLineTotal = dblLineTotal + CDbl(FormatCurrency(CDbl(instSalesOrder.ExtendedPrice / instSalesOrder.ReceiptSubtotal * instSalesOrder.ReceiptDiscount), -1, TriState.UseDefault, TriState.UseDefault, TriState.UseDefault))
+                                        instSalesOrder.ItemTotalDiscount = CDbl(FormatCurrency(instSalesOrder.ExtendedPrice / instSalesOrder.ReceiptSubtotal * instSalesOrder.ReceiptDiscount, -1, TriState.UseDefault, TriState.UseDefault, TriState.UseDefault))
+                                        dblLineTotal = dblLineTotal + CDbl(FormatCurrency(instSalesOrder.ExtendedPrice / instSalesOrder.ReceiptSubtotal * instSalesOrder.ReceiptDiscount, -1, TriState.UseDefault, TriState.UseDefault, TriState.UseDefault))
                                     Else
                                         instSalesOrder.ItemTotalDiscount = 0
                                     End If
@@ -850,8 +845,7 @@ Public Class clsSalesImport
 
             'Build the message
             Dim strQBPOSXMLMsgsRq As New StringBuilder()
-            Dim QBPOSXMLVersion = String.Format("<?xml version=""1.0"" encoding=""UTF-8""?><?qbposxml version=""{0}""?>", APP_Config.POSXMLVersion)
-            strQBPOSXMLMsgsRq.Append(QBPOSXMLVersion)
+            strQBPOSXMLMsgsRq.AppendFormat("<?xml version=""1.0"" encoding=""UTF-8""?><?qbposxml version=""{0}""?>", APP_Config.POSXMLVersion)
 
             strQBPOSXMLMsgsRq.Append("<QBPOSXML><QBPOSXMLMsgsRq onError = ""stopOnError"">")
 
@@ -1000,8 +994,8 @@ Public Class clsSalesImport
                                 ' lines gives 10 / 30 * 10 = 3.333, stored as 3.33 on each line.
                                 ' The running total is then 9.99, so the last line gets the 0.01
                                 ' left over and becomes 3.34, and the lines add back up to 10.00.
-                                instSales.ItemTotalDiscount = CDbl(FormatCurrency(CDbl(instSales.ExtendedPrice / instSales.ReceiptSubtotal * instSales.ReceiptDiscount), -1, TriState.UseDefault, TriState.UseDefault, TriState.UseDefault))
-                                dblLineTotal = dblLineTotal + CDbl(FormatCurrency(CDbl(instSales.ExtendedPrice / instSales.ReceiptSubtotal * instSales.ReceiptDiscount), -1, TriState.UseDefault, TriState.UseDefault, TriState.UseDefault))
+                                instSales.ItemTotalDiscount = CDbl(FormatCurrency(instSales.ExtendedPrice / instSales.ReceiptSubtotal * instSales.ReceiptDiscount, -1, TriState.UseDefault, TriState.UseDefault, TriState.UseDefault))
+                                dblLineTotal = dblLineTotal + CDbl(FormatCurrency(instSales.ExtendedPrice / instSales.ReceiptSubtotal * instSales.ReceiptDiscount, -1, TriState.UseDefault, TriState.UseDefault, TriState.UseDefault))
                             Else
                                 instSales.ItemTotalDiscount = 0
                             End If
@@ -1107,7 +1101,7 @@ Public Class clsSalesImport
         Dim lngIteratorRemainingCount As Long = -1
 
         Dim strResultCode As String, strResultSeverity As String, strResultText As String
-        Dim strTest As String
+        Dim strXMLString As String
         Dim strValue As String
 
         Dim instInventory As New clsDBInventory
@@ -1120,8 +1114,7 @@ Public Class clsSalesImport
         While Not lngIteratorRemainingCount = 0
 
             QBXMLMsgsRq = New System.Text.StringBuilder
-            Dim QBPOSXMLVersion = String.Format("<?xml version=""1.0"" encoding=""UTF-8""?><?qbposxml version=""{0}""?>", APP_Config.POSXMLVersion)
-            QBXMLMsgsRq.Append(QBPOSXMLVersion)
+            QBXMLMsgsRq.AppendFormat("<?xml version=""1.0"" encoding=""UTF-8""?><?qbposxml version=""{0}""?>", APP_Config.POSXMLVersion)
 
             QBXMLMsgsRq.Append("<QBPOSXML><QBPOSXMLMsgsRq onError = ""stopOnError"">")
             QBXMLMsgsRq.AppendFormat("<ItemInventoryQueryRq")
@@ -1142,13 +1135,11 @@ Public Class clsSalesImport
             strResultCode = String.Empty
             strResultSeverity = String.Empty
 
-            strTest = instqbpos.ReturnQueryResponseString(QBXMLMsgsRq.ToString)
+            strXMLString = instqbpos.ReturnQueryResponseString(QBXMLMsgsRq.ToString)
 
             ' The full response text of every page is written to the local log.
-            WriteLocalLog(strTest, "Info")
+            WriteLocalLog(strXMLString, "Info")
 
-            Dim strXMLString As String
-            strXMLString = strTest
             strQBItemXMLResponse = New XmlDocument
             strQBItemXMLResponse.LoadXml(strXMLString)
 
@@ -1391,10 +1382,8 @@ Public Class clsSalesImport
                 Dim strResultText As String = String.Empty, strResultCode As String = String.Empty, strResultSeverity As String = String.Empty
 
 
-                Dim strTest As String = instQBFS.ReturnQueryResponseString(QBXMLMsgsRq.ToString)
+                Dim strXMLString As String = instQBFS.ReturnQueryResponseString(QBXMLMsgsRq.ToString)
 
-                Dim strXMLString As String
-                strXMLString = strTest
                 xmlresponse = New XmlDocument
                 xmlresponse.LoadXml(strXMLString)
 
@@ -1439,12 +1428,12 @@ Public Class clsSalesImport
                     strIteratorControl = "Continue"
                 End If
 
-                ' Each response page is scanned once for each of the five item node types, so i1
-                ' also records which layout the item uses.
-                Dim i1 = 1
+                ' Each response page is scanned once for each of the five item node types, so
+                ' intItemType also records which layout the item uses.
+                Dim intItemType = 1
                 Do
                     xmlInventoryItems = Nothing
-                    Select Case i1
+                    Select Case intItemType
                         Case 1
                             xmlInventoryItems = xmlresponse.SelectNodes(xmlRootNode & "/ItemServiceRet")
                         Case 2
@@ -1538,10 +1527,10 @@ Public Class clsSalesImport
                                 instInventory.Qty = CDec(IsNullXML(xmlN_Items.SelectSingleNode("QuantityOnHand"), 0))
 
 
-                                ' Service, non-inventory and other-charge items (i1 = 1 to 3) keep
-                                ' price, vendor and expense account under SalesAndPurchase.
+                                ' Service, non-inventory and other-charge items (intItemType 1 to 3)
+                                ' keep price, vendor and expense account under SalesAndPurchase.
                                 ' Inventory and assembly items keep them at the top level.
-                                If i1 < 4 Then
+                                If intItemType < 4 Then
                                     ' For these types COGSAccount receives the expense account's
                                     ' FullName, as it does for inventory types below.
                                     instInventory.COGSAccount = CStr(IsNullXML(xmlN_Items.SelectSingleNode("SalesAndPurchase/ExpenseAccountRef/FullName"), String.Empty))
@@ -1565,8 +1554,8 @@ Public Class clsSalesImport
                             instInventory.clearVars()
                         Next
                     End If
-                    i1 = i1 + 1
-                Loop Until i1 > 5
+                    intItemType = intItemType + 1
+                Loop Until intItemType > 5
 
 
                 'Low memory utilization

@@ -29,10 +29,8 @@ Public Class frmReportingWebsite
             MsgBox("Please enter a Website Username and Password to test.", , "Username and Password Required")
             Exit Sub
         End If
-        If Not Panel5Validates() Then
-            Dim ResultMsg As String
-            ResultMsg = "Passwords do not match.  Please correct passwords before moving on."
-            MsgBox(ResultMsg, MsgBoxStyle.OkOnly, "Invalid Passwords")
+        If Not PasswordsMatch() Then
+            MsgBox("Passwords do not match.  Please correct passwords before moving on.", MsgBoxStyle.OkOnly, "Invalid Passwords")
 
             txtWebsitePassword.Text = String.Empty
             txtConfirmWebsitePassword.Text = String.Empty
@@ -67,7 +65,7 @@ Public Class frmReportingWebsite
 
     End Sub
 
-    Private Function Panel5Validates() As Boolean
+    Private Function PasswordsMatch() As Boolean
         If (String.Equals(txtWebsitePassword.Text, txtConfirmWebsitePassword.Text,
                           StringComparison.InvariantCulture)) Then
             Return True
