@@ -26,7 +26,7 @@ Public Class rptSalesReportWindowed
     End Sub
 
     Private Sub Detail1_Format(ByVal sender As Object, ByVal e As System.EventArgs) Handles Detail.Format
-        Dim IgnoreTaxAdjust As Double
+        Dim CCFee As Double
         Dim MaxDiscoutPercent As Double
         Dim tTotalDiscount As Double
         Dim tSalesItemPrice As Double
@@ -118,13 +118,13 @@ Public Class rptSalesReportWindowed
                     ' The card fee is taken per unit on the discounted unit price. For example,
                     ' with a 3% fee, Price 50, discount 10 and Qty 2, the fee is 0.03 * (50 -
                     ' 10/2) = 1.35. A zero quantity has no discount per unit.
-                    IgnoreTaxAdjust = (CDbl(APP_Config.getAppSetting("CreditCardFeePercent")) / 100) * (tItemPriceBeforeDiscount - If(CDbl(fldQty.Text) = 0, 0, tTotalDiscount / Math.Abs(CDbl(fldQty.Text))))
+                    CCFee = (CDbl(APP_Config.getAppSetting("CreditCardFeePercent")) / 100) * (tItemPriceBeforeDiscount - If(CDbl(fldQty.Text) = 0, 0, tTotalDiscount / Math.Abs(CDbl(fldQty.Text))))
 
                 Else
-                    IgnoreTaxAdjust = 0
+                    CCFee = 0
                 End If
             Else
-                IgnoreTaxAdjust = 0
+                CCFee = 0
             End If
 
 
@@ -133,9 +133,9 @@ Public Class rptSalesReportWindowed
             ' lowered.
             If LCase(APP_Config.getAppSetting("CCPaymentReductionFrom")) = "price" Then
                 If APP_Config.getAppSetting("HowToCalcPer").ToLower = "inv" Then
-                    tSalesItemPrice = tSalesItemPrice - IgnoreTaxAdjust
+                    tSalesItemPrice = tSalesItemPrice - CCFee
                 Else
-                    tItemPriceBeforeDiscount = tItemPriceBeforeDiscount - IgnoreTaxAdjust
+                    tItemPriceBeforeDiscount = tItemPriceBeforeDiscount - CCFee
                 End If
             End If
 
@@ -228,7 +228,7 @@ Public Class rptSalesReportWindowed
             ' With "payout", the fee is taken off the vendor amount after it is worked out, once
             ' per unit.
             If LCase(APP_Config.getAppSetting("CCPaymentReductionFrom")) = "payout" Then
-                fldSaleCost.Text = CDbl(fldSaleCost.Text) - (IgnoreTaxAdjust * CDbl(fldQty.Text))
+                fldSaleCost.Text = CDbl(fldSaleCost.Text) - (CCFee * CDbl(fldQty.Text))
             End If
             ' Each line is rounded to cents before it is added. This keeps the group total equal
             ' to the sum of the printed amounts.
