@@ -403,9 +403,9 @@ Public Class rptSalesExtConCostPer
                 'The table will display the remaining value of the sales order.
                 fldItemName.Text = String.Format("{0} dep on SO#{1}", fldItemName.Text, DataLayer.Fields("TxnNumber").Value)
                 If getAppSetting("HowToCalcPer").ToLower = "inv" Then
-                    fldPrice.Text = CDbl(ItemMaxCost * fldQty.Text)
+                    fldPrice.Text = ItemMaxCost * fldQty.Text
                 Else
-                    fldPrice.Text = CDbl((SalesPrice * fldQty.Text) - Disc)
+                    fldPrice.Text = (SalesPrice * fldQty.Text) - Disc
                 End If
                 If fldSaleCost.Text = 0 Then
                     ' A sales-order deposit pays on the deposit tender total times TotalWeight,

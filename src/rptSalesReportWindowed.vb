@@ -195,7 +195,7 @@ Public Class rptSalesReportWindowed
                 fldQty.Text = Math.Abs(CDbl(fldQty.Text))
 
                 If APP_Config.getAppSetting("HowToCalcPer").ToLower = "inv" Then
-                    fldPrice.Text = CDbl(tSalesItemPrice) * CDbl(fldQty.Text)
+                    fldPrice.Text = tSalesItemPrice * CDbl(fldQty.Text)
                 Else
                     fldPrice.Text = tItemPriceBeforeDiscount * CDbl(fldQty.Text) - tTotalDiscount
                 End If
@@ -212,7 +212,7 @@ Public Class rptSalesReportWindowed
             ElseIf tSalesReceiptType = "Deposit" And CInt(fldQty.Text) > 0 Then
 
                 If APP_Config.getAppSetting("HowToCalcPer").ToLower = "inv" Then
-                    fldPrice.Text = CDbl(tSalesItemPrice) * CDbl(fldQty.Text)
+                    fldPrice.Text = tSalesItemPrice * CDbl(fldQty.Text)
                 Else
                     fldPrice.Text = tItemPriceBeforeDiscount * CDbl(fldQty.Text) - tTotalDiscount
                 End If
