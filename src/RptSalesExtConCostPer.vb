@@ -166,7 +166,7 @@ Public Class rptSalesExtConCostPer
         Dim DiscountAmt As Double, DiscMaxPer As Double, ItemMaxCost As Double
         Dim Disc As Double, CutOff As Double
         Dim TenderType As String
-        Dim HowToCalcCost As Double
+        Dim ConCostPer As Double
         Dim SRT As String  'Sales Receipt Type
         Dim InvPrice As Double
         Dim SalesPrice As Double 'Price that the item sold for
@@ -194,7 +194,7 @@ Public Class rptSalesExtConCostPer
             TenderType = IsNull(Me.DataLayer.Fields("TenderType").Value, "")
 
             Disc = IsNull(Me.DataLayer.Fields("ItemTotalDiscount").Value, 0)
-            HowToCalcCost = IsNull(Me.DataLayer.Fields("ConCostPer").Value, 0)
+            ConCostPer = IsNull(Me.DataLayer.Fields("ConCostPer").Value, 0)
             SRT = IsNull(Me.DataLayer.Fields("SalesReceiptType").Value, "")
             ' The inventory price is taken as absolute, so the cap base is never negative.
             InvPrice = Math.Abs(IsNull(Me.DataLayer.Fields("InvPrice").Value, 0))
@@ -205,7 +205,7 @@ Public Class rptSalesExtConCostPer
             End If
             ' With no percentage (ConCostPer 0) and no fixed ConCost, the line shows "?" and exits
             ' before the totals. It adds nothing to the consignor's total.
-            If HowToCalcCost = 0 And fldSaleCost.Text = "0" Then
+            If ConCostPer = 0 And fldSaleCost.Text = "0" Then
                 If Not fldQty.Text Is Nothing Then
                     fldPrice.Text = FormatCurrency(SalesPrice * fldQty.Text, 2, TriState.True, TriState.True, TriState.True)
                     TotQty += fldQty.Text
@@ -231,7 +231,7 @@ Public Class rptSalesExtConCostPer
             ' Past-cut-off rows are zeroed so they pay nothing, but they still reach the quantity
             ' total. They are marked with "*" further down.
             If IsNull(DataLayer.Fields("PastCutOff").Value, 0) = 1 Then
-                HowToCalcCost = 0
+                ConCostPer = 0
                 fldSaleCost.Text = "0"
                 ItemMaxCost = 0
                 fldPrice.Text = "0"
@@ -276,16 +276,16 @@ Public Class rptSalesExtConCostPer
                     ' A fldSaleCost of 0 means no fixed ConCost, so the payout is a percent of the
                     ' tender total. Otherwise the fixed ConCost is multiplied by qty.
                     If fldSaleCost.Text = 0 Then
-                        fldSaleCost.Text = CDbl(DataLayer.Fields("TenderTotal").Value) * fldQty.Text * (HowToCalcCost / 100)
+                        fldSaleCost.Text = CDbl(DataLayer.Fields("TenderTotal").Value) * fldQty.Text * (ConCostPer / 100)
                     Else
                         fldSaleCost.Text = (fldSaleCost.Text * fldQty.Text)
                     End If
                 Else
                     If fldSaleCost.Text = 0 Then
                         If getAppSetting("HowToCalcPer").ToLower = "inv" Then
-                            fldSaleCost.Text = ItemMaxCost * fldQty.Text * (HowToCalcCost / 100)
+                            fldSaleCost.Text = ItemMaxCost * fldQty.Text * (ConCostPer / 100)
                         Else
-                            fldSaleCost.Text = ((SalesPrice * fldQty.Text) - Disc) * (HowToCalcCost / 100)
+                            fldSaleCost.Text = ((SalesPrice * fldQty.Text) - Disc) * (ConCostPer / 100)
                         End If
                     Else
                         fldSaleCost.Text = (fldSaleCost.Text * fldQty.Text)
@@ -306,7 +306,7 @@ Public Class rptSalesExtConCostPer
                 If CBool(getAppSetting("ProcessSalesOrders")) And DataLayer.Fields("SOTxnID").Value <> 0 AndAlso _
                         PayoutOnThisDocumentType(DataLayer.Fields("SOTxnID").Value) Then
                     If fldSaleCost.Text = 0 Then
-                        fldSaleCost.Text = CDbl(DataLayer.Fields("TenderTotal").Value) * fldQty.Text * (HowToCalcCost / 100)
+                        fldSaleCost.Text = CDbl(DataLayer.Fields("TenderTotal").Value) * fldQty.Text * (ConCostPer / 100)
                         If SalesPrice < 0 Then
                             fldSaleCost.Text = fldSaleCost.Text * -1
                         End If
@@ -316,9 +316,9 @@ Public Class rptSalesExtConCostPer
                 Else
                     If fldSaleCost.Text = 0 Then
                         If getAppSetting("HowToCalcPer").ToLower = "inv" Then
-                            fldSaleCost.Text = ItemMaxCost * fldQty.Text * (HowToCalcCost / 100)
+                            fldSaleCost.Text = ItemMaxCost * fldQty.Text * (ConCostPer / 100)
                         Else
-                            fldSaleCost.Text = ((SalesPrice * fldQty.Text) - Disc) * (HowToCalcCost / 100)
+                            fldSaleCost.Text = ((SalesPrice * fldQty.Text) - Disc) * (ConCostPer / 100)
                         End If
                     Else
                         fldSaleCost.Text = (fldSaleCost.Text * fldQty.Text)
@@ -335,16 +335,16 @@ Public Class rptSalesExtConCostPer
 
                 If CBool(getAppSetting("ProcessSalesOrders")) And DataLayer.Fields("SOTxnID").Value <> 0 AndAlso PayoutOnThisDocumentType(DataLayer.Fields("SOTxnID").Value) Then
                     If fldSaleCost.Text = 0 Then
-                        fldSaleCost.Text = (CDbl(DataLayer.Fields("TenderTotal").Value) * fldQty.Text) * (HowToCalcCost / 100)
+                        fldSaleCost.Text = (CDbl(DataLayer.Fields("TenderTotal").Value) * fldQty.Text) * (ConCostPer / 100)
                     Else
                         fldSaleCost.Text = (fldSaleCost.Text * fldQty.Text)
                     End If
                 Else
                     If fldSaleCost.Text = 0 Then
                         If getAppSetting("HowToCalcPer").ToLower = "inv" Then
-                            fldSaleCost.Text = ((ItemMaxCost * fldQty.Text)) * (HowToCalcCost / 100)
+                            fldSaleCost.Text = ((ItemMaxCost * fldQty.Text)) * (ConCostPer / 100)
                         Else
-                            fldSaleCost.Text = ((((SalesPrice * fldQty.Text) - Disc) * (HowToCalcCost / 100)))
+                            fldSaleCost.Text = ((((SalesPrice * fldQty.Text) - Disc) * (ConCostPer / 100)))
                         End If
                     Else
                         fldSaleCost.Text = (fldSaleCost.Text * fldQty.Text)
@@ -359,16 +359,16 @@ Public Class rptSalesExtConCostPer
                 End If
                 If CBool(getAppSetting("ProcessSalesOrders")) And DataLayer.Fields("SOTxnID").Value <> 0 AndAlso PayoutOnThisDocumentType(DataLayer.Fields("SOTxnID").Value) Then
                     If fldSaleCost.Text = 0 Then
-                        fldSaleCost.Text = CDbl(DataLayer.Fields("TenderTotal").Value) * fldQty.Text * (HowToCalcCost / 100)
+                        fldSaleCost.Text = CDbl(DataLayer.Fields("TenderTotal").Value) * fldQty.Text * (ConCostPer / 100)
                     Else
                         fldSaleCost.Text = (fldSaleCost.Text * fldQty.Text)
                     End If
                 Else
                     If fldSaleCost.Text = 0 Then
                         If getAppSetting("HowToCalcPer").ToLower = "inv" Then
-                            fldSaleCost.Text = ((ItemMaxCost * fldQty.Text) * (HowToCalcCost / 100))
+                            fldSaleCost.Text = ((ItemMaxCost * fldQty.Text) * (ConCostPer / 100))
                         Else
-                            fldSaleCost.Text = ((((SalesPrice * fldQty.Text) - Disc) * (HowToCalcCost / 100)))
+                            fldSaleCost.Text = ((((SalesPrice * fldQty.Text) - Disc) * (ConCostPer / 100)))
                         End If
                     Else
                         fldSaleCost.Text = (fldSaleCost.Text * fldQty.Text)
@@ -387,13 +387,13 @@ Public Class rptSalesExtConCostPer
                 End If
                 If CBool(getAppSetting("ProcessSalesOrders")) And DataLayer.Fields("SOTxnID").Value <> 0 AndAlso PayoutOnThisDocumentType(DataLayer.Fields("SOTxnID").Value) Then
                     If fldSaleCost.Text = 0 Then
-                        fldSaleCost.Text = CDbl(DataLayer.Fields("TenderTotal").Value) * fldQty.Text * (HowToCalcCost / 100)
+                        fldSaleCost.Text = CDbl(DataLayer.Fields("TenderTotal").Value) * fldQty.Text * (ConCostPer / 100)
                     Else
                         fldSaleCost.Text = (fldSaleCost.Text * fldQty.Text)
                     End If
                 Else
                     If fldSaleCost.Text = 0 Then
-                        fldSaleCost.Text = SalesPrice * fldQty.Text * (HowToCalcCost / 100)
+                        fldSaleCost.Text = SalesPrice * fldQty.Text * (ConCostPer / 100)
                     Else
                         fldSaleCost.Text = (fldSaleCost.Text * fldQty.Text)
                     End If
@@ -412,7 +412,7 @@ Public Class rptSalesExtConCostPer
                     ' with TotalWeight taken as 1 when null, times the percent when no fixed
                     ' ConCost is set; a fixed ConCost is paid per unit times qty, as on the other
                     ' rows.
-                    fldSaleCost.Text = (CDbl(IsNull(DataLayer.Fields("TenderTotal").Value, 0)) * IsNull(DataLayer.Fields("TotalWeight").Value, 1) * (HowToCalcCost / 100))
+                    fldSaleCost.Text = (CDbl(IsNull(DataLayer.Fields("TenderTotal").Value, 0)) * IsNull(DataLayer.Fields("TotalWeight").Value, 1) * (ConCostPer / 100))
                 Else
                     fldSaleCost.Text = CDbl(fldSaleCost.Text) * CDbl(fldQty.Text)
                 End If
