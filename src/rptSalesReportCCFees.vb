@@ -211,14 +211,14 @@ Public Class rptSalesReportCCFees
             ' differs from the last one recorded. Entries are keyed by the string of their index,
             ' starting at "0".
             If APP_Config.ReportPagesNumbers.Count = 0 OrElse APP_Config.ReportPagesNumbers.Item(CStr(ReportPageIndex - 1)).Name <> DataLayer.Fields("VendorName").Value Then
-                Dim NewReportName As clsQBFunctions.clsNameValuePair
+                Dim NewVendorPage As clsQBFunctions.clsNameValuePair
                 If APP_Config.ReportPagesNumbers.Count = 0 Then
-                    NewReportName = New clsQBFunctions.clsNameValuePair(PageNumber, clsQBFunctions.IsNull(DataLayer.Fields("VendorName").Value, String.Empty))
+                    NewVendorPage = New clsQBFunctions.clsNameValuePair(PageNumber, clsQBFunctions.IsNull(DataLayer.Fields("VendorName").Value, String.Empty))
 
                 Else
-                    NewReportName = New clsQBFunctions.clsNameValuePair(PageNumber + 1, clsQBFunctions.IsNull(DataLayer.Fields("VendorName").Value, String.Empty))
+                    NewVendorPage = New clsQBFunctions.clsNameValuePair(PageNumber + 1, clsQBFunctions.IsNull(DataLayer.Fields("VendorName").Value, String.Empty))
                 End If
-                APP_Config.ReportPagesNumbers.Add(NewReportName, ReportPageIndex)
+                APP_Config.ReportPagesNumbers.Add(NewVendorPage, ReportPageIndex)
                 ReportPageIndex += 1
             End If
         End If
