@@ -39,13 +39,13 @@ Public Class rptSalesReport
                     Dim curNameVal As clsQBFunctions.clsNameValuePair
                     If APP_Config.ReportPagesNumbers.Count = 0 Then
                         curNameVal = New clsQBFunctions.clsNameValuePair(Me.PageNumber, _
-                            (clsQBFunctions.IsNull(Me.DataLayer()!VendorName.Value, String.Empty)))
+                            clsQBFunctions.IsNull(Me.DataLayer()!VendorName.Value, String.Empty))
                     Else
                         ' The first vendor is recorded at the current page number and later
                         ' vendors at the next one, matching the page break the header forces
                         ' before each new group.
                         curNameVal = New clsQBFunctions.clsNameValuePair(Me.PageNumber + 1, _
-                            (clsQBFunctions.IsNull(Me.DataLayer()!VendorName.Value, String.Empty)))
+                            clsQBFunctions.IsNull(Me.DataLayer()!VendorName.Value, String.Empty))
                     End If
 
                     APP_Config.ReportPagesNumbers.Add(curNameVal, ReportPageIndex)
