@@ -341,16 +341,16 @@ Public Partial Class rptDepartmentSalesReport
             ' An entry is added only when the cleaned vendor name differs from the name in the last
             ' entry, since the header also repeats on each page of a group. The stored name keeps
             ' only letters, digits, underscore and dot.
-            Dim InvNUM As String = clsQBFunctions.IsNull(Me.DataLayer.Fields("VendorName").Value, String.Empty)
-            Dim InvNUMClean As String
+            Dim VendorName As String = clsQBFunctions.IsNull(Me.DataLayer.Fields("VendorName").Value, String.Empty)
+            Dim VendorNameClean As String
             Dim Reg As Regex = New Regex("[^A-Za-z0-9_.]*")
-            InvNUMClean = Reg.Replace(InvNUM, String.Empty)
-            If APP_Config.ReportPagesNumbers.Count = 0 OrElse APP_Config.ReportPagesNumbers(CStr(ReportPageIndex - 1)).Name <> InvNUMClean Then
+            VendorNameClean = Reg.Replace(VendorName, String.Empty)
+            If APP_Config.ReportPagesNumbers.Count = 0 OrElse APP_Config.ReportPagesNumbers(CStr(ReportPageIndex - 1)).Name <> VendorNameClean Then
                 Dim PageNumberName As clsQBFunctions.clsNameValuePair
                 If APP_Config.ReportPagesNumbers.Count = 0 Then
-                    PageNumberName = New clsQBFunctions.clsNameValuePair(Me.PageNumber, InvNUMClean)
+                    PageNumberName = New clsQBFunctions.clsNameValuePair(Me.PageNumber, VendorNameClean)
                 Else
-                    PageNumberName = New clsQBFunctions.clsNameValuePair(Me.PageNumber + 1, InvNUMClean)
+                    PageNumberName = New clsQBFunctions.clsNameValuePair(Me.PageNumber + 1, VendorNameClean)
                 End If
 
                 APP_Config.ReportPagesNumbers.Add(PageNumberName, CStr(ReportPageIndex))
