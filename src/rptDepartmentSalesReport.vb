@@ -26,7 +26,7 @@ Public Partial Class rptDepartmentSalesReport
     '----------------------------------------------------------------------------------------------------------
     Private Sub Detail1_Format(sender As Object, e As System.EventArgs) Handles Detail1.Format
         Try
-            If (fldtxnDate.Text) IsNot Nothing Then
+            If fldtxnDate.Text IsNot Nothing Then
                 fldtxnDate.Text = CDate(fldtxnDate.Text).ToString("d")
             End If
         Catch ex As Exception
@@ -45,7 +45,7 @@ Public Partial Class rptDepartmentSalesReport
             Dim ReceiptType As String = clsQBFunctions.IsNull(Me.DataLayer.Fields("SalesReceiptType").Value, "")
             ' InvPrice is made positive while Price keeps its sign, which the sales-order branch
             ' reads.
-            Dim InvPrice As Decimal = CDec(Math.Abs(CDec(clsQBFunctions.IsNull(Me.DataLayer.Fields("InvPrice").Value, 0))))
+            Dim InvPrice As Decimal = Math.Abs(CDec(clsQBFunctions.IsNull(Me.DataLayer.Fields("InvPrice").Value, 0)))
             Dim Price As Decimal = CDec(clsQBFunctions.IsNull(Me.DataLayer.Fields("Price").Value, 0))
 
             ' A missing or non-numeric ConCost is treated as zero, so the percent rules apply.
@@ -122,16 +122,16 @@ Public Partial Class rptDepartmentSalesReport
 
                 If APP_Config.getAppSetting("ProcessSalesOrders") = True Then
                     If (CDbl(fldSaleCost.Text) = 0) Then
-                        fldSaleCost.Text = CDbl(Me.DataLayer.Fields("TenderTotal").Value) * CDbl(fldQty.Text) * (CDec(ConCostPer) / 100)
+                        fldSaleCost.Text = CDbl(Me.DataLayer.Fields("TenderTotal").Value) * CDbl(fldQty.Text) * (ConCostPer / 100)
                     Else
                         fldSaleCost.Text = CDbl(fldSaleCost.Text) * CDbl(fldQty.Text)
                     End If
                 Else
                     If (CDbl(fldSaleCost.Text) = 0) Then
                         If APP_Config.getAppSetting("HowToCalcPer").ToLower = "inv" Then
-                            fldSaleCost.Text = CDbl(InvPrice) * CDbl(fldQty.Text) * (CDec(ConCostPer) / 100)
+                            fldSaleCost.Text = CDbl(InvPrice) * CDbl(fldQty.Text) * (ConCostPer / 100)
                         Else
-                            fldSaleCost.Text = (CDbl(Price) * CDbl(fldQty.Text) - CDbl(ItemTotalDiscount)) * (CDec(ConCostPer) / 100)
+                            fldSaleCost.Text = (CDbl(Price) * CDbl(fldQty.Text) - CDbl(ItemTotalDiscount)) * (ConCostPer / 100)
                         End If
                     Else
                         fldSaleCost.Text = CDbl(fldSaleCost.Text) * CDbl(fldQty.Text)
@@ -156,10 +156,10 @@ Public Partial Class rptDepartmentSalesReport
                 If (CBool(APP_Config.getAppSetting("ProcessSalesOrders")) = True _
                     And Me.DataLayer.Fields("SOTxnID").Value <> 0 AndAlso PayoutOnThisDocumentType(Me.DataLayer.Fields("SOTxnID").Value) = True) Then
                     If (CDbl(fldSaleCost.Text) = 0) Then
-                        fldSaleCost.Text = CDbl(Me.DataLayer.Fields("TenderTotal").Value) * CDbl(fldQty.Text) * (CDec(ConCostPer) / 100)
+                        fldSaleCost.Text = CDbl(Me.DataLayer.Fields("TenderTotal").Value) * CDbl(fldQty.Text) * (ConCostPer / 100)
                         ' Qty is nonnegative here, so a negative unit price is what makes the
                         ' tender-based payout negative.
-                        If CDec(Price) < 0 Then
+                        If Price < 0 Then
                             fldSaleCost.Text = CDbl(fldSaleCost.Text) * -1
                         End If
                     Else
@@ -168,9 +168,9 @@ Public Partial Class rptDepartmentSalesReport
                 Else
                     If (CDbl(fldSaleCost.Text) = 0) Then
                         If APP_Config.getAppSetting("HowToCalcPer").ToLower = "inv" Then
-                            fldSaleCost.Text = CDbl(InvPrice) * CDbl(fldQty.Text) * (CDec(ConCostPer) / 100)
+                            fldSaleCost.Text = CDbl(InvPrice) * CDbl(fldQty.Text) * (ConCostPer / 100)
                         Else
-                            fldSaleCost.Text = (CDbl(Price) * CDbl(fldQty.Text) - CDbl(ItemTotalDiscount)) * (CDec(ConCostPer) / 100)
+                            fldSaleCost.Text = (CDbl(Price) * CDbl(fldQty.Text) - CDbl(ItemTotalDiscount)) * (ConCostPer / 100)
                         End If
                     Else
                         fldSaleCost.Text = CDbl(fldSaleCost.Text) * CDbl(fldQty.Text)
@@ -189,16 +189,16 @@ Public Partial Class rptDepartmentSalesReport
 
                 If APP_Config.getAppSetting("ProcessSalesOrders") = True Then
                     If (CDbl(fldSaleCost.Text) = 0) Then
-                        fldSaleCost.Text = CDbl(Me.DataLayer.Fields("TenderTotal").Value) * CDbl(fldQty.Text) * (CDec(ConCostPer) / 100)
+                        fldSaleCost.Text = CDbl(Me.DataLayer.Fields("TenderTotal").Value) * CDbl(fldQty.Text) * (ConCostPer / 100)
                     Else
                         fldSaleCost.Text = CDbl(fldSaleCost.Text) * CDbl(fldQty.Text)
                     End If
                 Else
                     If (CDbl(fldSaleCost.Text) = 0) Then
                         If APP_Config.getAppSetting("HowToCalcPer").ToLower = "inv" Then
-                            fldSaleCost.Text = CDbl(InvPrice) * CDbl(fldQty.Text) * (CDec(ConCostPer) / 100)
+                            fldSaleCost.Text = CDbl(InvPrice) * CDbl(fldQty.Text) * (ConCostPer / 100)
                         Else
-                            fldSaleCost.Text = (CDbl(Price) * CDbl(fldQty.Text) - CDbl(ItemTotalDiscount)) * (CDec(ConCostPer) / 100)
+                            fldSaleCost.Text = (CDbl(Price) * CDbl(fldQty.Text) - CDbl(ItemTotalDiscount)) * (ConCostPer / 100)
                         End If
 
                     Else
@@ -217,16 +217,16 @@ Public Partial Class rptDepartmentSalesReport
                 End If
                 If APP_Config.getAppSetting("ProcessSalesOrders") = True Then
                     If (CDbl(fldSaleCost.Text) = 0) Then
-                        fldSaleCost.Text = CDbl(Me.DataLayer.Fields("TenderTotal").Value) * CDbl(fldQty.Text) * (CDec(ConCostPer) / 100)
+                        fldSaleCost.Text = CDbl(Me.DataLayer.Fields("TenderTotal").Value) * CDbl(fldQty.Text) * (ConCostPer / 100)
                     Else
                         fldSaleCost.Text = CDbl(fldSaleCost.Text) * CDbl(fldQty.Text)
                     End If
                 Else
                     If (CDbl(fldSaleCost.Text) = 0) Then
                         If APP_Config.getAppSetting("HowToCalcPer").ToLower = "inv" Then
-                            fldSaleCost.Text = CDbl(InvPrice) * CDbl(fldQty.Text) * (CDec(ConCostPer) / 100)
+                            fldSaleCost.Text = CDbl(InvPrice) * CDbl(fldQty.Text) * (ConCostPer / 100)
                         Else
-                            fldSaleCost.Text = (CDbl(Price) * CDbl(fldQty.Text) - CDbl(ItemTotalDiscount)) * (CDec(ConCostPer) / 100)
+                            fldSaleCost.Text = (CDbl(Price) * CDbl(fldQty.Text) - CDbl(ItemTotalDiscount)) * (ConCostPer / 100)
                         End If
 
                     Else
@@ -246,7 +246,7 @@ Public Partial Class rptDepartmentSalesReport
                 End If
                 If APP_Config.getAppSetting("ProcessSalesOrders") = True Then
                     If (CDbl(fldSaleCost.Text) = 0) Then
-                        fldSaleCost.Text = CDbl(Me.DataLayer.Fields("TenderTotal").Value) * CDbl(fldQty.Text) * (CDec(ConCostPer) / 100)
+                        fldSaleCost.Text = CDbl(Me.DataLayer.Fields("TenderTotal").Value) * CDbl(fldQty.Text) * (ConCostPer / 100)
                     Else
                         fldSaleCost.Text = CDbl(fldSaleCost.Text) * CDbl(fldQty.Text)
                     End If
@@ -254,7 +254,7 @@ Public Partial Class rptDepartmentSalesReport
                     If (CDbl(fldSaleCost.Text) = 0) Then
                         ' Without sales orders, deposit payouts always use Price times qty,
                         ' whatever HowToCalcPer says, and ignore ItemTotalDiscount.
-                        fldSaleCost.Text = CDbl(Price) * CDbl(fldQty.Text) * (CDec(ConCostPer) / 100)
+                        fldSaleCost.Text = CDbl(Price) * CDbl(fldQty.Text) * (ConCostPer / 100)
                     Else
                         fldSaleCost.Text = CDbl(fldSaleCost.Text) * CDbl(fldQty.Text)
                     End If
@@ -273,7 +273,7 @@ Public Partial Class rptDepartmentSalesReport
                 End If
 
                 If (CDbl(fldSaleCost.Text) = 0) Then
-                    fldSaleCost.Text = CDbl(clsQBFunctions.IsNull(Me.DataLayer.Fields("TenderTotal").Value, 0)) * clsQBFunctions.IsNull(Me.DataLayer.Fields("TotalWeight").Value, 1) * (CDec(ConCostPer) / 100)
+                    fldSaleCost.Text = CDbl(clsQBFunctions.IsNull(Me.DataLayer.Fields("TenderTotal").Value, 0)) * clsQBFunctions.IsNull(Me.DataLayer.Fields("TotalWeight").Value, 1) * (ConCostPer / 100)
                 Else
                     fldSaleCost.Text = CDbl(fldSaleCost.Text) * CDbl(fldQty.Text)
                 End If
