@@ -28,7 +28,7 @@ Public Class rptSubClassesReport
 
     Private Sub Detail1_Format(ByVal sender As Object, ByVal e As System.EventArgs) Handles Detail1.Format
 
-        Dim lineCost As Decimal
+        Dim lineDiscount As Decimal
         Dim maxDiscount As Decimal
         Dim priceToUse As Decimal
         Dim CCDiscount As Decimal
@@ -55,7 +55,7 @@ Public Class rptSubClassesReport
 
             Dim SalesTenderType As String = IsNull(DataLayer.Fields("TenderType").Value, String.Empty)
 
-            lineCost = IsNull(DataLayer.Fields("ItemTotalDiscount").Value, 0)
+            lineDiscount = IsNull(DataLayer.Fields("ItemTotalDiscount").Value, 0)
             Dim CostPercent As Decimal = IsNull(DataLayer.Fields("ConCostPer").Value, 0)
             Dim SalesReceiptType As String = IsNull(DataLayer.Fields("SalesReceiptType").Value, String.Empty)
             inPrice = Math.Abs(IsNull(DataLayer.Fields("InvPrice").Value, 0))
@@ -85,8 +85,8 @@ Public Class rptSubClassesReport
                     ' nets (1 − max) × inventory price per unit.
                     ' For example, inventory price 100, limit 0.2, qty 2, line discount 10 gives
                     ' 80 + 10/2 = 85, and 85 × 2 − 10 = 160 = 80 × 2.
-                    If ((If(CDbl(fldQty.Text) = 0, 0, lineCost / Math.Abs(CDbl(fldQty.Text))) + (inPrice - (Math.Abs(priceToUse)))) / inPrice) > maxDiscount Then
-                        priceToUse = ((1 - maxDiscount) * inPrice) + If(CDbl(fldQty.Text) = 0, 0, lineCost / Math.Abs(CDbl(fldQty.Text)))
+                    If ((If(CDbl(fldQty.Text) = 0, 0, lineDiscount / Math.Abs(CDbl(fldQty.Text))) + (inPrice - (Math.Abs(priceToUse)))) / inPrice) > maxDiscount Then
+                        priceToUse = ((1 - maxDiscount) * inPrice) + If(CDbl(fldQty.Text) = 0, 0, lineDiscount / Math.Abs(CDbl(fldQty.Text)))
                     End If
                 End If
             End If
@@ -101,7 +101,7 @@ Public Class rptSubClassesReport
                 fldPrice.Text = "0"
                 fldSaleCost.Text = "0"
                 priceToUse = 0
-                lineCost = 0
+                lineDiscount = 0
             End If
 
             If IsNumeric(APP_Config.getAppSetting("CreditCardFeePercent")) Then
@@ -109,7 +109,7 @@ Public Class rptSubClassesReport
                     ' The fee is taken on the net unit price (price − line discount / |qty|). For
                     ' example, 3% with price 50, discount 10 and qty 2 gives 0.03 × 45 = 1.35 per
                     ' unit.
-                    CCDiscount = CDec(APP_Config.getAppSetting("CreditCardFeePercent") / 100 * (priceToUse - If(CDbl(fldQty.Text) = 0, 0, lineCost / Math.Abs(CDbl(fldQty.Text)))))
+                    CCDiscount = CDec(APP_Config.getAppSetting("CreditCardFeePercent") / 100 * (priceToUse - If(CDbl(fldQty.Text) = 0, 0, lineDiscount / Math.Abs(CDbl(fldQty.Text)))))
                 Else
                     CCDiscount = 0
                 End If
@@ -131,7 +131,7 @@ Public Class rptSubClassesReport
                 If APP_Config.getAppSetting("HowToCalcPer").ToLower = "inv" Then
                     fldPrice.Text = CDbl(inPrice) * CDbl(fldQty.Text)
                 Else
-                    fldPrice.Text = CDbl(priceToUse) * CDbl(fldQty.Text) - CDbl(lineCost)
+                    fldPrice.Text = CDbl(priceToUse) * CDbl(fldQty.Text) - CDbl(lineDiscount)
                 End If
 
                 ' SalesOrderListID is only non zero when the return is from a deposit tied to a SO 
@@ -148,7 +148,7 @@ Public Class rptSubClassesReport
                         If APP_Config.getAppSetting("HowToCalcPer").ToLower = "inv" Then
                             fldSaleCost.Text = CDbl(inPrice) * CDbl(fldQty.Text) * (CostPercent / 100)
                         Else
-                            fldSaleCost.Text = (CDbl(priceToUse) * CDbl(fldQty.Text) - CDbl(lineCost)) * (CostPercent / 100)
+                            fldSaleCost.Text = (CDbl(priceToUse) * CDbl(fldQty.Text) - CDbl(lineDiscount)) * (CostPercent / 100)
                         End If
 
                     Else
@@ -164,7 +164,7 @@ Public Class rptSubClassesReport
                 If APP_Config.getAppSetting("HowToCalcPer").ToLower = "inv" Then
                     fldPrice.Text = CDbl(inPrice) * CDbl(fldQty.Text)
                 Else
-                    fldPrice.Text = CDbl(priceToUse) * CDbl(fldQty.Text) - CDbl(lineCost)
+                    fldPrice.Text = CDbl(priceToUse) * CDbl(fldQty.Text) - CDbl(lineDiscount)
                 End If
 
                 'check the Process Sales Orders setting and, for a sales order, calc the cost on the deposit total
@@ -185,7 +185,7 @@ Public Class rptSubClassesReport
                         If APP_Config.getAppSetting("HowToCalcPer").ToLower = "inv" Then
                             fldSaleCost.Text = CDbl(inPrice) * CDbl(fldQty.Text) * (CostPercent / 100)
                         Else
-                            fldSaleCost.Text = (CDbl(priceToUse) * CDbl(fldQty.Text) - CDbl(lineCost)) * (CostPercent / 100)
+                            fldSaleCost.Text = (CDbl(priceToUse) * CDbl(fldQty.Text) - CDbl(lineDiscount)) * (CostPercent / 100)
                         End If
 
                     Else
@@ -199,7 +199,7 @@ Public Class rptSubClassesReport
                 If APP_Config.getAppSetting("HowToCalcPer").ToLower = "inv" Then
                     fldPrice.Text = CDbl(Math.Abs(inPrice)) * CDbl(fldQty.Text)
                 Else
-                    fldPrice.Text = CDbl(Math.Abs(priceToUse)) * CDbl(fldQty.Text) - CDbl(lineCost)
+                    fldPrice.Text = CDbl(Math.Abs(priceToUse)) * CDbl(fldQty.Text) - CDbl(lineDiscount)
                 End If
 
                 ' SalesOrderListID is only non zero when the return is from a deposit tied to a SO in which case cost is calced at the header level
@@ -215,7 +215,7 @@ Public Class rptSubClassesReport
                         If APP_Config.getAppSetting("HowToCalcPer").ToLower = "inv" Then
                             fldSaleCost.Text = CDbl(inPrice) * CDbl(fldQty.Text) * (CostPercent / 100)
                         Else
-                            fldSaleCost.Text = (CDbl(priceToUse) * CDbl(fldQty.Text) - CDbl(lineCost)) * (CostPercent / 100)
+                            fldSaleCost.Text = (CDbl(priceToUse) * CDbl(fldQty.Text) - CDbl(lineDiscount)) * (CostPercent / 100)
                         End If
 
                     Else
@@ -230,7 +230,7 @@ Public Class rptSubClassesReport
                 If APP_Config.getAppSetting("HowToCalcPer").ToLower = "inv" Then
                     fldPrice.Text = CDbl(inPrice) * CDbl(fldQty.Text)
                 Else
-                    fldPrice.Text = CDbl(priceToUse) * CDbl(fldQty.Text) - CDbl(lineCost)
+                    fldPrice.Text = CDbl(priceToUse) * CDbl(fldQty.Text) - CDbl(lineDiscount)
                 End If
                 '9/20/2012 added a check for the Process Sales orders setting and if sales order and inv payout caculate cost on invoice total not so
                 If APP_Config.getAppSetting("ProcessSalesOrders") = True Then
@@ -244,7 +244,7 @@ Public Class rptSubClassesReport
                         If APP_Config.getAppSetting("HowToCalcPer").ToLower = "inv" Then
                             fldSaleCost.Text = CDbl(inPrice) * CDbl(fldQty.Text) * (CostPercent / 100)
                         Else
-                            fldSaleCost.Text = (CDbl(priceToUse) * CDbl(fldQty.Text) - CDbl(lineCost)) * (CostPercent / 100)
+                            fldSaleCost.Text = (CDbl(priceToUse) * CDbl(fldQty.Text) - CDbl(lineDiscount)) * (CostPercent / 100)
                         End If
 
                     Else
@@ -260,7 +260,7 @@ Public Class rptSubClassesReport
                 If APP_Config.getAppSetting("HowToCalcPer").ToLower = "inv" Then
                     fldPrice.Text = CDbl(inPrice) * CDbl(fldQty.Text)
                 Else
-                    fldPrice.Text = CDbl(priceToUse) * CDbl(fldQty.Text) - CDbl(lineCost)
+                    fldPrice.Text = CDbl(priceToUse) * CDbl(fldQty.Text) - CDbl(lineDiscount)
                 End If
 
                 If APP_Config.getAppSetting("ProcessSalesOrders") = True Then
@@ -289,7 +289,7 @@ Public Class rptSubClassesReport
                 If APP_Config.getAppSetting("HowToCalcPer").ToLower = "inv" Then
                     fldPrice.Text = CDbl(inPrice) * CDbl(fldQty.Text)
                 Else
-                    fldPrice.Text = CDbl(priceToUse) * CDbl(fldQty.Text) - CDbl(lineCost)
+                    fldPrice.Text = CDbl(priceToUse) * CDbl(fldQty.Text) - CDbl(lineDiscount)
                 End If
 
                 If CDbl(fldSaleCost.Text) = 0 Then
