@@ -343,25 +343,25 @@ Public Class rptSubClassesReport
 
         Dim SQL As String = String.Empty
         SQL = "SELECT SalesReceiptType FROM SalesOrders WHERE ListID = @ListID"
-        Dim strCommand As SQLiteCommand
+        Dim cmd As SQLiteCommand
 
-        strCommand = conn.CreateCommand
-        strCommand.CommandText = SQL
-        strCommand.CommandType = CommandType.Text
+        cmd = conn.CreateCommand
+        cmd.CommandText = SQL
+        cmd.CommandType = CommandType.Text
 
-        With strCommand
+        With cmd
             .Parameters.AddWithValue("@ListID", SalesOrderListID)
         End With
 
         Dim rData As SQLiteDataReader
-        rData = strCommand.ExecuteReader
+        rData = cmd.ExecuteReader
         If rData.HasRows Then
             If rData.Read Then
                 DocType = CStr(rData("SalesReceiptType"))
             End If
         End If
         rData.Close()
-        strCommand.Dispose()
+        cmd.Dispose()
         conn.Close()
         conn.Dispose()
         'return true only when the document is a regular SO
