@@ -11,7 +11,7 @@ Public Class rptDetailedSalesReport
     Private TotPrice As Double
 
     Private Sub Detail1_Format(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Detail1.Format
-        Dim dblPer As Double
+        Dim dblInvPrice As Double
         Dim dblDiscount As Double
         Dim dblConCostPer As Double
         Dim strTenderType As String
@@ -33,7 +33,7 @@ Public Class rptDetailedSalesReport
         dblConCostPer = clsQBFunctions.IsNull(DataLayer.Fields("ConCostPer").Value, 0)
         strSaleType = clsQBFunctions.IsNull(DataLayer.Fields("SalesReceiptType").Value, "")
         ' The inventory price is used as a magnitude, whatever its sign.
-        dblPer = Math.Abs(clsQBFunctions.IsNull(DataLayer.Fields("InvPrice").Value, 0))
+        dblInvPrice = Math.Abs(clsQBFunctions.IsNull(DataLayer.Fields("InvPrice").Value, 0))
         dblPrice = clsQBFunctions.IsNull(DataLayer.Fields("Price").Value, 0)
 
         'comment from 8/22/13
@@ -58,14 +58,14 @@ Public Class rptDetailedSalesReport
             ' Here this variable holds the maximum discount as a fraction. It is reassigned below
             ' to hold the card fee amount.
             dblCCFeePercent = APP_Config.getAppSetting("MaxDiscount") / 100
-            If dblPer <> 0 Then
+            If dblInvPrice <> 0 Then
                 ' Markdown per unit as a fraction of inventory price. For example, InvPrice 20,
                 ' Price 15, discount 1 and qty 1 give (1 + 5) / 20 = 0.30; with MaxDiscount 25 that
                 ' exceeds 0.25, so the price becomes 0.75 * 20 + 1 / qty. A zero qty has no
                 ' discount per unit.
-                If ((If(CDbl(fldQty.Text) = 0, 0, dblDiscount / Math.Abs(CDbl(fldQty.Text))) + (dblPer - Math.Abs(dblPrice))) / dblPer) > dblCCFeePercent Then
+                If ((If(CDbl(fldQty.Text) = 0, 0, dblDiscount / Math.Abs(CDbl(fldQty.Text))) + (dblInvPrice - Math.Abs(dblPrice))) / dblInvPrice) > dblCCFeePercent Then
 
-                    dblPrice = (1 - dblCCFeePercent) * dblPer + If(CDbl(fldQty.Text) = 0, 0, dblDiscount / Math.Abs(CDbl(fldQty.Text)))
+                    dblPrice = (1 - dblCCFeePercent) * dblInvPrice + If(CDbl(fldQty.Text) = 0, 0, dblDiscount / Math.Abs(CDbl(fldQty.Text)))
                 End If
             End If
         End If
@@ -75,7 +75,7 @@ Public Class rptDetailedSalesReport
         If clsQBFunctions.IsNull(DataLayer.Fields("PastCutOff").Value, 0) = 1 Then
             dblConCostPer = 0
             fldSaleCost.Text = "0"
-            dblPer = 0
+            dblInvPrice = 0
             fldPrice.Text = "0"
             fldSaleCost.Text = "0"
             dblPrice = 0
@@ -102,7 +102,7 @@ Public Class rptDetailedSalesReport
         ' share.
         If LCase(APP_Config.getAppSetting("CCPaymentReductionFrom")) = "price" Then
             If APP_Config.getAppSetting("HowToCalcPer").ToLower = "inv" Then
-                dblPer = dblPer - dblCCFeePercent
+                dblInvPrice = dblInvPrice - dblCCFeePercent
             Else
                 dblPrice = dblPrice - dblCCFeePercent
             End If
@@ -111,7 +111,7 @@ Public Class rptDetailedSalesReport
         '10//16 edited to handle 0 qty returns
         If strSaleType = "Return" And CInt(fldQty.Text) > 0 Then  'reversing the negatives back to normal
             If APP_Config.getAppSetting("HowToCalcPer").ToLower = "inv" Then
-                fldPrice.Text = dblPer * fldQty.Text
+                fldPrice.Text = dblInvPrice * fldQty.Text
             Else
                 fldPrice.Text = dblPrice * fldQty.Text - dblDiscount
             End If
@@ -127,7 +127,7 @@ Public Class rptDetailedSalesReport
             fldPrice.Text = fldPrice.Text * -1
         ElseIf strSaleType = "Sales" And CInt(fldQty.Text) >= 0 Then '9/10/13 QB included 0 qty sales  'changed to >= from >
             If APP_Config.getAppSetting("HowToCalcPer").ToLower = "inv" Then
-                fldPrice.Text = dblPer * fldQty.Text
+                fldPrice.Text = dblInvPrice * fldQty.Text
             Else
                 fldPrice.Text = dblPrice * fldQty.Text - dblDiscount
             End If
@@ -141,7 +141,7 @@ Public Class rptDetailedSalesReport
             'adding math.abs to change the 0 qty if neg to positive...allows this behavior
             fldQty.Text = Math.Abs(CDbl(fldQty.Text))
             If APP_Config.getAppSetting("HowToCalcPer").ToLower = "inv" Then
-                fldPrice.Text = Math.Abs(dblPer) * fldQty.Text
+                fldPrice.Text = Math.Abs(dblInvPrice) * fldQty.Text
             Else
                 fldPrice.Text = Math.Abs(dblPrice) * fldQty.Text - dblDiscount
             End If
@@ -153,7 +153,7 @@ Public Class rptDetailedSalesReport
         ElseIf strSaleType = "Sales" And CInt(fldQty.Text) < 0 Then
             fldQty.Text = Math.Abs(CDbl(fldQty.Text))
             If APP_Config.getAppSetting("HowToCalcPer").ToLower = "inv" Then
-                fldPrice.Text = dblPer * fldQty.Text
+                fldPrice.Text = dblInvPrice * fldQty.Text
             Else
                 fldPrice.Text = dblPrice * fldQty.Text - dblDiscount
             End If
@@ -168,7 +168,7 @@ Public Class rptDetailedSalesReport
             'end qty add
         ElseIf strSaleType = "Deposit" And CInt(fldQty.Text) > 0 Then '9/10/13 added positive to deposit
             If APP_Config.getAppSetting("HowToCalcPer").ToLower = "inv" Then
-                fldPrice.Text = dblPer * fldQty.Text
+                fldPrice.Text = dblInvPrice * fldQty.Text
             Else
                 fldPrice.Text = dblPrice * fldQty.Text - dblDiscount
             End If
