@@ -18,6 +18,7 @@ Public Class rptDetailedSalesReport
         Dim strSaleType As String
         Dim dblPrice As Double
         Dim dblCCFeePercent As Double
+        Dim dblMaxDiscount As Double
 
         If IsDate(fldtxnDate.Text) Then
             fldtxnDate.Text = CDate(fldtxnDate.Text).ToString("d")
@@ -55,17 +56,15 @@ Public Class rptDetailedSalesReport
         End If
 
         If APP_Config.getAppSetting("EnableMaxDiscount") = True Then
-            ' Here this variable holds the maximum discount as a fraction. It is reassigned below
-            ' to hold the card fee amount.
-            dblCCFeePercent = APP_Config.getAppSetting("MaxDiscount") / 100
+            dblMaxDiscount = APP_Config.getAppSetting("MaxDiscount") / 100
             If dblInvPrice <> 0 Then
                 ' Markdown per unit as a fraction of inventory price. For example, InvPrice 20,
                 ' Price 15, discount 1 and qty 1 give (1 + 5) / 20 = 0.30; with MaxDiscount 25 that
                 ' exceeds 0.25, so the price becomes 0.75 * 20 + 1 / qty. A zero qty has no
                 ' discount per unit.
-                If ((If(CDbl(fldQty.Text) = 0, 0, dblDiscount / Math.Abs(CDbl(fldQty.Text))) + (dblInvPrice - Math.Abs(dblPrice))) / dblInvPrice) > dblCCFeePercent Then
+                If ((If(CDbl(fldQty.Text) = 0, 0, dblDiscount / Math.Abs(CDbl(fldQty.Text))) + (dblInvPrice - Math.Abs(dblPrice))) / dblInvPrice) > dblMaxDiscount Then
 
-                    dblPrice = (1 - dblCCFeePercent) * dblInvPrice + If(CDbl(fldQty.Text) = 0, 0, dblDiscount / Math.Abs(CDbl(fldQty.Text)))
+                    dblPrice = (1 - dblMaxDiscount) * dblInvPrice + If(CDbl(fldQty.Text) = 0, 0, dblDiscount / Math.Abs(CDbl(fldQty.Text)))
                 End If
             End If
         End If
