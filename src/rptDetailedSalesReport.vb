@@ -17,7 +17,7 @@ Public Class rptDetailedSalesReport
         Dim strTenderType As String
         Dim strSaleType As String
         Dim dblPrice As Double
-        Dim dblCCFeePercent As Double
+        Dim dblCCFee As Double
         Dim dblMaxDiscount As Double
 
         If IsDate(fldtxnDate.Text) Then
@@ -83,17 +83,17 @@ Public Class rptDetailedSalesReport
         '****10/6
         If IsNumeric(APP_Config.getAppSetting("CreditCardFeePercent")) Then
             If clsQBFunctions.IsNull(DataLayer.Fields("TenderType").Value, "") = "Credit Card" Then
-                dblCCFeePercent = APP_Config.getAppSetting("CreditCardFeePercent")
-                dblCCFeePercent = dblCCFeePercent / 100
+                dblCCFee = APP_Config.getAppSetting("CreditCardFeePercent")
+                dblCCFee = dblCCFee / 100
                 ' The fee is per unit, on price less the per-unit discount. For example, fee 3,
                 ' price 10, discount 2 and qty 2 give 0.03 * (10 - 1) = 0.27. A zero qty has no
                 ' discount per unit.
-                dblCCFeePercent = dblCCFeePercent * (dblPrice - If(CDbl(fldQty.Text) = 0, 0, dblDiscount / Math.Abs(CDbl(fldQty.Text))))
+                dblCCFee = dblCCFee * (dblPrice - If(CDbl(fldQty.Text) = 0, 0, dblDiscount / Math.Abs(CDbl(fldQty.Text))))
             Else
-                dblCCFeePercent = 0
+                dblCCFee = 0
             End If
         Else
-            dblCCFeePercent = 0
+            dblCCFee = 0
         End If
 
         ' In "price" mode the fee is taken from the unit amount before the line price is built, so
@@ -101,9 +101,9 @@ Public Class rptDetailedSalesReport
         ' share.
         If LCase(APP_Config.getAppSetting("CCPaymentReductionFrom")) = "price" Then
             If APP_Config.getAppSetting("HowToCalcPer").ToLower = "inv" Then
-                dblInvPrice = dblInvPrice - dblCCFeePercent
+                dblInvPrice = dblInvPrice - dblCCFee
             Else
-                dblPrice = dblPrice - dblCCFeePercent
+                dblPrice = dblPrice - dblCCFee
             End If
         End If
 
@@ -182,7 +182,7 @@ Public Class rptDetailedSalesReport
         If LCase(APP_Config.getAppSetting("CCPaymentReductionFrom")) = "payout" Then
             ' The fee times quantity comes out of the vendor share after pricing, so the store
             ' commission grows by the same amount.
-            fldSaleCost.Text = fldSaleCost.Text - (dblCCFeePercent * fldQty.Text)
+            fldSaleCost.Text = fldSaleCost.Text - (dblCCFee * fldQty.Text)
         End If
 
         If IsNumeric(fldOrigPrice.Text) And IsNumeric(fldPrice.Text) Then
