@@ -190,7 +190,7 @@ Public Class rptDetailedSalesReport
         Else : fldDiscount.Text = "0.00"
         End If
         ' Commission is the final line price minus the vendor share.
-        fldCommission.Text = (fldPrice.Text - fldSaleCost.Text)
+        fldCommission.Text = fldPrice.Text - fldSaleCost.Text
 
         ' Each amount is rounded to cents before summing, so the footer matches the sum of the
         ' printed lines.
