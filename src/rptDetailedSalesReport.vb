@@ -11,13 +11,14 @@ Public Class rptDetailedSalesReport
     Private TotPrice As Double
 
     Private Sub Detail1_Format(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Detail1.Format
-        Dim dblPer As Double
+        Dim dblInvPrice As Double
         Dim dblDiscount As Double
         Dim dblConCostPer As Double
         Dim strTenderType As String
         Dim strSaleType As String
         Dim dblPrice As Double
-        Dim dblCCFeePercent As Double
+        Dim dblCCFee As Double
+        Dim dblMaxDiscount As Double
 
         If IsDate(fldtxnDate.Text) Then
             fldtxnDate.Text = CDate(fldtxnDate.Text).ToString("d")
@@ -33,7 +34,7 @@ Public Class rptDetailedSalesReport
         dblConCostPer = clsQBFunctions.IsNull(DataLayer.Fields("ConCostPer").Value, 0)
         strSaleType = clsQBFunctions.IsNull(DataLayer.Fields("SalesReceiptType").Value, "")
         ' The inventory price is used as a magnitude, whatever its sign.
-        dblPer = Math.Abs(clsQBFunctions.IsNull(DataLayer.Fields("InvPrice").Value, 0))
+        dblInvPrice = Math.Abs(clsQBFunctions.IsNull(DataLayer.Fields("InvPrice").Value, 0))
         dblPrice = clsQBFunctions.IsNull(DataLayer.Fields("Price").Value, 0)
 
         'comment from 8/22/13
@@ -55,17 +56,15 @@ Public Class rptDetailedSalesReport
         End If
 
         If APP_Config.getAppSetting("EnableMaxDiscount") = True Then
-            ' Here this variable holds the maximum discount as a fraction. It is reassigned below
-            ' to hold the card fee amount.
-            dblCCFeePercent = APP_Config.getAppSetting("MaxDiscount") / 100
-            If dblPer <> 0 Then
+            dblMaxDiscount = APP_Config.getAppSetting("MaxDiscount") / 100
+            If dblInvPrice <> 0 Then
                 ' Markdown per unit as a fraction of inventory price. For example, InvPrice 20,
                 ' Price 15, discount 1 and qty 1 give (1 + 5) / 20 = 0.30; with MaxDiscount 25 that
                 ' exceeds 0.25, so the price becomes 0.75 * 20 + 1 / qty. A zero qty has no
                 ' discount per unit.
-                If ((If(CDbl(fldQty.Text) = 0, 0, dblDiscount / Math.Abs(CDbl(fldQty.Text))) + (dblPer - Math.Abs(dblPrice))) / dblPer) > dblCCFeePercent Then
+                If ((If(CDbl(fldQty.Text) = 0, 0, dblDiscount / Math.Abs(CDbl(fldQty.Text))) + (dblInvPrice - Math.Abs(dblPrice))) / dblInvPrice) > dblMaxDiscount Then
 
-                    dblPrice = (1 - dblCCFeePercent) * dblPer + If(CDbl(fldQty.Text) = 0, 0, dblDiscount / Math.Abs(CDbl(fldQty.Text)))
+                    dblPrice = (1 - dblMaxDiscount) * dblInvPrice + If(CDbl(fldQty.Text) = 0, 0, dblDiscount / Math.Abs(CDbl(fldQty.Text)))
                 End If
             End If
         End If
@@ -75,7 +74,7 @@ Public Class rptDetailedSalesReport
         If clsQBFunctions.IsNull(DataLayer.Fields("PastCutOff").Value, 0) = 1 Then
             dblConCostPer = 0
             fldSaleCost.Text = "0"
-            dblPer = 0
+            dblInvPrice = 0
             fldPrice.Text = "0"
             fldSaleCost.Text = "0"
             dblPrice = 0
@@ -84,17 +83,17 @@ Public Class rptDetailedSalesReport
         '****10/6
         If IsNumeric(APP_Config.getAppSetting("CreditCardFeePercent")) Then
             If clsQBFunctions.IsNull(DataLayer.Fields("TenderType").Value, "") = "Credit Card" Then
-                dblCCFeePercent = APP_Config.getAppSetting("CreditCardFeePercent")
-                dblCCFeePercent = dblCCFeePercent / 100
+                dblCCFee = APP_Config.getAppSetting("CreditCardFeePercent")
+                dblCCFee = dblCCFee / 100
                 ' The fee is per unit, on price less the per-unit discount. For example, fee 3,
                 ' price 10, discount 2 and qty 2 give 0.03 * (10 - 1) = 0.27. A zero qty has no
                 ' discount per unit.
-                dblCCFeePercent = dblCCFeePercent * (dblPrice - If(CDbl(fldQty.Text) = 0, 0, dblDiscount / Math.Abs(CDbl(fldQty.Text))))
+                dblCCFee = dblCCFee * (dblPrice - If(CDbl(fldQty.Text) = 0, 0, dblDiscount / Math.Abs(CDbl(fldQty.Text))))
             Else
-                dblCCFeePercent = 0
+                dblCCFee = 0
             End If
         Else
-            dblCCFeePercent = 0
+            dblCCFee = 0
         End If
 
         ' In "price" mode the fee is taken from the unit amount before the line price is built, so
@@ -102,16 +101,16 @@ Public Class rptDetailedSalesReport
         ' share.
         If LCase(APP_Config.getAppSetting("CCPaymentReductionFrom")) = "price" Then
             If APP_Config.getAppSetting("HowToCalcPer").ToLower = "inv" Then
-                dblPer = dblPer - dblCCFeePercent
+                dblInvPrice = dblInvPrice - dblCCFee
             Else
-                dblPrice = dblPrice - dblCCFeePercent
+                dblPrice = dblPrice - dblCCFee
             End If
         End If
 
         '10//16 edited to handle 0 qty returns
         If strSaleType = "Return" And CInt(fldQty.Text) > 0 Then  'reversing the negatives back to normal
             If APP_Config.getAppSetting("HowToCalcPer").ToLower = "inv" Then
-                fldPrice.Text = dblPer * fldQty.Text
+                fldPrice.Text = dblInvPrice * fldQty.Text
             Else
                 fldPrice.Text = dblPrice * fldQty.Text - dblDiscount
             End If
@@ -127,7 +126,7 @@ Public Class rptDetailedSalesReport
             fldPrice.Text = fldPrice.Text * -1
         ElseIf strSaleType = "Sales" And CInt(fldQty.Text) >= 0 Then '9/10/13 QB included 0 qty sales  'changed to >= from >
             If APP_Config.getAppSetting("HowToCalcPer").ToLower = "inv" Then
-                fldPrice.Text = dblPer * fldQty.Text
+                fldPrice.Text = dblInvPrice * fldQty.Text
             Else
                 fldPrice.Text = dblPrice * fldQty.Text - dblDiscount
             End If
@@ -141,7 +140,7 @@ Public Class rptDetailedSalesReport
             'adding math.abs to change the 0 qty if neg to positive...allows this behavior
             fldQty.Text = Math.Abs(CDbl(fldQty.Text))
             If APP_Config.getAppSetting("HowToCalcPer").ToLower = "inv" Then
-                fldPrice.Text = Math.Abs(dblPer) * fldQty.Text
+                fldPrice.Text = Math.Abs(dblInvPrice) * fldQty.Text
             Else
                 fldPrice.Text = Math.Abs(dblPrice) * fldQty.Text - dblDiscount
             End If
@@ -153,7 +152,7 @@ Public Class rptDetailedSalesReport
         ElseIf strSaleType = "Sales" And CInt(fldQty.Text) < 0 Then
             fldQty.Text = Math.Abs(CDbl(fldQty.Text))
             If APP_Config.getAppSetting("HowToCalcPer").ToLower = "inv" Then
-                fldPrice.Text = dblPer * fldQty.Text
+                fldPrice.Text = dblInvPrice * fldQty.Text
             Else
                 fldPrice.Text = dblPrice * fldQty.Text - dblDiscount
             End If
@@ -168,7 +167,7 @@ Public Class rptDetailedSalesReport
             'end qty add
         ElseIf strSaleType = "Deposit" And CInt(fldQty.Text) > 0 Then '9/10/13 added positive to deposit
             If APP_Config.getAppSetting("HowToCalcPer").ToLower = "inv" Then
-                fldPrice.Text = dblPer * fldQty.Text
+                fldPrice.Text = dblInvPrice * fldQty.Text
             Else
                 fldPrice.Text = dblPrice * fldQty.Text - dblDiscount
             End If
@@ -183,7 +182,7 @@ Public Class rptDetailedSalesReport
         If LCase(APP_Config.getAppSetting("CCPaymentReductionFrom")) = "payout" Then
             ' The fee times quantity comes out of the vendor share after pricing, so the store
             ' commission grows by the same amount.
-            fldSaleCost.Text = fldSaleCost.Text - (dblCCFeePercent * fldQty.Text)
+            fldSaleCost.Text = fldSaleCost.Text - (dblCCFee * fldQty.Text)
         End If
 
         If IsNumeric(fldOrigPrice.Text) And IsNumeric(fldPrice.Text) Then
@@ -191,7 +190,7 @@ Public Class rptDetailedSalesReport
         Else : fldDiscount.Text = "0.00"
         End If
         ' Commission is the final line price minus the vendor share.
-        fldCommission.Text = (fldPrice.Text - fldSaleCost.Text)
+        fldCommission.Text = fldPrice.Text - fldSaleCost.Text
 
         ' Each amount is rounded to cents before summing, so the footer matches the sum of the
         ' printed lines.
