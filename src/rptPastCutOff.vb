@@ -104,7 +104,7 @@ Public Class rptPastCutOff
             Dim BackRatio As Double
             Dim Disc As Double
             Dim TenderType As String
-            Dim FolderType As String
+            Dim ReceiptType As String
             Dim invPrice As Double
             Dim Price As Double
 
@@ -118,7 +118,7 @@ Public Class rptPastCutOff
             TenderType = clsQBFunctions.IsNull(DataLayer.Fields("TenderType").Value, "")
             Disc = clsQBFunctions.IsNull(DataLayer.Fields("ItemTotalDiscount").Value, 0)
             BackRatio = clsQBFunctions.IsNull(DataLayer.Fields("ConCostPer").Value, 0)
-            FolderType = clsQBFunctions.IsNull(DataLayer.Fields("SalesReceiptType").Value, "")
+            ReceiptType = clsQBFunctions.IsNull(DataLayer.Fields("SalesReceiptType").Value, "")
             ' The inventory price is made positive so that the cap and the "inv" pricing never
             ' start from a negative value.
             invPrice = Math.Abs(clsQBFunctions.IsNull(DataLayer.Fields("InvPrice").Value, 0))
@@ -127,7 +127,7 @@ Public Class rptPastCutOff
             If BackRatio = 0 Then
                 Me.fldPrice.Text = Me.fldPrice.Text * Me.fldQty.Text
                 ' Returns count against the totals, as in the branches below.
-                If FolderType = "Return" Then
+                If ReceiptType = "Return" Then
                     Me.fldQty.Text = CInt(Me.fldQty.Text) * -1
                     Me.fldPrice.Text = CDbl(Me.fldPrice.Text) * -1
                 End If
@@ -153,7 +153,7 @@ Public Class rptPastCutOff
             ' Returns with a positive quantity and sales with a negative quantity are shown as
             ' negative rows. Returns with a negative quantity are shown as positive. Deposits are
             ' priced only when the quantity is positive.
-            If FolderType = "Return" And CInt(Me.fldQty.Text) > 0 Then
+            If ReceiptType = "Return" And CInt(Me.fldQty.Text) > 0 Then
 
                 ' "inv" prices the row at the inventory price and ignores the sale price and
                 ' discount. Any other setting uses the sale price less the line discount.
@@ -166,14 +166,14 @@ Public Class rptPastCutOff
                 Me.fldQty.Text = CInt(Me.fldQty.Text) * -1
                 Me.fldPrice.Text = CDbl(Me.fldPrice.Text) * -1
 
-            ElseIf FolderType = "Sales" And CInt(Me.fldQty.Text) > 0 Then
+            ElseIf ReceiptType = "Sales" And CInt(Me.fldQty.Text) > 0 Then
 
                 If APP_Config.getAppSetting("HowToCalcPer").ToLower = "inv" Then
                     Me.fldPrice.Text = invPrice * Me.fldQty.Text
                 Else
                     Me.fldPrice.Text = Price * CDbl(Me.fldQty.Text) - Disc
                 End If
-            ElseIf FolderType = "Return" And CInt(Me.fldQty.Text) < 0 Then
+            ElseIf ReceiptType = "Return" And CInt(Me.fldQty.Text) < 0 Then
                 Me.fldQty.Text = Math.Abs(CInt(Me.fldQty.Text))
 
                 If APP_Config.getAppSetting("HowToCalcPer").ToLower = "inv" Then
@@ -181,7 +181,7 @@ Public Class rptPastCutOff
                 Else
                     Me.fldPrice.Text = Math.Abs(Price) * CDbl(Me.fldQty.Text) - Disc
                 End If
-            ElseIf FolderType = "Sales" And CInt(Me.fldQty.Text) < 0 Then
+            ElseIf ReceiptType = "Sales" And CInt(Me.fldQty.Text) < 0 Then
                 Me.fldQty.Text = Math.Abs(CInt(Me.fldQty.Text))
                 If APP_Config.getAppSetting("HowToCalcPer").ToLower = "inv" Then
                     Me.fldPrice.Text = invPrice * Me.fldQty.Text
@@ -190,7 +190,7 @@ Public Class rptPastCutOff
                 End If
                 Me.fldQty.Text = CInt(Me.fldQty.Text) * -1
                 Me.fldPrice.Text = CDbl(Me.fldPrice.Text) * -1
-            ElseIf FolderType = "Deposit" And CInt(Me.fldQty.Text) > 0 Then
+            ElseIf ReceiptType = "Deposit" And CInt(Me.fldQty.Text) > 0 Then
                 If APP_Config.getAppSetting("HowToCalcPer").ToLower = "inv" Then
                     Me.fldPrice.Text = invPrice * Me.fldQty.Text
                 Else
