@@ -101,7 +101,7 @@ Public Class rptPastCutOff
 
         Try
             Dim Per As Double
-            Dim BackRatio As Double
+            Dim ConCostPer As Double
             Dim Disc As Double
             Dim TenderType As String
             Dim ReceiptType As String
@@ -117,14 +117,14 @@ Public Class rptPastCutOff
 
             TenderType = clsQBFunctions.IsNull(DataLayer.Fields("TenderType").Value, "")
             Disc = clsQBFunctions.IsNull(DataLayer.Fields("ItemTotalDiscount").Value, 0)
-            BackRatio = clsQBFunctions.IsNull(DataLayer.Fields("ConCostPer").Value, 0)
+            ConCostPer = clsQBFunctions.IsNull(DataLayer.Fields("ConCostPer").Value, 0)
             ReceiptType = clsQBFunctions.IsNull(DataLayer.Fields("SalesReceiptType").Value, "")
             ' The inventory price is made positive so that the cap and the "inv" pricing never
             ' start from a negative value.
             invPrice = Math.Abs(clsQBFunctions.IsNull(DataLayer.Fields("InvPrice").Value, 0))
             Price = clsQBFunctions.IsNull(DataLayer.Fields("Price").Value, 0)
 
-            If BackRatio = 0 Then
+            If ConCostPer = 0 Then
                 Me.fldPrice.Text = Me.fldPrice.Text * Me.fldQty.Text
                 ' Returns count against the totals, as in the branches below.
                 If ReceiptType = "Return" Then
