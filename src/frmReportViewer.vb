@@ -150,27 +150,27 @@ Public Class frmReportViewer
                     Dim XLSXport As DataDynamics.ActiveReports.Export.Xls.XlsExport = New DataDynamics.ActiveReports.Export.Xls.XlsExport
 
                     Dim x As Integer
-                    Dim EndPage As clsQBFunctions.clsNameValuePair
+                    Dim StartPage As clsQBFunctions.clsNameValuePair
                     Dim NextStartPage As clsQBFunctions.clsNameValuePair
                     Dim strPages As String
                     ' ReportPagesNumbers is read by the keys "0", "1", and so on; each entry's
                     ' Value is a start page and its Name goes into the file name. If it is empty,
                     ' no files are written.
                     For x = 0 To ReportPagesNumbers.Count - 1
-                        EndPage = CType(ReportPagesNumbers(x.ToString), clsQBFunctions.clsNameValuePair)
+                        StartPage = CType(ReportPagesNumbers(x.ToString), clsQBFunctions.clsNameValuePair)
                         ' Each range ends one page before the next entry starts, and the last one
                         ' ends at the document's page count. For example, starts 1, 4 and 7 in a
                         ' 9-page document give "1-3", "4-6" and "7-9".
                         If x = ReportPagesNumbers.Count - 1 Then
-                            strPages = EndPage.Value.ToString & "-" & CStr(arvViewer.Document.Pages.Count)
+                            strPages = StartPage.Value.ToString & "-" & CStr(arvViewer.Document.Pages.Count)
                         Else
                             NextStartPage = CType(ReportPagesNumbers(CStr(x + 1)), clsQBFunctions.clsNameValuePair)
-                            strPages = EndPage.Value.ToString & "-" & CStr(CInt(NextStartPage.Value) - 1)
+                            strPages = StartPage.Value.ToString & "-" & CStr(CInt(NextStartPage.Value) - 1)
                         End If
 
                         ' The file name has no uniqueness suffix, so a file with the same name in
                         ' the folder is written over.
-                        XLSXport.Export(arvViewer.Document, String.Format("{0}\{1}-{2}-{3} Consignment Payout Report {4}.xls", FBD.SelectedPath, dtImportEndDtm.Year, DoubleDigit(CStr(dtImportEndDtm.Month)), DoubleDigit(CStr(dtImportEndDtm.Day)), EndPage.Name), strPages)
+                        XLSXport.Export(arvViewer.Document, String.Format("{0}\{1}-{2}-{3} Consignment Payout Report {4}.xls", FBD.SelectedPath, dtImportEndDtm.Year, DoubleDigit(CStr(dtImportEndDtm.Month)), DoubleDigit(CStr(dtImportEndDtm.Day)), StartPage.Name), strPages)
                     Next
 
 
@@ -192,19 +192,19 @@ Public Class frmReportViewer
 
                     Dim PDFXPort As DataDynamics.ActiveReports.Export.Pdf.PdfExport = New DataDynamics.ActiveReports.Export.Pdf.PdfExport
                     Dim x As Integer
-                    Dim EndPage As clsQBFunctions.clsNameValuePair
+                    Dim StartPage As clsQBFunctions.clsNameValuePair
                     Dim NextStartPage As clsQBFunctions.clsNameValuePair
                     Dim strPages As String
                     For x = 0 To ReportPagesNumbers.Count - 1
-                        EndPage = CType(ReportPagesNumbers(x.ToString), clsQBFunctions.clsNameValuePair)
+                        StartPage = CType(ReportPagesNumbers(x.ToString), clsQBFunctions.clsNameValuePair)
                         If x = ReportPagesNumbers.Count - 1 Then
-                            strPages = EndPage.Value.ToString & "-" & CStr(arvViewer.Document.Pages.Count)
+                            strPages = StartPage.Value.ToString & "-" & CStr(arvViewer.Document.Pages.Count)
                         Else
                             NextStartPage = CType(ReportPagesNumbers(CStr(x + 1)), clsQBFunctions.clsNameValuePair)
-                            strPages = EndPage.Value.ToString & "-" & CStr(CInt(NextStartPage.Value) - 1)
+                            strPages = StartPage.Value.ToString & "-" & CStr(CInt(NextStartPage.Value) - 1)
                         End If
 
-                        PDFXPort.Export(arvViewer.Document, String.Format("{0}\{1}-{2}-{3} Consignment Payout Report {4}.pdf", FBD.SelectedPath, dtImportEndDtm.Year, DoubleDigit(CStr(dtImportEndDtm.Month)), DoubleDigit(CStr(dtImportEndDtm.Day)), EndPage.Name), strPages)
+                        PDFXPort.Export(arvViewer.Document, String.Format("{0}\{1}-{2}-{3} Consignment Payout Report {4}.pdf", FBD.SelectedPath, dtImportEndDtm.Year, DoubleDigit(CStr(dtImportEndDtm.Month)), DoubleDigit(CStr(dtImportEndDtm.Day)), StartPage.Name), strPages)
                     Next
 
 
