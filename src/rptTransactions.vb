@@ -55,7 +55,7 @@ Partial Public Class rptTransactions
         ' Amounts come from TDesc; non-numeric text prints unchanged. In en-US, -1234.5 becomes
         ' "($1,234.50)".
         If IsNumeric(fldAmount.Text) Then
-            fldAmount.Text = FormatCurrency(fldAmount.Text, 2, TriState.True, TriState.True, TriState.True).ToString
+            fldAmount.Text = FormatCurrency(fldAmount.Text, 2, TriState.True, TriState.True, TriState.True)
         End If
 
     End Sub
