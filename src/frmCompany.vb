@@ -50,7 +50,7 @@ Public Class frmCompany
     'Configures all automatic settings
     Private Sub AutoConfig()
         'Start PopUp Form to inform user search has begun
-        Dim Pu As System.Diagnostics.Process = Nothing
+        Dim hourglassProcess As System.Diagnostics.Process = Nothing
 
         ' Auto-detection runs only when server, company and version are all empty, so any one
         ' saved value skips the search.
@@ -63,18 +63,18 @@ Public Class frmCompany
 
             Try
                 Try
-                    Pu = New System.Diagnostics.Process
-                    Pu.StartInfo.FileName = "Hourglass_POSServerSearch"
-                    Pu.Start()
+                    hourglassProcess = New System.Diagnostics.Process
+                    hourglassProcess.StartInfo.FileName = "Hourglass_POSServerSearch"
+                    hourglassProcess.Start()
                 Catch ex As Exception
 
                 End Try
 
                 TestResult = POSComm.TestPOSConnection(True, sComputerName, sCompanyName, sQBVersionNum)
                 Try
-                    ' Pu is Nothing or was never started if the launch above failed; the resulting
-                    ' error is ignored.
-                    Pu.Kill()
+                    ' hourglassProcess is Nothing or was never started if the launch above failed;
+                    ' the resulting error is ignored.
+                    hourglassProcess.Kill()
                 Catch ex As Exception
 
                 End Try
@@ -94,7 +94,7 @@ Public Class frmCompany
                 End If
             Catch ex As Exception
                 Try
-                    Pu.Kill()
+                    hourglassProcess.Kill()
                 Catch
                 End Try
             End Try
