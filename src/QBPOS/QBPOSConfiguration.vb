@@ -265,15 +265,15 @@ Public Class QBPOSConfiguration
     ''' shown.
     ''' </summary>
     Function ServerSelectDialog(Optional ByRef QBPOSComputerName As String = "", Optional ByRef QBPOSCompanyName As String = "", Optional ByRef QBPOSVersion As String = "", Optional ByVal DontDisplayServerDialog As Boolean = False) As Boolean
-        Dim nothing1 As Process = Nothing
+        Dim hourglassProcess As Process = Nothing
 
         If Not DontDisplayServerDialog Then
             Try
-                nothing1 = New Process
+                hourglassProcess = New Process
                 ' An external hourglass runs while servers are searched. If it fails to start, the
                 ' failure is ignored.
-                nothing1.StartInfo.FileName = "Hourglass_POSServerSearch"
-                nothing1.Start()
+                hourglassProcess.StartInfo.FileName = "Hourglass_POSServerSearch"
+                hourglassProcess.Start()
             Catch ex As Exception
 
             End Try
@@ -412,7 +412,7 @@ Public Class QBPOSConfiguration
 
         Try
             ' Closes the hourglass before the form appears.
-            If Not DontDisplayServerDialog Then nothing1.Kill()
+            If Not DontDisplayServerDialog Then hourglassProcess.Kill()
         Catch ex As Exception
 
         End Try
