@@ -167,8 +167,8 @@ Public Class frmSetupInterview
 
         pbDirections.Image = My.Resources.QB_Check_X
 
-        btnBack.Enabled = (True)
-        btnNext.Enabled = (True)
+        btnBack.Enabled = True
+        btnNext.Enabled = True
 
         setAppSetting("dispDirections", "True")
 
@@ -195,8 +195,8 @@ Public Class frmSetupInterview
 
         pbCompany.Image = My.Resources.QB_Check_X
 
-        btnBack.Enabled = (True)
-        btnNext.Enabled = (True)
+        btnBack.Enabled = True
+        btnNext.Enabled = True
 
         setAppSetting("dispCompany", "True")
     End Sub
@@ -218,8 +218,8 @@ Public Class frmSetupInterview
 
         pbItemPayout.Image = My.Resources.QB_Check_X
 
-        btnBack.Enabled = (True)
-        btnNext.Enabled = (True)
+        btnBack.Enabled = True
+        btnNext.Enabled = True
 
         setAppSetting("dispItemPayout", "True")
     End Sub
@@ -248,8 +248,8 @@ Public Class frmSetupInterview
 
         pbPayoutReport.Image = My.Resources.QB_Check_X
 
-        btnBack.Enabled = (True)
-        btnNext.Enabled = (True)
+        btnBack.Enabled = True
+        btnNext.Enabled = True
 
         setAppSetting("dispPayoutReport", "True")
     End Sub
@@ -271,8 +271,8 @@ Public Class frmSetupInterview
 
         pbMiscOptions.Image = My.Resources.QB_Check_X
 
-        btnBack.Enabled = (True)
-        btnNext.Enabled = (True)
+        btnBack.Enabled = True
+        btnNext.Enabled = True
 
         setAppSetting("dispMiscOptions", "True")
     End Sub
@@ -294,8 +294,8 @@ Public Class frmSetupInterview
 
         pbReportingWebsite.Image = My.Resources.QB_Check_X
 
-        btnBack.Enabled = (True)
-        btnNext.Enabled = (True)
+        btnBack.Enabled = True
+        btnNext.Enabled = True
 
         setAppSetting("dispReportingWebsite", "True")
     End Sub
@@ -317,8 +317,8 @@ Public Class frmSetupInterview
 
         pbMultistore.Image = My.Resources.QB_Check_X
 
-        btnBack.Enabled = (True)
-        btnNext.Enabled = (True)
+        btnBack.Enabled = True
+        btnNext.Enabled = True
 
         setAppSetting("dispMultistore", "True")
     End Sub
@@ -340,10 +340,10 @@ Public Class frmSetupInterview
 
         pbComplete.Image = My.Resources.QB_Check_X
 
-        btnBack.Enabled = (True)
+        btnBack.Enabled = True
         ' This is the last page, so Next is turned off here. btnNext_Click has no case for index
         ' 8.
-        btnNext.Enabled = (False)
+        btnNext.Enabled = False
 
         setAppSetting("dispComplete", "True")
     End Sub
