@@ -326,7 +326,7 @@ Public Class QBPOSConfiguration
         End Try
 
         Try
-            serverNodes = doc.GetElementsByTagName(("POSServer"))
+            serverNodes = doc.GetElementsByTagName("POSServer")
 
             Dim myString As String
 
