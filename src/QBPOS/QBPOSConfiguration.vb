@@ -8,7 +8,7 @@ Public Class QBPOSConfiguration
     ''' Returns True only when a session opens and the company query reply has no error-severity
     ''' status. With either name blank, it either runs local server discovery or returns False.
     ''' </summary>
-    Public Function TestPOSConnection(Optional ByVal AutoConnectOnFail As Boolean = 0, Optional ByRef QBPOSComputerName As String = "", Optional ByRef QBPOSCompanyName As String = "", Optional ByRef QBPOSVersion As String = "") As Boolean
+    Public Function TestPOSConnection(Optional ByVal AutoConnectOnFail As Boolean = False, Optional ByRef QBPOSComputerName As String = "", Optional ByRef QBPOSCompanyName As String = "", Optional ByRef QBPOSVersion As String = "") As Boolean
         Dim results As String = ""
 
         If (QBPOSComputerName = "" Or QBPOSCompanyName = "") Then
