@@ -34,9 +34,7 @@ Namespace QBPOS
         Public Function ReturnQueryResponse(ByVal xmlQ As String) As Xml.XmlDocument
             Dim docOut As XmlDocument = New XmlDocument
             Try
-                Dim resp As String = _
-                qbposXMLRP.ProcessRequest(Me.SessionTicket, xmlQ)
-                docOut.LoadXml(resp)
+                docOut.LoadXml(qbposXMLRP.ProcessRequest(Me.SessionTicket, xmlQ))
             Catch ex As Exception
                 Call WriteLocalLog("QBPOSCommunication.ReturnQueryResponse() --- " & ex.Message, "Error")
             End Try
@@ -93,8 +91,7 @@ Namespace QBPOS
             Dim processor As Interop.QBPOSXMLRPLIB.RequestProcessor = New Interop.QBPOSXMLRPLIB.RequestProcessor
             ' Uses its own processor, so it does not depend on this object's connection or
             ' session.
-            Dim xmlResults As String = processor.POSServers(False)
-            Return xmlResults
+            Return processor.POSServers(False)
         End Function
 
         Public Sub BeginSession()
