@@ -121,9 +121,6 @@ Public Class QBFSCommunication
     End Function
 
     Public Function GetOpenCompanyName() As String
-        Dim appID As String = cAppID
-        Dim appName As String = cAppName
-
         Dim response As String = String.Empty
         Dim processor As Interop.QBXMLRP2.RequestProcessor2 = Nothing
         Dim ticket As String = ""
@@ -131,7 +128,7 @@ Public Class QBFSCommunication
         Try
             ' Uses its own processor, separate from this instance's connection and ticket.
             processor = New Interop.QBXMLRP2.RequestProcessor2
-            processor.OpenConnection(appID, appName)
+            processor.OpenConnection(cAppID, cAppName)
             ' An empty file name attaches to whichever company file is open in QuickBooks.
             ticket = processor.BeginSession("", Interop.QBXMLRP2.QBFileMode.qbFileOpenDoNotCare)
             response = processor.GetCurrentCompanyFileName(ticket)
