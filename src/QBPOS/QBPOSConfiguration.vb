@@ -49,7 +49,7 @@ Public Class QBPOSConfiguration
                 authstep = 4
                 Try
                     'Set the correct XML message set version so QuickBooks understands your request
-                    Dim myVersions() As String = RP(ticket)
+                    Dim myVersions() As String = RP.QBPOSXMLVersionsForSession(ticket)
                     ' The last entry of the supported list is taken as the message set version. If
                     ' the call fails, the assignment is skipped and POSXMLVersion keeps whatever
                     ' value it already had.
