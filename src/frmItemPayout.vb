@@ -84,11 +84,10 @@ Public Class frmItemPayout
     End Sub
 
     ''' <summary>
-    ''' Handles SelectedValueChanged, not Click. On Free or Basic, a checked custom-fields choice
-    ''' moves to department names before the button is disabled, so no disabled option is left
-    ''' checked.
+    ''' On Free or Basic, a checked custom-fields choice moves to department names before the
+    ''' button is disabled, so no disabled option is left checked.
     ''' </summary>
-    Private Sub cmbPOSLevel_Click(sender As Object, e As System.EventArgs) Handles cmbPOSLevel.SelectedValueChanged
+    Private Sub cmbPOSLevel_SelectedValueChanged(sender As Object, e As System.EventArgs) Handles cmbPOSLevel.SelectedValueChanged
         If cmbPOSLevel.Text = "Free" Or cmbPOSLevel.Text = "Basic" Then
             If rbCustomFields.Checked Then
                 rbDepartmentNames.Checked = True
