@@ -8,7 +8,7 @@ Public Class QBPOSConfiguration
     ''' Returns True only when a session opens and the company query reply has no error-severity
     ''' status. With either name blank, it either runs local server discovery or returns False.
     ''' </summary>
-    Public Function TestPOSConnection(Optional ByVal AutoConnectOnFail As Boolean = 0, Optional ByRef QBPOSComputerName As String = "", Optional ByRef QBPOSCompanyName As String = "", Optional ByRef QBPOSVersion As String = "") As Boolean
+    Public Function TestPOSConnection(Optional ByVal AutoConnectOnFail As Boolean = False, Optional ByRef QBPOSComputerName As String = "", Optional ByRef QBPOSCompanyName As String = "", Optional ByRef QBPOSVersion As String = "") As Boolean
         Dim results As String = ""
 
         If (QBPOSComputerName = "" Or QBPOSCompanyName = "") Then
@@ -49,7 +49,7 @@ Public Class QBPOSConfiguration
                 authstep = 4
                 Try
                     'Set the correct XML message set version so QuickBooks understands your request
-                    Dim myVersions() As String = RP(ticket)
+                    Dim myVersions() As String = RP.QBPOSXMLVersionsForSession(ticket)
                     ' The last entry of the supported list is taken as the message set version. If
                     ' the call fails, the assignment is skipped and POSXMLVersion keeps whatever
                     ' value it already had.
@@ -265,15 +265,15 @@ Public Class QBPOSConfiguration
     ''' shown.
     ''' </summary>
     Function ServerSelectDialog(Optional ByRef QBPOSComputerName As String = "", Optional ByRef QBPOSCompanyName As String = "", Optional ByRef QBPOSVersion As String = "", Optional ByVal DontDisplayServerDialog As Boolean = False) As Boolean
-        Dim nothing1 As Process = Nothing
+        Dim hourglassProcess As Process = Nothing
 
         If Not DontDisplayServerDialog Then
             Try
-                nothing1 = New Process
+                hourglassProcess = New Process
                 ' An external hourglass runs while servers are searched. If it fails to start, the
                 ' failure is ignored.
-                nothing1.StartInfo.FileName = "Hourglass_POSServerSearch"
-                nothing1.Start()
+                hourglassProcess.StartInfo.FileName = "Hourglass_POSServerSearch"
+                hourglassProcess.Start()
             Catch ex As Exception
 
             End Try
@@ -326,7 +326,7 @@ Public Class QBPOSConfiguration
         End Try
 
         Try
-            serverNodes = doc.GetElementsByTagName(("POSServer"))
+            serverNodes = doc.GetElementsByTagName("POSServer")
 
             Dim myString As String
 
@@ -412,7 +412,7 @@ Public Class QBPOSConfiguration
 
         Try
             ' Closes the hourglass before the form appears.
-            If Not DontDisplayServerDialog Then nothing1.Kill()
+            If Not DontDisplayServerDialog Then hourglassProcess.Kill()
         Catch ex As Exception
 
         End Try
